@@ -7,10 +7,6 @@ namespace SYRAVIO.Comm {
 
     public partial class SuperCom
     {
-        [DllImport("kernel32.dll", CharSet = CharSet.Auto, CallingConvention = CallingConvention.StdCall)]
-        public static extern int GetShortPathName(string lpszLongPath,
-                                              StringBuilder lpszShortPath,
-                                              int cchBuffer);
 
         public static IntPtr Form_Handle = IntPtr.Zero;
         public static bool bUseSComDelegate = true;

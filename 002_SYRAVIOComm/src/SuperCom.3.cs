@@ -193,9 +193,9 @@ namespace SYRAVIO.Comm
 			/// No StructLayout here, so the default sequential layout with natural alignment
 			/// applies to the long and IntPtr fields, unlike the Pack = 1 structs.
 			/// </summary>
-			public int dwFlags;
-			public int dwAt;
-			public int dwRes1;
+			public uint dwFlags;
+			public uint dwAt;
+			public uint dwRes1;
 			public int TotalFileCount;
 			public long TotalFileSize;
 			public IntPtr pRes0;
@@ -460,9 +460,9 @@ namespace SYRAVIO.Comm
 			[MarshalAs(UnmanagedType.ByValArray, SizeConst = 64)]
 			public byte[] szIP;
 			public short wRes0;
-			public int dwFlagsEx;
-			public int dwConnectTime;
-			public int dwRes1;
+			public uint dwFlagsEx;
+			public uint dwConnectTime;
+			public uint dwRes1;
 			public int dwRes2;
 			public IntPtr pBuffer;
 		}
