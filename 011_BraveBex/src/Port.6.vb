@@ -110,7 +110,7 @@ Partial Friend MustInherit Class Port
     Protected Sub MonitoringSetCustomText4(ByVal inCustomText4 As String)
         If stPortMonitoringEnabled Then
             Try
-                If ServerInfo.MonitoringDBSoap IsNot Nothing Then ServerInfo.MonitoringDBSoap.SetCustomText3(Config.MonitoringMachineName, inCustomText4)
+                If ServerInfo.MonitoringDBSoap IsNot Nothing Then ServerInfo.MonitoringDBSoap.SetCustomText4(Config.MonitoringMachineName, inCustomText4)
             Catch ex As Exception
             End Try
         End If
@@ -118,7 +118,7 @@ Partial Friend MustInherit Class Port
     Protected Sub MonitoringSetCustomText5(ByVal inCustomText5 As String)
         If stPortMonitoringEnabled Then
             Try
-                If ServerInfo.MonitoringDBSoap IsNot Nothing Then ServerInfo.MonitoringDBSoap.SetCustomText3(Config.MonitoringMachineName, inCustomText5)
+                If ServerInfo.MonitoringDBSoap IsNot Nothing Then ServerInfo.MonitoringDBSoap.SetCustomText5(Config.MonitoringMachineName, inCustomText5)
             Catch ex As Exception
             End Try
         End If
@@ -126,7 +126,7 @@ Partial Friend MustInherit Class Port
     Protected Sub MonitoringSetCustomText6(ByVal inCustomText6 As String)
         If stPortMonitoringEnabled Then
             Try
-                If ServerInfo.MonitoringDBSoap IsNot Nothing Then ServerInfo.MonitoringDBSoap.SetCustomText3(Config.MonitoringMachineName, inCustomText6)
+                If ServerInfo.MonitoringDBSoap IsNot Nothing Then ServerInfo.MonitoringDBSoap.SetCustomText6(Config.MonitoringMachineName, inCustomText6)
             Catch ex As Exception
             End Try
         End If
@@ -134,7 +134,7 @@ Partial Friend MustInherit Class Port
     Protected Sub MonitoringSetCustomText7(ByVal inCustomText7 As String)
         If stPortMonitoringEnabled Then
             Try
-                If ServerInfo.MonitoringDBSoap IsNot Nothing Then ServerInfo.MonitoringDBSoap.SetCustomText3(Config.MonitoringMachineName, inCustomText7)
+                If ServerInfo.MonitoringDBSoap IsNot Nothing Then ServerInfo.MonitoringDBSoap.SetCustomText7(Config.MonitoringMachineName, inCustomText7)
             Catch ex As Exception
             End Try
         End If
@@ -142,7 +142,7 @@ Partial Friend MustInherit Class Port
     Protected Sub MonitoringSetCustomText8(ByVal inCustomText8 As String)
         If stPortMonitoringEnabled Then
             Try
-                If ServerInfo.MonitoringDBSoap IsNot Nothing Then ServerInfo.MonitoringDBSoap.SetCustomText3(Config.MonitoringMachineName, inCustomText8)
+                If ServerInfo.MonitoringDBSoap IsNot Nothing Then ServerInfo.MonitoringDBSoap.SetCustomText8(Config.MonitoringMachineName, inCustomText8)
             Catch ex As Exception
             End Try
         End If
