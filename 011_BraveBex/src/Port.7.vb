@@ -314,7 +314,7 @@ Partial Friend MustInherit Class Port
                 End If
             Next
         End If
-        SCom2 = New TSCom(Config.BarcodeComPort - 1, EventsForm2, ComType.RS_232, BarcodeSettingsString())
+        SCom2 = New TSCom(Config.BarcodeComPort - 1, EventsForm2, ComType.RS232, BarcodeSettingsString())
         SCom2.ConnectTimeout = 500
         SCom2.OutTimeOut = 250
         SyncLock SimulSL
