@@ -178,13 +178,13 @@ Public Class FtpProcessor
         'Set up machine profiles from configurations
         Dim intNumPortsServer As Integer = 0
         For ff As Integer = 0 To stConfig.Ports.Length - 1
-            If stConfig.Ports(ff).PortType = EvdeVan.ConfigFunctions.PortTypes.FTP_Server_Computer Then intNumPortsServer += 1
+            If stConfig.Ports(ff).PortType = EvdeVan.ConfigFunctions.PortTypes.FTP_Server Then intNumPortsServer += 1
         Next ff
         If intNumPortsServer > 0 Then
             ReDim cfgMachines(intNumPortsServer - 1)
             Dim intCurrElement As Integer = 0
             For ff As Integer = 0 To stConfig.Ports.Length - 1
-                If stConfig.Ports(ff).PortType = EvdeVan.ConfigFunctions.PortTypes.FTP_Server_Computer Then
+                If stConfig.Ports(ff).PortType = EvdeVan.ConfigFunctions.PortTypes.FTP_Server Then
                     cfgMachines(intCurrElement) = New structProfiles(cfgSharedFolder, stConfig.Ports(ff).Name)
                     intCurrElement += 1
                 End If
@@ -1668,7 +1668,7 @@ Public Class FtpProcessor
         Else
             If cfgMachines(inIndex).Config.AutoRenameType = EvdeVan.ConfigFunctions.AutoRenameTypes.None Then
                 inFileName = stReceiveDir & stTempFile & stExtension
-            ElseIf cfgMachines(inIndex).Config.AutoRenameType = EvdeVan.ConfigFunctions.AutoRenameTypes.Overwrite_Previous Then
+            ElseIf cfgMachines(inIndex).Config.AutoRenameType = EvdeVan.ConfigFunctions.AutoRenameTypes.BAK Then
                 If My.Computer.FileSystem.FileExists(stReceiveDir & stTempFile & ".BAK") Then My.Computer.FileSystem.DeleteFile(stReceiveDir & stTempFile & ".BAK")
                 My.Computer.FileSystem.RenameFile(stReceiveDir & stTempFile & stExtension, stTempFile & ".BAK")
                 inFileName = stReceiveDir & stTempFile & stExtension
@@ -1679,7 +1679,7 @@ Public Class FtpProcessor
                     intRevision += 1
                 Loop
 
-                If cfgMachines(inIndex).Config.AutoRenameType = EvdeVan.ConfigFunctions.AutoRenameTypes.IterateNumbers Then
+                If cfgMachines(inIndex).Config.AutoRenameType = EvdeVan.ConfigFunctions.AutoRenameTypes.Decreasing_REV Then
                     Do Until intRevision <= 1
                         My.Computer.FileSystem.RenameFile(stReceiveDir & stTempFile & "(REV " & (intRevision - 1).ToString.Trim & ")" & stExtension, stTempFile & "(REV " & intRevision.ToString.Trim & ")" & stExtension)
                         intRevision -= 1
@@ -1958,16 +1958,16 @@ Public Class FtpProcessor
             Dim blAppend As Boolean = False
 
             'Determine if this is a member of a folder before handling
-            If cfgMachines(inIndex).Config.DprntSaveType = EvdeVan.ConfigFunctions.DprntSaveTypes.Auto_Rename_Incremental Then
+            If cfgMachines(inIndex).Config.DprntSaveType = EvdeVan.ConfigFunctions.DprntSaveTypes.Auto_Date_Time Then
                 stPath = cfgMachines(inIndex).Config.DprntSaveDirectory & "\DPRNT (" & Now.ToString("yyyy-MM-dd HH_mm_ss") & ")" & cfgMachines(inIndex).Config.ReceiveFilenameSuffix
                 blAppend = True
-            ElseIf cfgMachines(inIndex).Config.DprntSaveType = EvdeVan.ConfigFunctions.DprntSaveTypes.Append_To_File_Using_First_Line_Found Then
+            ElseIf cfgMachines(inIndex).Config.DprntSaveType = EvdeVan.ConfigFunctions.DprntSaveTypes.Append Then
                 stPath = cfgMachines(inIndex).Config.DprntSaveDirectory & "\" & LastPathSegment(inCncFileName)
                 blAppend = True
-            ElseIf cfgMachines(inIndex).Config.DprntSaveType = EvdeVan.ConfigFunctions.DprntSaveTypes.Overwrite_Using_First_Line_Found Then
+            ElseIf cfgMachines(inIndex).Config.DprntSaveType = EvdeVan.ConfigFunctions.DprntSaveTypes.Overwrite Then
                 stPath = cfgMachines(inIndex).Config.DprntSaveDirectory & "\" & LastPathSegment(inCncFileName)
                 blAppend = False
-            ElseIf cfgMachines(inIndex).Config.DprntSaveType = EvdeVan.ConfigFunctions.DprntSaveTypes.Append_To_File_Using_APPEND_Command Then
+            ElseIf cfgMachines(inIndex).Config.DprntSaveType = EvdeVan.ConfigFunctions.DprntSaveTypes.Process Then
                 Dim stCncFilename As String = inCncFileName
                 Dim stLines As String() = stData.Split({vbCrLf}, StringSplitOptions.None)
                 Dim stAppendCommand As String = "APPEND-"

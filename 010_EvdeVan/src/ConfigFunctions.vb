@@ -37,6 +37,17 @@ Public Class ConfigFunctions
         Heidenhain_RS232 = 10
         Demo = -2
         Diagnostic = -3
+        SerialDirectFile = 11
+        Parallel = 12
+        TcpClient = 13
+        HaasNet = 14
+        FileShare = 15
+        TcpServer = 16
+        Telnet = 17
+        Sftp = 18
+        Disabled = 19
+        NONE = 20
+        ETHERNET_UDP = 21
     End Enum
     Enum FocasReceiveDefaultTypes As Short
         num_leading_and_comment = 0
@@ -68,6 +79,7 @@ Public Class ConfigFunctions
         RTS_CTS = 2
         Both = 3
         XModem = 4
+        Ctsrts_No_Parity = 5
     End Enum
     Enum HwHandshakeTypes As Short
         RTS_CTS = 0
@@ -78,6 +90,7 @@ Public Class ConfigFunctions
         Even = 1
         Odd = 2
         EIA = 3
+        Mark = 4
     End Enum
     Enum CmtNameTypes As Short
         Program_Number = 0
@@ -110,6 +123,10 @@ Public Class ConfigFunctions
         Disabled = 0
         DPRNT = 1
         Haas_MDC = 2
+        DT60 = 3
+        DPRNT_START_CMD = 4
+        DPRNT_FINISH_CMD = 5
+        Advanced = 6
     End Enum
     Enum CallStatementType As Short
         Disabled = 0

@@ -23,6 +23,15 @@ Public Class PortFunctions
         Receiving_CMT = 12
         Initializing_CMT = 13
         Unlicensed = -2
+        PowerOnStatus = 14
+        InitializeStatus = 15
+        OnlineStatus = 16
+        StartOperationStatus = 17
+        CuttingStatus = 18
+        ToolChangeStatus = 19
+        ChangingDisksStatus = 20
+        PumpingStatus = 21
+        LoopingStatus = 22
 
     End Enum
 

@@ -3,7 +3,7 @@ Imports System.Runtime.CompilerServices
 Imports IWshRuntimeLibrary
 Imports System.Threading
 
-Public Class QueueFunctions
+Partial Public Class QueueFunctions
 #Region "Properties"
     Private cfgCncName As String = ""
     Private cfgQueueFile As String
@@ -19,10 +19,10 @@ Public Class QueueFunctions
             Get
                 Try
                     Dim tempFileName As String = Me.FullPath
-                    ' Strips leading characters until no '\' remains, leaving the part after
-                    ' the last one: "C:\NC\P1.NC" gives "P1.NC". A Nothing path is caught and
-                    ' gives "".
-                    While tempFileName.Contains("\")
+                    ' Strips leading characters until no '\' or '/' remains, leaving the part
+                    ' after the last one: "C:\NC\P1.NC" gives "P1.NC". A Nothing path is caught
+                    ' and gives "".
+                    While tempFileName.Contains("\") OrElse tempFileName.Contains("/")
                         tempFileName = tempFileName.Substring(1)
                     End While
 
@@ -49,6 +49,9 @@ Public Class QueueFunctions
             Me.TargetCount = inTargetCount
             Me.TargetLocation = ""
         End Sub
+        Public Sub New(ByVal inFullPath As String, ByVal inType As QueueTypes)
+            Me.New(inFullPath, inType, 0, 1)
+        End Sub
         Public Sub New(ByVal inQueueString As String)
             Me.FullPath = ""
             Me.Type = QueueTypes.Send_Once
@@ -60,6 +63,11 @@ Public Class QueueFunctions
             ' cannot convert), the keys after it keep their defaults, so a bad count leaves
             ' FullPath empty.
             Try
+                ' A string without PATH= is a bare file path, which is queued to send once.
+                If Not inQueueString.ToUpper.Contains("PATH=") Then
+                    Me.FullPath = inQueueString
+                    Exit Sub
+                End If
                 If inQueueString.ToUpper.Contains("TYPE=") Then
                     Dim tempValue As String = inQueueString.Substring(inQueueString.IndexOf("TYPE=") + 5)
                     ' Fields are separated by ';', so a value ends at the first ';' after its
@@ -103,11 +111,15 @@ Public Class QueueFunctions
         Public Enum QueueLocationTypes As Short
             Front = 0
             Back = 1
+            HoldingQueue = 2
         End Enum
         Public Enum QueueTypes As Short
             Send_Once = 0
             DNC_Once = 2
             DNC_Loop = 3
+            [GET] = 4
+            PUT = 5
+            AutoQueue = 6
         End Enum
 
         Public ReadOnly Property StringValue As String

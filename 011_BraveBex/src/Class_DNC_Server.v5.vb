@@ -969,7 +969,7 @@ Public Class Main
 
                     If stPorts(intctr) IsNot Nothing Then
 
-                        If stPorts(intctr).Type = PortTypes.UNC Or stPorts(intctr).Type = PortTypes.UNCINTER Or stPorts(intctr).Type = PortTypes.HEIDTCP Then
+                        If stPorts(intctr).Type = PortTypes.UNC Or stPorts(intctr).Type = PortTypes.UNC_Intermediate Or stPorts(intctr).Type = PortTypes.Heidenhain_TCP Then
 
                             If stPorts(intctr).State = Port.PortStates.Closed Then
                                 stPorts(intctr).Halt()
@@ -995,7 +995,7 @@ Public Class Main
                     If stPorts(intctr) IsNot Nothing Then
 
 
-                        If stPorts(intctr).Type = PortTypes.UNC Or stPorts(intctr).Type = PortTypes.UNCINTER Or stPorts(intctr).Type = PortTypes.HEIDTCP Then
+                        If stPorts(intctr).Type = PortTypes.UNC Or stPorts(intctr).Type = PortTypes.UNC_Intermediate Or stPorts(intctr).Type = PortTypes.Heidenhain_TCP Then
 
                             If stPorts(intctr).Halted Then
                                 Continue For

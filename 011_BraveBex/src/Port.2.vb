@@ -44,7 +44,7 @@ Partial Friend MustInherit Class Port
 
     Private Function ProcessCallStatement(inOriginalFileLocation As String, inTempFilePath As String) As String
         Try
-            If Config.SendUseCallStatement <> EvdeVan.ConfigFunctions.CallStatementType.None Then
+            If Config.SendUseCallStatement <> EvdeVan.ConfigFunctions.CallStatementType.Disabled Then
                 If inTempFilePath.Contains("FILENOTFOUND") = True Then Return inTempFilePath
                 Dim stThisSend As String
 
@@ -123,7 +123,7 @@ Partial Friend MustInherit Class Port
                 stLastFailedCalledFile = ""
                 ' In Resolve mode, nested CALLs are expanded recursively. Otherwise the called
                 ' file is inserted as is, with any CALL lines left in it.
-                If stCallUse = EvdeVan.ConfigFunctions.CallStatementType.Resolve Then
+                If stCallUse = EvdeVan.ConfigFunctions.CallStatementType.Enabled_Multi_Level Then
                     Dim stCallStatementFile() As String = My.Computer.FileSystem.ReadAllText(inOriginalFilePath & inCallStatement).Split({vbCrLf}, StringSplitOptions.None)
                     For i As Integer = 0 To stCallStatementFile.Length - 1
                         If stCallStatementFile(i).StartsWith("CALL ") = True Then

@@ -351,7 +351,7 @@ Partial Friend MustInherit Class Port
 
         'Make sure the code page variable is set up
         If xCodePage = 0 Then
-            If (Config.PortType = EvdeVan.ConfigFunctions.PortTypes.Serial) Or (Config.PortType = EvdeVan.ConfigFunctions.PortTypes.SerialDirectFile) Or (Config.PortType = EvdeVan.ConfigFunctions.PortTypes.Parallel) Then
+            If (Config.PortType = EvdeVan.ConfigFunctions.PortTypes.Standard) Or (Config.PortType = EvdeVan.ConfigFunctions.PortTypes.SerialDirectFile) Or (Config.PortType = EvdeVan.ConfigFunctions.PortTypes.Parallel) Then
                 If Config.DataBits < 8 Then
                     xCodePage = 127
                 Else

@@ -209,15 +209,15 @@ Partial Friend MustInherit Class Port
                 End If
                 If My.Computer.FileSystem.FileExists(LaunchProgramScrubbed) Then
                     Dim LaunchProc As Process
-                    If Config.LaunchCommandArguments = EvdeVan.ConfigFunctions.LaunchCommandArgTypes.NAME_PARAM Then
+                    If Config.LaunchCommandArguments = EvdeVan.ConfigFunctions.LaunchCommandArgTypes.Both Then
                         AddLogEntry("Launched program """ & LaunchProgramScrubbed & """ with arguments """"" & Config.Name & """ " & Param & """")
                         ' Only Param goes through QuoteLaunchArgument; Config.Name is wrapped in
                         ' quotes as it stands. The log line above shows the unescaped Param.
                         LaunchProc = Process.Start(LaunchProgramScrubbed, """" & Config.Name & """ " & QuoteLaunchArgument(Param))
-                    ElseIf Config.LaunchCommandArguments = EvdeVan.ConfigFunctions.LaunchCommandArgTypes.NAME Then
+                    ElseIf Config.LaunchCommandArguments = EvdeVan.ConfigFunctions.LaunchCommandArgTypes.MachineName Then
                         AddLogEntry("Launched program """ & LaunchProgramScrubbed & """ with arguments """ & Config.Name & """")
                         LaunchProc = Process.Start(LaunchProgramScrubbed, """" & Config.Name & """")
-                    ElseIf Config.LaunchCommandArguments = EvdeVan.ConfigFunctions.LaunchCommandArgTypes.PARAM Then
+                    ElseIf Config.LaunchCommandArguments = EvdeVan.ConfigFunctions.LaunchCommandArgTypes.Arguments Then
                         AddLogEntry("Launched program """ & LaunchProgramScrubbed & """ with arguments """ & Param & """")
                         LaunchProc = Process.Start(LaunchProgramScrubbed, QuoteLaunchArgument(Param))
                     Else
@@ -253,7 +253,7 @@ Partial Friend MustInherit Class Port
                 If Not TestParam.ToUpper.EndsWith("FILENOTFOUND.TXT") Then
                     AddLogEntry("Requested file found: " & TestParam)
                 End If
-                Dim Qitem As New QueueFunctions.QueueListItem(TestParam, EvdeVan.QueueFunctions.QueueListItem.QueueTypes.SEND, 0, 1)
+                Dim Qitem As New QueueFunctions.QueueListItem(TestParam, EvdeVan.QueueFunctions.QueueListItem.QueueTypes.Send_Once, 0, 1)
                 ' Clearing comes first so that, when configured, the request is the only queue
                 ' item. Otherwise it goes to the front, ahead of earlier items.
                 If Config.RequestClearsQueue Then Queue.Clear()

@@ -240,10 +240,10 @@ Partial Friend MustInherit Class Port
                     If Config.LaunchCommandArguments = EvdeVan.ConfigFunctions.LaunchCommandArgTypes.BOTH Then
                         AddLogEntry("Launched program """ & tmpLaunchProgram & """ with arguments """ & """" & Config.Name & """ " & tmpVariableString & """")
                         tmpProcessStartInfo.Arguments = """" & Config.Name & """ " & tmpVariableString
-                    ElseIf Config.LaunchCommandArguments = EvdeVan.ConfigFunctions.LaunchCommandArgTypes.SELF_NAME Then
+                    ElseIf Config.LaunchCommandArguments = EvdeVan.ConfigFunctions.LaunchCommandArgTypes.MachineName Then
                         AddLogEntry("Launched program """ & tmpLaunchProgram & """ with arguments """ & Config.Name & """")
                         tmpProcessStartInfo.Arguments = """" & Config.Name & """"
-                    ElseIf Config.LaunchCommandArguments = EvdeVan.ConfigFunctions.LaunchCommandArgTypes.VARIABLE_TEXT Then
+                    ElseIf Config.LaunchCommandArguments = EvdeVan.ConfigFunctions.LaunchCommandArgTypes.Arguments Then
                         AddLogEntry("Launched program """ & tmpLaunchProgram & """ with arguments """ & tmpVariableString & """")
                         tmpProcessStartInfo.Arguments = tmpVariableString
                     Else

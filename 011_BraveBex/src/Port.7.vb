@@ -194,11 +194,11 @@ Partial Friend MustInherit Class Port
             inFileName = setpath & tmlfn & tmlext
             Exit Sub
         End If
-        If Config.AutoRenameType = EvdeVan.ConfigFunctions.AutoRenameTypes.Overwrite Then
+        If Config.AutoRenameType = EvdeVan.ConfigFunctions.AutoRenameTypes.None Then
             inFileName = setpath & tmlfn & tmlext
             Exit Sub
         End If
-        If Config.AutoRenameType = EvdeVan.ConfigFunctions.AutoRenameTypes.Backup Then
+        If Config.AutoRenameType = EvdeVan.ConfigFunctions.AutoRenameTypes.BAK Then
             If My.Computer.FileSystem.FileExists(setpath & tmlfn & ".BAK") Then
                 My.Computer.FileSystem.DeleteFile(setpath & tmlfn & ".BAK")
             End If
@@ -210,7 +210,7 @@ Partial Friend MustInherit Class Port
         Do While My.Computer.FileSystem.FileExists(setpath & tmlfn & "(REV " & intL.ToString.Trim & ")" & tmlext)
             intL += 1
         Loop
-        If Config.AutoRenameType = EvdeVan.ConfigFunctions.AutoRenameTypes.Increment_Shift Then
+        If Config.AutoRenameType = EvdeVan.ConfigFunctions.AutoRenameTypes.Decreasing_REV Then
             Do While intL > 1
                 My.Computer.FileSystem.RenameFile(setpath & tmlfn & "(REV " & (intL - 1).ToString.Trim & ")" & tmlext,
                                                   tmlfn & "(REV " & intL.ToString.Trim & ")" & tmlext)

@@ -86,14 +86,14 @@ Partial Friend MustInherit Class Port
         End If
         ' A serial DPRNT port with no start command is allowed monitoring even when all monitoring
         ' licences are used.
-        If Config.PortType = ConfigFunctions.PortTypes.Serial And Config.MonitoringType = ConfigFunctions.MonitoringTypes.Dprnt And Config.DprntStartCommand.Length < 1 Then
+        If Config.PortType = ConfigFunctions.PortTypes.Standard And Config.MonitoringType = ConfigFunctions.MonitoringTypes.Dprnt And Config.DprntStartCommand.Length < 1 Then
             stPortMonitoringNoStart = True
         End If
         If Main.cfgMonitoringPortsLicensed > Main.cfgMonitoringPortsUsed Or stPortMonitoringNoStart Then
-            If Config.MonitoringType <> ConfigFunctions.MonitoringTypes.None Then
+            If Config.MonitoringType <> ConfigFunctions.MonitoringTypes.Disabled Then
                 Select Case Config.PortType
                     ' These port types enable monitoring without taking a monitoring licence.
-                    Case ConfigFunctions.PortTypes.TcpClient, ConfigFunctions.PortTypes.HaasNet, ConfigFunctions.PortTypes.FileShare, ConfigFunctions.PortTypes.Ftp, ConfigFunctions.PortTypes.TcpServer, ConfigFunctions.PortTypes.Telnet, ConfigFunctions.PortTypes.Sftp, ConfigFunctions.PortTypes.Disabled
+                    Case ConfigFunctions.PortTypes.TcpClient, ConfigFunctions.PortTypes.HaasNet, ConfigFunctions.PortTypes.FileShare, ConfigFunctions.PortTypes.FTP_Client, ConfigFunctions.PortTypes.TcpServer, ConfigFunctions.PortTypes.Telnet, ConfigFunctions.PortTypes.Sftp, ConfigFunctions.PortTypes.Disabled
                         Main.LogServerStart("Do not consume monitoring license (port type) :" & inCncName, False)
                     Case Else
                         If Config.MonitoringType = ConfigFunctions.MonitoringTypes.Dprnt And Config.DprntStartCommand.Length < 1 Then

@@ -355,7 +355,7 @@ Class PortFOCAS
     End Sub
     Public Overrides ReadOnly Property Type() As EvdeVan.ConfigFunctions.PortTypes
         Get
-            Return EvdeVan.ConfigFunctions.PortTypes.portFOCAS
+            Return EvdeVan.ConfigFunctions.PortTypes.FOCAS
         End Get
     End Property
     Public Overrides Sub ReloadConfig()

@@ -469,7 +469,7 @@ Class PortFtpClient : Inherits Port
     End Sub
     Public Overrides ReadOnly Property Type() As EvdeVan.ConfigFunctions.PortTypes
         Get
-            Return EvdeVan.ConfigFunctions.PortTypes.FtpClient
+            Return EvdeVan.ConfigFunctions.PortTypes.FTP_Client
         End Get
     End Property
 

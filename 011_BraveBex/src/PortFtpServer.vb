@@ -42,7 +42,7 @@ Friend Class PortFtpServer
 
     Public Overrides ReadOnly Property Type() As ConfigFunctions.PortTypes
         Get
-            Return ConfigFunctions.PortTypes.FTPSERVER
+            Return ConfigFunctions.PortTypes.FTP_Server
         End Get
     End Property
     Public Overrides Sub Close()

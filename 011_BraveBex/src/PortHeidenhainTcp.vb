@@ -155,7 +155,7 @@ Class PortHeidenhainTcp : Inherits Port
     End Sub
     Public Overrides ReadOnly Property Type() As EvdeVan.ConfigFunctions.PortTypes
         Get
-            Return EvdeVan.ConfigFunctions.PortTypes.HeidenhainTcp
+            Return EvdeVan.ConfigFunctions.PortTypes.Heidenhain_TCP
         End Get
     End Property
     Public Overrides Sub ReloadConfig()

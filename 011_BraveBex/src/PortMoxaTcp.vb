@@ -44,7 +44,7 @@ Friend Class PortMoxaTcp
 
     Public Overrides ReadOnly Property Type() As EvdeVan.ConfigFunctions.PortTypes
         Get
-            Return EvdeVan.ConfigFunctions.PortTypes.Moxa
+            Return EvdeVan.ConfigFunctions.PortTypes.Moxa_TCP
         End Get
     End Property
 

@@ -16,7 +16,7 @@ Friend Class PortQuatechTcp
     End Sub
     Public Overrides ReadOnly Property Type As EvdeVan.ConfigFunctions.PortTypes
         Get
-            Return EvdeVan.ConfigFunctions.PortTypes.RS232_Quatech_Tcp
+            Return EvdeVan.ConfigFunctions.PortTypes.Quatech_TCP
         End Get
     End Property
     Public Overrides Sub Close()

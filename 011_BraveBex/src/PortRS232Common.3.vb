@@ -16,7 +16,7 @@ Partial Friend MustInherit Class PortRS232Common
         Static stCmtInitResponseDelay As Integer = Config.CmtResponseDelay
         Static stMonitoringType As ConfigFunctions.MonitoringTypes = Config.MonitoringType
         If Me.stPortMonitoringEnabled = False Then
-            stMonitoringType = ConfigFunctions.MonitoringTypes.None
+            stMonitoringType = ConfigFunctions.MonitoringTypes.Disabled
         End If
         Static stProgramTransmissionBegun As Boolean = False
         Dim stWork As String
@@ -203,20 +203,20 @@ Partial Friend MustInherit Class PortRS232Common
                     stTrickleBuffer = ""
                     stProgramTransmissionBegun = True
 
-                ElseIf ReceiveProcessMatch(stWork, Config.DprntAlarmCommand, stTemp) And stMonitoringType <> ConfigFunctions.MonitoringTypes.None Then
+                ElseIf ReceiveProcessMatch(stWork, Config.DprntAlarmCommand, stTemp) And stMonitoringType <> ConfigFunctions.MonitoringTypes.Disabled Then
                     AddLogEntry("DPRNT alarm command " & Config.DprntAlarmCommand & " received in line: " & stWork)
                     stTrickleBuffer = ""
                     stWork = ""
                     stProgramTransmissionBegun = True
 
-                ElseIf ReceiveProcessMatch(stWork, Config.DprntBatchNameCommand, stTemp) And stMonitoringType <> ConfigFunctions.MonitoringTypes.None Then
+                ElseIf ReceiveProcessMatch(stWork, Config.DprntBatchNameCommand, stTemp) And stMonitoringType <> ConfigFunctions.MonitoringTypes.Disabled Then
                     AddLogEntry("DPRNT batch name command " & Config.DprntBatchNameCommand & " received in line: " & stWork)
                     MonitoringSetBatchName(stTemp)
                     stTrickleBuffer = ""
                     stWork = ""
                     stProgramTransmissionBegun = True
 
-                ElseIf ReceiveProcessMatch(stWork, Config.DprntBatchQtyCommand, stTemp) And stMonitoringType <> ConfigFunctions.MonitoringTypes.None Then
+                ElseIf ReceiveProcessMatch(stWork, Config.DprntBatchQtyCommand, stTemp) And stMonitoringType <> ConfigFunctions.MonitoringTypes.Disabled Then
                     AddLogEntry("DPRNT batch quantity command " & Config.DprntBatchQtyCommand & " received in line: " & stWork)
                     Try
                         MonitoringSetBatchQty(CInt(stTemp.Trim))
@@ -226,89 +226,89 @@ Partial Friend MustInherit Class PortRS232Common
                     stWork = ""
                     stProgramTransmissionBegun = True
 
-                ElseIf ReceiveProcessMatch(stWork, Config.DprntCustDoubleCommand, stTemp) And stMonitoringType <> ConfigFunctions.MonitoringTypes.None Then
+                ElseIf ReceiveProcessMatch(stWork, Config.DprntCustDoubleCommand, stTemp) And stMonitoringType <> ConfigFunctions.MonitoringTypes.Disabled Then
                     AddLogEntry("DPRNT custom double command " & Config.DprntCustDoubleCommand & " received in line: " & stWork)
                     stTrickleBuffer = ""
                     stWork = ""
                     stProgramTransmissionBegun = True
 
-                ElseIf ReceiveProcessMatch(stWork, Config.DprntCustNumberCommand, stTemp) And stMonitoringType <> ConfigFunctions.MonitoringTypes.None Then
+                ElseIf ReceiveProcessMatch(stWork, Config.DprntCustNumberCommand, stTemp) And stMonitoringType <> ConfigFunctions.MonitoringTypes.Disabled Then
                     AddLogEntry("DPRNT custom number command " & Config.DprntCustNumberCommand & " received in line: " & stWork)
                     MonitoringSetCustomNumber(stTemp)
                     stTrickleBuffer = ""
                     stWork = ""
                     stProgramTransmissionBegun = True
 
-                ElseIf ReceiveProcessMatch(stWork, Config.DprntCustText1Command, stTemp) And stMonitoringType <> ConfigFunctions.MonitoringTypes.None Then
+                ElseIf ReceiveProcessMatch(stWork, Config.DprntCustText1Command, stTemp) And stMonitoringType <> ConfigFunctions.MonitoringTypes.Disabled Then
                     AddLogEntry("DPRNT custom text 1 command " & Config.DprntCustText1Command & " received in line: " & stWork)
                     MonitoringSetCustomText1(stTemp)
                     stTrickleBuffer = ""
                     stWork = ""
                     stProgramTransmissionBegun = True
 
-                ElseIf ReceiveProcessMatch(stWork, Config.DprntCustText2Command, stTemp) And stMonitoringType <> ConfigFunctions.MonitoringTypes.None Then
+                ElseIf ReceiveProcessMatch(stWork, Config.DprntCustText2Command, stTemp) And stMonitoringType <> ConfigFunctions.MonitoringTypes.Disabled Then
                     AddLogEntry("DPRNT custom text 2 command " & Config.DprntCustText2Command & " received in line: " & stWork)
                     MonitoringSetCustomText2(stTemp)
                     stTrickleBuffer = ""
                     stWork = ""
                     stProgramTransmissionBegun = True
 
-                ElseIf ReceiveProcessMatch(stWork, Config.DprntCustText3Command, stTemp) And stMonitoringType <> ConfigFunctions.MonitoringTypes.None Then
+                ElseIf ReceiveProcessMatch(stWork, Config.DprntCustText3Command, stTemp) And stMonitoringType <> ConfigFunctions.MonitoringTypes.Disabled Then
                     AddLogEntry("DPRNT custom text 3 command " & Config.DprntCustText3Command & " received in line: " & stWork)
                     MonitoringSetCustomText3(stTemp)
                     stTrickleBuffer = ""
                     stWork = ""
                     stProgramTransmissionBegun = True
 
-                ElseIf ReceiveProcessMatch(stWork, Config.DprntCustText4Command, stTemp) And stMonitoringType <> ConfigFunctions.MonitoringTypes.None Then
+                ElseIf ReceiveProcessMatch(stWork, Config.DprntCustText4Command, stTemp) And stMonitoringType <> ConfigFunctions.MonitoringTypes.Disabled Then
                     AddLogEntry("DPRNT custom text 4 command " & Config.DprntCustText4Command & " received in line: " & stWork)
                     MonitoringSetCustomText4(stTemp)
                     stTrickleBuffer = ""
                     stWork = ""
                     stProgramTransmissionBegun = True
 
-                ElseIf ReceiveProcessMatch(stWork, Config.DprntCustText5Command, stTemp) And stMonitoringType <> ConfigFunctions.MonitoringTypes.None Then
+                ElseIf ReceiveProcessMatch(stWork, Config.DprntCustText5Command, stTemp) And stMonitoringType <> ConfigFunctions.MonitoringTypes.Disabled Then
                     AddLogEntry("DPRNT custom text 5 command " & Config.DprntCustText5Command & " received in line: " & stWork)
                     MonitoringSetCustomText5(stTemp)
                     stTrickleBuffer = ""
                     stWork = ""
                     stProgramTransmissionBegun = True
 
-                ElseIf ReceiveProcessMatch(stWork, Config.DprntCustText6Command, stTemp) And stMonitoringType <> ConfigFunctions.MonitoringTypes.None Then
+                ElseIf ReceiveProcessMatch(stWork, Config.DprntCustText6Command, stTemp) And stMonitoringType <> ConfigFunctions.MonitoringTypes.Disabled Then
                     AddLogEntry("DPRNT custom text 6 command " & Config.DprntCustText6Command & " received in line: " & stWork)
                     MonitoringSetCustomText6(stTemp)
                     stTrickleBuffer = ""
                     stWork = ""
                     stProgramTransmissionBegun = True
 
-                ElseIf ReceiveProcessMatch(stWork, Config.DprntCustText7Command, stTemp) And stMonitoringType <> ConfigFunctions.MonitoringTypes.None Then
+                ElseIf ReceiveProcessMatch(stWork, Config.DprntCustText7Command, stTemp) And stMonitoringType <> ConfigFunctions.MonitoringTypes.Disabled Then
                     AddLogEntry("DPRNT custom text 7 command " & Config.DprntCustText7Command & " received in line: " & stWork)
                     MonitoringSetCustomText7(stTemp)
                     stTrickleBuffer = ""
                     stWork = ""
                     stProgramTransmissionBegun = True
 
-                ElseIf ReceiveProcessMatch(stWork, Config.DprntCustText8Command, stTemp) And stMonitoringType <> ConfigFunctions.MonitoringTypes.None Then
+                ElseIf ReceiveProcessMatch(stWork, Config.DprntCustText8Command, stTemp) And stMonitoringType <> ConfigFunctions.MonitoringTypes.Disabled Then
                     AddLogEntry("DPRNT custom text 8 command " & Config.DprntCustText8Command & " received in line: " & stWork)
                     MonitoringSetCustomText8(stTemp)
                     stTrickleBuffer = ""
                     stWork = ""
                     stProgramTransmissionBegun = True
 
-                ElseIf ReceiveProcessMatch(stWork, Config.DprntCustText9Command, stTemp) And stMonitoringType <> ConfigFunctions.MonitoringTypes.None Then
+                ElseIf ReceiveProcessMatch(stWork, Config.DprntCustText9Command, stTemp) And stMonitoringType <> ConfigFunctions.MonitoringTypes.Disabled Then
                     AddLogEntry("DPRNT custom text 9 command " & Config.DprntCustText9Command & " received in line: " & stWork)
                     MonitoringSetCustomText9(stTemp)
                     stTrickleBuffer = ""
                     stWork = ""
                     stProgramTransmissionBegun = True
 
-                ElseIf ReceiveProcessMatch(stWork, Config.DprntEmailCommand, stTemp) And stMonitoringType <> ConfigFunctions.MonitoringTypes.None Then
+                ElseIf ReceiveProcessMatch(stWork, Config.DprntEmailCommand, stTemp) And stMonitoringType <> ConfigFunctions.MonitoringTypes.Disabled Then
                     AddLogEntry("DPRNT email command " & Config.DprntEmailCommand & " received in line: " & stWork)
                     stTrickleBuffer = ""
                     stWork = ""
                     stProgramTransmissionBegun = True
 
-                ElseIf ReceiveProcessMatch(stWork, Config.DprntFinishCommand, stTemp) And stMonitoringType <> ConfigFunctions.MonitoringTypes.None Then
+                ElseIf ReceiveProcessMatch(stWork, Config.DprntFinishCommand, stTemp) And stMonitoringType <> ConfigFunctions.MonitoringTypes.Disabled Then
                     AddLogEntry("DPRNT finish command " & Config.DprntFinishCommand & " received in line: " & stWork)
                     If Config.MonitoringType = ConfigFunctions.MonitoringTypes.Advanced Then
                         MonitoringRegisterManualCompletionSignal()
@@ -325,19 +325,19 @@ Partial Friend MustInherit Class PortRS232Common
                     stProgramTransmissionBegun = True
 
 
-                ElseIf ReceiveProcessMatch(stWork, Config.DprntCommitIdleCommand, stTemp) And stMonitoringType <> ConfigFunctions.MonitoringTypes.None Then
+                ElseIf ReceiveProcessMatch(stWork, Config.DprntCommitIdleCommand, stTemp) And stMonitoringType <> ConfigFunctions.MonitoringTypes.Disabled Then
                     AddLogEntry("DPRNT commit idle command " & Config.DprntCommitIdleCommand & " received in line: " & stWork)
                     stTrickleBuffer = ""
                     stWork = ""
                     stProgramTransmissionBegun = True
 
-                ElseIf ReceiveProcessMatch(stWork, Config.DprntIdleCommand, stTemp) And stMonitoringType <> ConfigFunctions.MonitoringTypes.None Then
+                ElseIf ReceiveProcessMatch(stWork, Config.DprntIdleCommand, stTemp) And stMonitoringType <> ConfigFunctions.MonitoringTypes.Disabled Then
                     AddLogEntry("DPRNT idle command " & Config.DprntIdleCommand & " received in line: " & stWork)
                     stTrickleBuffer = ""
                     stWork = ""
                     stProgramTransmissionBegun = True
 
-                ElseIf ReceiveProcessMatch(stWork, Config.DprntJobCommand, stTemp) And stMonitoringType <> ConfigFunctions.MonitoringTypes.None Then
+                ElseIf ReceiveProcessMatch(stWork, Config.DprntJobCommand, stTemp) And stMonitoringType <> ConfigFunctions.MonitoringTypes.Disabled Then
                     AddLogEntry("DPRNT job command " & Config.DprntJobCommand & " received in line: " & stWork)
                     MonitoringSetJob(stTemp)
                     stTrickleBuffer = ""
@@ -345,21 +345,21 @@ Partial Friend MustInherit Class PortRS232Common
                     stProgramTransmissionBegun = True
 
 
-                ElseIf ReceiveProcessMatch(stWork, Config.DprntModeCommand, stTemp) And stMonitoringType <> ConfigFunctions.MonitoringTypes.None Then
+                ElseIf ReceiveProcessMatch(stWork, Config.DprntModeCommand, stTemp) And stMonitoringType <> ConfigFunctions.MonitoringTypes.Disabled Then
                     AddLogEntry("DPRNT mode command " & Config.DprntModeCommand & " received in line: " & stWork)
                     MonitoringSetMode(stTemp)
                     stTrickleBuffer = ""
                     stWork = ""
                     stProgramTransmissionBegun = True
 
-                ElseIf ReceiveProcessMatch(stWork, Config.DprntOperatorCommand, stTemp) And stMonitoringType <> ConfigFunctions.MonitoringTypes.None Then
+                ElseIf ReceiveProcessMatch(stWork, Config.DprntOperatorCommand, stTemp) And stMonitoringType <> ConfigFunctions.MonitoringTypes.Disabled Then
                     AddLogEntry("DPRNT operator command " & Config.DprntOperatorCommand & " received in line: " & stWork)
                     MonitoringSetOperatorName(stTemp)
                     stTrickleBuffer = ""
                     stWork = ""
                     stProgramTransmissionBegun = True
 
-                ElseIf ReceiveProcessMatch(stWork, Config.DprntPartCommand, stTemp) And stMonitoringType <> ConfigFunctions.MonitoringTypes.None Then
+                ElseIf ReceiveProcessMatch(stWork, Config.DprntPartCommand, stTemp) And stMonitoringType <> ConfigFunctions.MonitoringTypes.Disabled Then
                     AddLogEntry("DPRNT Part ID command " & Config.DprntPartCommand & " received in line: " & stWork)
                     MonitoringSetPartID(stTemp)
                     Me.internalHaasLastObservedMDI = False
@@ -367,7 +367,7 @@ Partial Friend MustInherit Class PortRS232Common
                     stWork = ""
                     stProgramTransmissionBegun = True
 
-                ElseIf ReceiveProcessMatch(stWork, Config.DprntPartCounterCommand, stTemp) And stMonitoringType <> ConfigFunctions.MonitoringTypes.None Then
+                ElseIf ReceiveProcessMatch(stWork, Config.DprntPartCounterCommand, stTemp) And stMonitoringType <> ConfigFunctions.MonitoringTypes.Disabled Then
                     AddLogEntry("DPRNT part counter command " & Config.DprntPartCounterCommand & " received in line: " & stWork)
                     Try
                         MonitoringSetResettablePartCount(CInt(stTemp.Trim))
@@ -377,14 +377,14 @@ Partial Friend MustInherit Class PortRS232Common
                     stWork = ""
                     stProgramTransmissionBegun = True
 
-                ElseIf ReceiveProcessMatch(stWork, Config.DprntPausedCommand, stTemp) And stMonitoringType <> ConfigFunctions.MonitoringTypes.None Then
+                ElseIf ReceiveProcessMatch(stWork, Config.DprntPausedCommand, stTemp) And stMonitoringType <> ConfigFunctions.MonitoringTypes.Disabled Then
                     AddLogEntry("DPRNT paused command " & Config.DprntPausedCommand & " received in line: " & stWork)
                     MonitoringSetStatus(AlviNixAPI.RTCncStatusCode.Paused)
                     stTrickleBuffer = ""
                     stWork = ""
                     stProgramTransmissionBegun = True
 
-                ElseIf ReceiveProcessMatch(stWork, Config.DprntReferenceTimeCommand, stTemp) And stMonitoringType <> ConfigFunctions.MonitoringTypes.None Then
+                ElseIf ReceiveProcessMatch(stWork, Config.DprntReferenceTimeCommand, stTemp) And stMonitoringType <> ConfigFunctions.MonitoringTypes.Disabled Then
                     AddLogEntry("DPRNT reference time command " & Config.DprntReferenceTimeCommand & " received in line: " & stWork)
                     Me.internalHaasLastObservedMDI = False
                     Try
@@ -395,7 +395,7 @@ Partial Friend MustInherit Class PortRS232Common
                     stWork = ""
                     stProgramTransmissionBegun = True
 
-                ElseIf ReceiveProcessMatch(stWork, Config.DprntPartsPerCycleCommand, stTemp) And stMonitoringType <> ConfigFunctions.MonitoringTypes.None Then
+                ElseIf ReceiveProcessMatch(stWork, Config.DprntPartsPerCycleCommand, stTemp) And stMonitoringType <> ConfigFunctions.MonitoringTypes.Disabled Then
                     AddLogEntry("DPRNT parts per cycle command " & Config.DprntPartsPerCycleCommand & " received in line: " & stWork)
                     Try
                         MonitoringSetPartsPerCycle(CInt(stTemp.Trim))
@@ -405,7 +405,7 @@ Partial Friend MustInherit Class PortRS232Common
                     stWork = ""
                     stProgramTransmissionBegun = True
 
-                ElseIf ReceiveProcessMatch(stWork, Config.DprntResumeCommand, stTemp) And stMonitoringType <> ConfigFunctions.MonitoringTypes.None Then
+                ElseIf ReceiveProcessMatch(stWork, Config.DprntResumeCommand, stTemp) And stMonitoringType <> ConfigFunctions.MonitoringTypes.Disabled Then
                     AddLogEntry("DPRNT resume command " & Config.DprntResumeCommand & " received in line: " & stWork)
                     MonitoringSetStatus(AlviNixAPI.RTCncStatusCode.Running)
                     stTrickleBuffer = ""
@@ -413,7 +413,7 @@ Partial Friend MustInherit Class PortRS232Common
 
                     stProgramTransmissionBegun = True
 
-                ElseIf ReceiveProcessMatch(stWork, Config.DprntSequenceCommand, stTemp) And stMonitoringType <> ConfigFunctions.MonitoringTypes.None Then
+                ElseIf ReceiveProcessMatch(stWork, Config.DprntSequenceCommand, stTemp) And stMonitoringType <> ConfigFunctions.MonitoringTypes.Disabled Then
                     AddLogEntry("DPRNT sequence command " & Config.DprntSequenceCommand & " received in line: " & stWork)
                     Try
                         MonitoringSetSequence(CInt(stTemp.Trim))
@@ -423,20 +423,20 @@ Partial Friend MustInherit Class PortRS232Common
                     stWork = ""
                     stProgramTransmissionBegun = True
 
-                ElseIf ReceiveProcessMatch(stWork, Config.DprntStartCommand, stTemp) And stMonitoringType <> ConfigFunctions.MonitoringTypes.None Then
+                ElseIf ReceiveProcessMatch(stWork, Config.DprntStartCommand, stTemp) And stMonitoringType <> ConfigFunctions.MonitoringTypes.Disabled Then
                     AddLogEntry("DPRNT start command " & Config.DprntStartCommand & " received in line: " & stWork)
                     MonitoringSetStatus(AlviNixAPI.RTCncStatusCode.Running)
                     stTrickleBuffer = ""
                     stWork = ""
 
-                ElseIf ReceiveProcessMatch(stWork, Config.DprntPartIncrementCommand, stTemp) And stMonitoringType <> ConfigFunctions.MonitoringTypes.None Then
+                ElseIf ReceiveProcessMatch(stWork, Config.DprntPartIncrementCommand, stTemp) And stMonitoringType <> ConfigFunctions.MonitoringTypes.Disabled Then
                     AddLogEntry("DPRNT part counter increment command " & Config.DprntPartIncrementCommand & " received in line: " & stWork)
                     MonitoringRegisterManualCompletionSignal()
                     stTrickleBuffer = ""
                     stWork = ""
                     stProgramTransmissionBegun = True
 
-                ElseIf ReceiveProcessMatch(stWork, Config.DprntToolCommand, stTemp) And stMonitoringType <> ConfigFunctions.MonitoringTypes.None Then
+                ElseIf ReceiveProcessMatch(stWork, Config.DprntToolCommand, stTemp) And stMonitoringType <> ConfigFunctions.MonitoringTypes.Disabled Then
                     AddLogEntry("DPRNT tool command " & Config.DprntToolCommand & " received in line: " & stWork)
                     Try
                         MonitoringSetTool(CInt(stTemp.Trim))
@@ -457,14 +457,14 @@ Partial Friend MustInherit Class PortRS232Common
                         End If
                         If My.Computer.FileSystem.FileExists(stLauncher) Then
                             Dim stProc As System.Diagnostics.Process
-                            If Config.LaunchCommandArguments = ConfigFunctions.LaunchCommandArgTypes.Port_And_Command Then
+                            If Config.LaunchCommandArguments = ConfigFunctions.LaunchCommandArgTypes.Both Then
                                 'Affort escaped quotes for CMD.EXE
                                 AddLogEntry("Launched program """ & stLauncher & """ with arguments """"" & Config.Name & """ " & stTemp & """")
                                 stProc = Process.Start(stLauncher, """" & Config.Name & """ " & stTemp)
-                            ElseIf Config.LaunchCommandArguments = ConfigFunctions.LaunchCommandArgTypes.Port_Only Then
+                            ElseIf Config.LaunchCommandArguments = ConfigFunctions.LaunchCommandArgTypes.MachineName Then
                                 AddLogEntry("Launched program """ & stLauncher & """ with arguments """ & Config.Name & """")
                                 stProc = Process.Start(stLauncher, """" & Config.Name & """")
-                            ElseIf Config.LaunchCommandArguments = ConfigFunctions.LaunchCommandArgTypes.Command_Only Then
+                            ElseIf Config.LaunchCommandArguments = ConfigFunctions.LaunchCommandArgTypes.Arguments Then
                                 AddLogEntry("Launched program """ & stLauncher & """ with arguments """ & stTemp & """")
                                 stProc = Process.Start(stLauncher, stTemp)
                             Else 'ConfigFunctions.LaunchCommandArgTypes.None
@@ -507,7 +507,7 @@ Partial Friend MustInherit Class PortRS232Common
                         If stFilename.ToUpper.EndsWith("FILENOTFOUND.TXT") = False Then
                             AddLogEntry("Requested file found: " & stFilename)
                         End If
-                        Dim Item As New QueueFunctions.QueueListItem(stFilename, QueueFunctions.QueueListItem.QueueTypes.Send)
+                        Dim Item As New QueueFunctions.QueueListItem(stFilename, QueueFunctions.QueueListItem.QueueTypes.Send_Once)
                         If Config.RequestClearsQueue Then Me.Queue.Clear()
                         Me.Queue.Add(Item, QueueFunctions.QueueListItem.QueueLocationTypes.Front)
                         System.Threading.Thread.Sleep(250)

@@ -164,13 +164,13 @@ Partial Friend MustInherit Class PortRS232Common
             ' Get next file to send from queue
             strSourceFile = objQueueCommand(0).FullPath.Replace("%HOLDING%", Me.ServerInfo.ServerRoot & "SHARED\HOLDING")
             lngSourceFileReadCount = 0
-            If objQueueCommand(0).Type = QueueFunctions.QueueListItem.QueueTypes.DripFeed Or objQueueCommand(0).Type = QueueFunctions.QueueListItem.QueueTypes.BinaryDripFeed Then
+            If objQueueCommand(0).Type = QueueFunctions.QueueListItem.QueueTypes.DNC_Loop Or objQueueCommand(0).Type = QueueFunctions.QueueListItem.QueueTypes.DNC_Once Then
                 blnIsDripFeed = True
             Else
                 blnIsDripFeed = False
             End If
             ' If it's a drip feed then don't advance (delete) the item from the Queue
-            If Not objQueueCommand(0).Type = QueueFunctions.QueueListItem.QueueTypes.DripFeed Then
+            If Not objQueueCommand(0).Type = QueueFunctions.QueueListItem.QueueTypes.DNC_Loop Then
                 ' Only DripFeed stays queued. BinaryDripFeed items are advanced like normal sends,
                 ' though blnIsDripFeed is still set for them.
                 Me.Queue.Advance(True)
@@ -356,7 +356,7 @@ Partial Friend MustInherit Class PortRS232Common
                     ' Let's add it back into the queue for retry
                     ' (automatic "send on error" - or maybe the send was aborted)
                     ' User can cancel this future operation by sending it to "delete" from the main queues
-                    Me.Queue.Add(New QueueFunctions.QueueListItem(strSourceFile, QueueFunctions.QueueListItem.QueueTypes.Default, 0, 1), QueueFunctions.QueueListItem.QueueLocationTypes.Front)
+                    Me.Queue.Add(New QueueFunctions.QueueListItem(strSourceFile, QueueFunctions.QueueListItem.QueueTypes.Send_Once, 0, 1), QueueFunctions.QueueListItem.QueueLocationTypes.Front)
                 End If
 
                 ' +++ Added 02-07-2006

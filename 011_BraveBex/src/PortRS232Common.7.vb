@@ -16,10 +16,10 @@ Partial Friend MustInherit Class PortRS232Common
 
 			' Chapters(0) is only read in the branches below, which run only when at least one
 			' chapter exists.
-			If (tempCmt.ChapterCount < 1) Or (Config.CmtNameSource = ConfigFunctions.CmtNameTypes.DateTime) Then
+			If (tempCmt.ChapterCount < 1) Or (Config.CmtNameSource = ConfigFunctions.CmtNameTypes.Date_and_Time) Then
 				' No programs => save as date
 				mFilename = Now.ToString("yyyy-MM-dd HH_mm_ss")
-			ElseIf Config.CmtNameSource = ConfigFunctions.CmtNameTypes.ProgramComment Then
+			ElseIf Config.CmtNameSource = ConfigFunctions.CmtNameTypes.Program_Comment Then
 				' Save as program comment
 				If tempCmt.Chapters(0).ProgramTitle Is Nothing Then
 					' "####0000" pads to at least four digits, e.g. 12 gives "0012" and 123456
@@ -141,7 +141,7 @@ Partial Friend MustInherit Class PortRS232Common
 			outFileName = mPath & mFilename & mExt
 		Else
 			' File exists, what do we do now...follow the rules...
-			If Config.AutoRenameType = ConfigFunctions.AutoRenameTypes.Ignore Then
+			If Config.AutoRenameType = ConfigFunctions.AutoRenameTypes.None Then
 				' Do nothing, just overwrite the file
 				outFileName = mPath & mFilename & mExt
 			ElseIf Config.AutoRenameType = ConfigFunctions.AutoRenameTypes.BAK Then
@@ -160,7 +160,7 @@ Partial Friend MustInherit Class PortRS232Common
 					mRevCount += 1
 				Loop
 
-				If Config.AutoRenameType = ConfigFunctions.AutoRenameTypes.Rename Then
+				If Config.AutoRenameType = ConfigFunctions.AutoRenameTypes.Decreasing_REV Then
 					' Files will all be renamed...increasing revision number by 1
 					Do While mRevCount > 1
 						My.Computer.FileSystem.RenameFile(mPath & mFilename & "(REV " & (mRevCount - 1).ToString.Trim & ")" & mExt, mFilename & "(REV " & mRevCount.ToString.Trim & ")" & mExt)

@@ -68,13 +68,13 @@ Partial Friend MustInherit Class PortRS232Common : Inherits Port
                 HandshakeXonXoff = False
                 HandshakeCtsRts = False
             ElseIf value = PortStates.Sending Then
-                If Config.Handshake = Client.ConfigFunctions.HandshakeTypes.XonXoffAndCtsRts Then
+                If Config.Handshake = Client.ConfigFunctions.HandshakeTypes.Both Then
                     HandshakeXonXoff = True
                     HandshakeCtsRts = True
-                ElseIf Config.Handshake = Client.ConfigFunctions.HandshakeTypes.CtsRts Then
+                ElseIf Config.Handshake = Client.ConfigFunctions.HandshakeTypes.RTS_CTS Then
                     HandshakeXonXoff = False
                     HandshakeCtsRts = True
-                ElseIf Config.Handshake = Client.ConfigFunctions.HandshakeTypes.XonXoff Then
+                ElseIf Config.Handshake = Client.ConfigFunctions.HandshakeTypes.XON_XOFF Then
                     HandshakeXonXoff = True
                     HandshakeCtsRts = False
                 End If

@@ -350,7 +350,7 @@ Partial Friend MustInherit Class PortRS232Common
         Else
             ' Haas polling starts only with nothing to receive and at least 7 s after the last
             ' receive or poll.
-            If (Config.MonitoringType = EvdeVan.ConfigFunctions.MonitoringTypes.Haas) And (stLastIdleTime.AddSeconds(7) < Now) And (stHaasDisabledUntil < Now) Then
+            If (Config.MonitoringType = EvdeVan.ConfigFunctions.MonitoringTypes.Haas_MDC) And (stLastIdleTime.AddSeconds(7) < Now) And (stHaasDisabledUntil < Now) Then
                 CurrentState = PortStates.Haas_Polling
                 stLastIdleTime = Now
 

@@ -209,7 +209,7 @@ Friend Class PortRS232Demo
 
     Public Overrides ReadOnly Property Type As EvdeVan.ConfigFunctions.PortTypes
         Get
-            Return EvdeVan.ConfigFunctions.PortTypes.RS232Demo
+            Return EvdeVan.ConfigFunctions.PortTypes.Demo
         End Get
     End Property
 

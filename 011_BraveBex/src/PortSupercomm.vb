@@ -28,7 +28,7 @@ Friend Class PortSupercomm
     End Sub
     Public Overrides ReadOnly Property Type As EvdeVan.ConfigFunctions.PortTypes
         Get
-            Return EvdeVan.ConfigFunctions.PortTypes.RS232
+            Return EvdeVan.ConfigFunctions.PortTypes.Standard
         End Get
     End Property
 

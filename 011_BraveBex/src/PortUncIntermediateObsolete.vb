@@ -442,7 +442,7 @@ Class PortUncIntermediateObsolete
     End Sub
     Public Overrides ReadOnly Property Type As EvdeVan.ConfigFunctions.PortTypes
         Get
-            Return EvdeVan.ConfigFunctions.PortTypes.UncIntermediate
+            Return EvdeVan.ConfigFunctions.PortTypes.UNC_Intermediate
         End Get
     End Property
     Public Overrides Sub ReloadConfig()

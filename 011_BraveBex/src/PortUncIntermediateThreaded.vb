@@ -1190,7 +1190,7 @@ Start:
     End Sub
     Public Overrides ReadOnly Property Type() As EvdeVan.ConfigFunctions.PortTypes
         Get
-            Return EvdeVan.ConfigFunctions.PortTypes.UNCIntermediateThreaded
+            Return EvdeVan.ConfigFunctions.PortTypes.UNC_Intermediate
         End Get
     End Property
     Public Overrides Sub ReloadConfig()

@@ -19,7 +19,7 @@ Friend Class PortUnknown
 
     Public Overrides ReadOnly Property Type As EvdeVan.ConfigFunctions.PortTypes
         Get
-            Return EvdeVan.ConfigFunctions.PortTypes.ERROR
+            Return EvdeVan.ConfigFunctions.PortTypes.Unknown
         End Get
     End Property
 

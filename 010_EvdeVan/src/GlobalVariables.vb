@@ -1,0 +1,6 @@
+''' <summary>
+''' Values shared by the programs that use this library. Port.5.vb imports it; nothing in the
+''' tree reads a member of it yet.
+''' </summary>
+Public Module GlobalVariables
+End Module
