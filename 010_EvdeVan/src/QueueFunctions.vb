@@ -338,11 +338,11 @@ Partial Public Class QueueFunctions
     End Sub
 
     ''' <summary>
-    ''' Needs a non-empty queue, because Items returns Nothing when empty. A negative index
-    ''' matches no element, so nothing is removed.
+    ''' An empty queue, or an index past its end, removes nothing. A negative index matches no
+    ''' element, so nothing is removed.
     ''' </summary>
     Public Sub Remove(inIndex As Integer)
-        If Me.Items.Length <= inIndex Then Exit Sub
+        If Me.Items Is Nothing OrElse Me.Items.Length <= inIndex Then Exit Sub
 
         If inIndex = 0 And Me.Items.Length = 1 Then
             Me.Items = Nothing
