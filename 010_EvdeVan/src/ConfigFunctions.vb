@@ -221,9 +221,9 @@ Public Class ConfigFunctions
         Get
             If cfgSettingArray(1).Trim = "STANDARD" Then
                 Return PortTypes.Standard
-            ElseIf cfgSettingArray(1).Trim = "MOXA_TCP" Then
+            ElseIf cfgSettingArray(1).Trim = "MOXA" Then
                 Return PortTypes.Moxa_TCP
-            ElseIf cfgSettingArray(1).Trim = "QUATECH_TCP" Then
+            ElseIf cfgSettingArray(1).Trim = "QUATECH" Then
                 Return PortTypes.Quatech_TCP
             ElseIf cfgSettingArray(1).Trim = "FTP SERVER" Then
                 Return PortTypes.FTP_Server
@@ -253,9 +253,9 @@ Public Class ConfigFunctions
             If value = PortTypes.Standard Then
                 cfgSettingArray(1) = "STANDARD"
             ElseIf value = PortTypes.Moxa_TCP Then
-                cfgSettingArray(1) = "MOXA_TCP"
+                cfgSettingArray(1) = "MOXA"
             ElseIf value = PortTypes.Quatech_TCP Then
-                cfgSettingArray(1) = "QUATECH_TCP"
+                cfgSettingArray(1) = "QUATECH"
             ElseIf value = PortTypes.FTP_Server Then
                 cfgSettingArray(1) = "FTP SERVER"
             ElseIf value = PortTypes.FTP_Client Then

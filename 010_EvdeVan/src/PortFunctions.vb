@@ -377,7 +377,7 @@ Public Class PortFunctions
     End Sub
 
     Public Sub Reload()
-        RaiseEvent SendCommand(Config.Name, "portreload")
+        RaiseEvent SendCommand(Config.Name, "portconfigreload")
     End Sub
 
     Public Sub SendNow()
