@@ -61,7 +61,7 @@ namespace SolriVel
 	[TypeLibType(TypeLibTypeFlags.FCanCreate)]
 	[ClassInterface(ClassInterfaceType.None)]
 	[ComImport]
-	public class ResponseClass : IResponse, Response
+	public partial class ResponseClass : IResponse, Response
 	{
 		/// <summary>
 		/// Cancels currently running command.
@@ -78,7 +78,7 @@ namespace SolriVel
 	[DefaultMember("Item")]
 	[TypeLibType(TypeLibTypeFlags.FCanCreate)]
 	[ComImport]
-	public class SessionsClass : ISessions, Sessions, System.Collections.IEnumerable
+	public partial class SessionsClass : ISessions, Sessions, System.Collections.IEnumerable
 	{
 		/// <summary>
 		/// Implements GetEnumerator().
