@@ -673,7 +673,7 @@ Public Class Main
                 Try
                     If stPorts(intCtr) IsNot Nothing Then
 
-                        If stPorts(intCtr).stPendingStatus.IsWaiting() Then
+                        If stPorts(intCtr).stPendingStatus.IsWaiting Then
 
                             Dim stTempFile As Port.StatusFileStruct = stPorts(intCtr).stPendingStatus
 

@@ -55,6 +55,9 @@ Partial Friend MustInherit Class Port
     Private WithEvents TxTimer As System.Timers.Timer = New System.Timers.Timer(1)
     Private stTxBuffer2 As String = ""
     Private WithEvents EventsForm2 As System.Windows.Forms.Form = New System.Windows.Forms.Form
+    Friend Const XON As Integer = 17
+    Friend Const CMT_EOT As Integer = 4
+
 
     Friend Shared SimulSL As Object = New Object
     Friend Shared SendSL As Object = New Object

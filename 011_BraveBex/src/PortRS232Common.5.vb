@@ -231,7 +231,7 @@ Partial Friend MustInherit Class PortRS232Common
         ' Static initializers run once per instance, so the mask and substitution settings are
         ' read on the first pass only.
         Static chrMask As Char() = Config.SendMaskCharacters
-        Static chrReplace As PortConfig.CharacterPair() = Config.SendCharacterSubstitution
+        Static chrReplace As ConfigFunctions.SubstitutionStructure() = Config.SendCharacterSubstitution
 
         ' A call either refills an empty buffer or writes the current one, never both.
         If objStreamReader.EndOfStream = False And strBuffer.Length = 0 Then

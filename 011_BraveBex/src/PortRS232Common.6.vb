@@ -20,14 +20,14 @@ Partial Friend MustInherit Class PortRS232Common
         If internalStateCommand = StateCommandTypes.ClosePort Then
             initStartTime = DateTime.MinValue
             rxString = ""
-            Port.CurrentState = PortStates.Closing
+            Me.CurrentState = PortStates.Closing
             Exit Sub
         End If
 
         If internalStateCommand = StateCommandTypes.Reset Then
             initStartTime = DateTime.MinValue
             rxString = ""
-            Port.CurrentState = PortStates.Idle
+            Me.CurrentState = PortStates.Idle
             Exit Sub
         End If
 
@@ -45,7 +45,7 @@ Partial Friend MustInherit Class PortRS232Common
         If initStartTime.AddSeconds(15).CompareTo(Now) < 0 Then
             initStartTime = DateTime.MinValue
             rxString = ""
-            Port.CurrentState = PortStates.Idle
+            Me.CurrentState = PortStates.Idle
             Exit Sub
         End If
 
@@ -70,7 +70,7 @@ Partial Friend MustInherit Class PortRS232Common
             initStartTime = DateTime.MinValue
             rxString = ""
 
-            Port.CurrentState = PortStates.Sending_CMT
+            Me.CurrentState = PortStates.Sending_CMT
 
             System.Threading.Thread.Sleep(cmtResponseDelay)
         ElseIf rxString.Contains("p9" & Chr(4)) Then
@@ -86,7 +86,7 @@ Partial Friend MustInherit Class PortRS232Common
             initStartTime = DateTime.MinValue
             rxString = ""
 
-            Port.CurrentState = PortStates.Receiving_CMT
+            Me.CurrentState = PortStates.Receiving_CMT
 
         ElseIf rxString.Contains("q" & Chr(4)) Then
             MazakLog("q<04> received")
@@ -102,7 +102,7 @@ Partial Friend MustInherit Class PortRS232Common
 
         ' The pause applies only while still initializing, so a switch to sending or receiving
         ' runs on the next call without delay.
-        If Port.CurrentState = PortStates.Initializing_CMT Then
+        If Me.CurrentState = PortStates.Initializing_CMT Then
             System.Threading.Thread.Sleep(100)
         End If
     End Sub
@@ -145,7 +145,7 @@ Partial Friend MustInherit Class PortRS232Common
             restartTimer = DateTime.MinValue
             startTime = DateTime.MinValue
             rxString = ""
-            Port.CurrentState = PortStates.Closing
+            Me.CurrentState = PortStates.Closing
             Exit Sub
         End If
 
@@ -156,7 +156,7 @@ Partial Friend MustInherit Class PortRS232Common
             rxString = ""
             restartTimer = DateTime.MinValue
             startTime = DateTime.MinValue
-            Port.CurrentState = PortStates.Idle
+            Me.CurrentState = PortStates.Idle
             Exit Sub
         End If
 
@@ -164,14 +164,14 @@ Partial Friend MustInherit Class PortRS232Common
 
         ' Lines are loaded once per send. Lines kept from the restart window skip this block.
         If cmtLines Is Nothing Then
-            Dim localQueue() As QueueFunctions.QueueListItem = Port.Queue.Items
+            Dim localQueue() As QueueFunctions.QueueListItem = Me.Queue.Items
 
             If localQueue Is Nothing Then
                 AddLogEntry("CMT send requested but no files queued")
                 System.Threading.Thread.Sleep(blockDelay)
                 TxData("p01" & Chr(4))
                 MazakLog("p01<04> sent")
-                Port.CurrentState = PortStates.Idle
+                Me.CurrentState = PortStates.Idle
                 restartTimer = DateTime.MinValue
                 startTime = DateTime.MinValue
                 cmtLines = Nothing
@@ -184,7 +184,7 @@ Partial Friend MustInherit Class PortRS232Common
                 System.Threading.Thread.Sleep(blockDelay)
                 TxData("p01" & Chr(4))
                 MazakLog("p01<04> sent")
-                Port.CurrentState = PortStates.Idle
+                Me.CurrentState = PortStates.Idle
                 restartTimer = DateTime.MinValue
                 startTime = DateTime.MinValue
                 cmtLines = Nothing
@@ -229,7 +229,7 @@ Partial Friend MustInherit Class PortRS232Common
                     System.Threading.Thread.Sleep(blockDelay)
                     TxData("p01" & Chr(4))
                     MazakLog("p01<04> sent")
-                    Port.CurrentState = PortStates.Idle
+                    Me.CurrentState = PortStates.Idle
                     restartTimer = DateTime.MinValue
                     startTime = DateTime.MinValue
                     cmtLines = Nothing
@@ -240,7 +240,7 @@ Partial Friend MustInherit Class PortRS232Common
                 End Try
                 ' The queue advances as soon as the file is read, before the line check. A file
                 ' rejected below is still taken off the queue.
-                Port.Queue.Advance(True)
+                Me.Queue.Advance(True)
                 ' CR and LF are split separately and empty entries are dropped, so CRLF endings
                 ' and blank lines leave no empty entries.
                 cmtLines = cmtFile.Split(New String() {vbLf, vbCr}, StringSplitOptions.RemoveEmptyEntries)
@@ -250,7 +250,7 @@ Partial Friend MustInherit Class PortRS232Common
                     System.Threading.Thread.Sleep(blockDelay)
                     TxData("p01" & Chr(4))
                     MazakLog("p01<04> sent")
-                    Port.CurrentState = PortStates.Idle
+                    Me.CurrentState = PortStates.Idle
                     restartTimer = DateTime.MinValue
                     startTime = DateTime.MinValue
                     cmtLines = Nothing
@@ -268,7 +268,7 @@ Partial Friend MustInherit Class PortRS232Common
                 System.Threading.Thread.Sleep(blockDelay)
                 TxData("p01" & Chr(4))
                 MazakLog("p01<04> sent")
-                Port.CurrentState = PortStates.Idle
+                Me.CurrentState = PortStates.Idle
                 restartTimer = DateTime.MinValue
                 startTime = DateTime.MinValue
                 cmtLines = Nothing
@@ -298,7 +298,7 @@ Partial Friend MustInherit Class PortRS232Common
                     System.Threading.Thread.Sleep(blockDelay)
                     TxData("p00" & Chr(4))
                     MazakLog("p00<04> sent")
-                    Port.CurrentState = PortStates.Idle
+                    Me.CurrentState = PortStates.Idle
                     restartTimer = DateTime.MinValue
                     startTime = DateTime.MinValue
                     Exit Sub
@@ -317,7 +317,7 @@ Partial Friend MustInherit Class PortRS232Common
                     End If
                     TxData(Chr(4))
                     MazakLog("<04> sent")
-                    Port.CurrentState = PortStates.Idle
+                    Me.CurrentState = PortStates.Idle
                     startTime = DateTime.MinValue
                     restartTimer = Now.AddMinutes(5)
                     Exit Sub
@@ -362,7 +362,7 @@ Partial Friend MustInherit Class PortRS232Common
                         End If
                         TxData(Chr(4))
                         MazakLog("<04> sent")
-                        Port.CurrentState = PortStates.Idle
+                        Me.CurrentState = PortStates.Idle
                         restartTimer = DateTime.MinValue
                         startTime = DateTime.MinValue
                         cmtLines = Nothing
@@ -394,7 +394,7 @@ Partial Friend MustInherit Class PortRS232Common
                     End If
                     TxData(Chr(4))
                     MazakLog("<04> sent")
-                    Port.CurrentState = PortStates.Idle
+                    Me.CurrentState = PortStates.Idle
                     restartTimer = DateTime.MinValue
                     startTime = DateTime.MinValue
                     cmtLines = Nothing
@@ -423,7 +423,7 @@ Partial Friend MustInherit Class PortRS232Common
                 AddLogEntry("CMT Send Timeout")
                 TxData("p01" & Chr(4))
                 MazakLog("p01<04> sent (timeout)")
-                Port.CurrentState = PortStates.Idle
+                Me.CurrentState = PortStates.Idle
                 restartTimer = DateTime.MinValue
                 startTime = DateTime.MinValue
                 cmtLines = Nothing
@@ -443,12 +443,12 @@ Partial Friend MustInherit Class PortRS232Common
         Static blockDelay As Integer = Config.CmtBlockDelay
 
         If internalStateCommand = StateCommandTypes.ClosePort Then
-            Port.CurrentState = PortStates.Closing
+            Me.CurrentState = PortStates.Closing
             Exit Sub
         End If
 
         If internalStateCommand = StateCommandTypes.Reset Then
-            Port.CurrentState = PortStates.Idle
+            Me.CurrentState = PortStates.Idle
             Exit Sub
         End If
 
@@ -517,7 +517,7 @@ Partial Friend MustInherit Class PortRS232Common
             ' pA saves with True, while the timeout below saves with False.
             WorkSubReceivingCMTSave(cmtRxFile, True)
             cmtRxFile = ""
-            Port.CurrentState = PortStates.Idle
+            Me.CurrentState = PortStates.Idle
             startTime = DateTime.MinValue
             restartTimer = DateTime.MinValue
             Exit Sub
@@ -534,7 +534,7 @@ Partial Friend MustInherit Class PortRS232Common
         ' saved.
         If restartTimer.AddSeconds(Config.ReceiveTimeout).CompareTo(Now) < 0 And restartTimer.AddSeconds(2).CompareTo(Now) < 0 Then
             WorkSubReceivingCMTSave(cmtRxFile, False)
-            Port.CurrentState = PortStates.Idle
+            Me.CurrentState = PortStates.Idle
             restartTimer = DateTime.MinValue
             rxString = ""
             startTime = DateTime.MinValue

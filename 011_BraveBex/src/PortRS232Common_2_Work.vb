@@ -32,10 +32,10 @@ Partial Friend MustInherit Class PortRS232Common
 
             ' Without STX and ETB followed by a line end, the reply is incomplete, and False lets
             ' the caller wait for more data.
-            If inString.Contains(ControlChars.Stx) = False Then Return False
-            If (inString.Contains(ControlChars.Etb & vbCrLf) = False) And (inString.Contains(ControlChars.Etb & vbLf) = False) Then Return False
+            If inString.Contains(Chr(2)) = False Then Return False
+            If (inString.Contains(Chr(23) & vbCrLf) = False) And (inString.Contains(Chr(23) & vbLf) = False) Then Return False
 
-            inString = inString.Replace(ControlChars.Etb, "").Replace(ControlChars.Cr & ControlChars.Lf & ControlChars.Stx, "").Replace(ControlChars.Cr & ControlChars.Lf & ">", "")
+            inString = inString.Replace(Chr(23), "").Replace(ControlChars.Cr & ControlChars.Lf & Chr(2), "").Replace(ControlChars.Cr & ControlChars.Lf & ">", "")
 
             'PROGRAM,4014
             Dim ProgramONumber As String = ""
@@ -260,7 +260,7 @@ Partial Friend MustInherit Class PortRS232Common
             Dim b As String() = TempHaas.Split(New String() {vbCr, vbLf}, StringSplitOptions.RemoveEmptyEntries)
             If ProcessDPRNT(b, True) = True Then Exit Sub
 
-            TempHaas = TempHaas.Replace(ControlChars.Etb, "").Replace(ControlChars.Cr & ControlChars.Lf & ControlChars.Stx, "").Replace(ControlChars.Cr & ControlChars.Lf & ">", "")
+            TempHaas = TempHaas.Replace(Chr(23), "").Replace(ControlChars.Cr & ControlChars.Lf & Chr(2), "").Replace(ControlChars.Cr & ControlChars.Lf & ">", "")
 
             If (TempHaas.Length > 0) Then
                 If (TempHaas.Contains(vbLf)) Or (TempHaas.Contains(vbCr)) Then
