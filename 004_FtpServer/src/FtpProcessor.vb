@@ -323,7 +323,7 @@ Public Class FtpProcessor
             '2017-0321-1634 release
             Dim blNewDirFound As Boolean = False
             For ff As Integer = 0 To cfgMachines(intIndex).Config.SendDirectories.Length - 1
-                If stTempDir.ToUpper.ToUpper.StartsWith(cfgMachines(intIndex).Config.SendDirectories(ff)) Then
+                If stTempDir.ToUpper.ToUpper.StartsWith(cfgMachines(intIndex).Config.SendDirectories(ff).ToUpper) Then
                     blNewDirFound = True
                     Exit For
                 End If
@@ -335,6 +335,7 @@ Public Class FtpProcessor
                 VerifyDirExists(cfgMachines(intIndex).CurrentDirectory.Substring(cfgMachines(intIndex).Config.SendDirectories(0).Length + 1))
 
                 inRequest.Parameters.Clear()
+                cfgMachines(intIndex).CurrentDirectory = stTempDir
                 inRequest.Parameters.Add("/" & cfgMachines(intIndex).CurrentDirectory.Substring(cfgMachines(intIndex).Config.SendDirectories(0).Length + 1).Replace("\", "/"), 0)
                 inResponse.Status = 250
                 inResponse.StatusText = "CWD command successful."

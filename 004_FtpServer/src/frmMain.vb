@@ -82,8 +82,9 @@ Friend Class frmMain
         Dim ProcessCount As Integer = 0
         For Each proc In processes
             ' ProcessName has no ".exe" and is compared case-sensitively, so this only counts
-            ' processes whose executable has exactly this name.
-            If proc.ProcessName = "ValnoNia FTP Server" Then
+            ' processes whose executable has exactly this name. Under Mono the name is mono's, so its
+            ' command line tells.
+            If proc.ProcessName = "ValnoNia FTP Server" Or (proc.ProcessName.StartsWith("mono") AndAlso IO.File.Exists("/proc/" & proc.Id & "/cmdline") AndAlso IO.File.ReadAllText("/proc/" & proc.Id & "/cmdline").Contains("ValnoNia FTP Server.exe")) Then
                 ProcessCount += 1
             End If
         Next
@@ -158,7 +159,7 @@ Friend Class frmMain
         ' transfer.
         If cfgDebug And e.request.Completed Then
             Try
-                My.Computer.FileSystem.WriteAllText("C:\ZENDERIA\FTPDEBUG.TXT", "NAMELIST @ " & DateAndTime.Now.ToString("yyyy-MM-dd HH:mm:ss") & " - " & Debug & vbCrLf, True)
+                My.Computer.FileSystem.WriteAllText("C:\ZENDERIA\FTPDEBUG.TXT", "LIST @ " & DateAndTime.Now.ToString("yyyy-MM-dd HH:mm:ss") & " - " & Debug & vbCrLf, True)
             Catch ex As Exception
 
             End Try

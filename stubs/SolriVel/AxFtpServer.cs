@@ -1,7 +1,8 @@
 // STAND-IN, not the vendor's code: the ActiveX wrapper AxSolriVel.AxFtpServer for the SolriVel FTP
 // server control, which cannot be had here. It hosts the stand-in server SolriVel.FtpServerClass
 // (stubs/SolriVel/SolriVel.Server.cs), passes its events on through AxFtpServerEventMulticaster and
-// raises them on the form's thread. Members: only those the FTP server program (004) uses.
+// raises them on the form's thread. It makes no window: it is invisible at run time.
+// Members: only those the FTP server program (004) uses.
 namespace AxSolriVel
 {
     using System.Windows.Forms;
@@ -13,7 +14,11 @@ namespace AxSolriVel
         public AxFtpServer() : base("00000000-0000-0000-0000-000000000000")
         {
             ocx.Sink = new AxFtpServerEventMulticaster(this);
-            ocx.Synchronizer = this;
+        }
+
+        /// <summary>The control has no window: nothing is shown or drawn.</summary>
+        protected override void CreateHandle()
+        {
         }
 
         public virtual string LogDirectory { get => ocx.LogDirectory; set => ocx.LogDirectory = value; }
@@ -24,7 +29,11 @@ namespace AxSolriVel
         public virtual bool EndEvent { get => ocx.EndEvent; set => ocx.EndEvent = value; }
         public virtual bool UseControlAddressForPassive { get => ocx.UseControlAddressForPassive; set => ocx.UseControlAddressForPassive = value; }
         public virtual SolriVel.Sessions Sessions => ocx.Sessions;
-        public virtual void Start(string Root) => ocx.Start(Root);
+        public virtual void Start(string Root)
+        {
+            ocx.Synchronizer = TopLevelControl;
+            ocx.Start(Root);
+        }
         public virtual void Stop() => ocx.Stop();
 
         public event _IFtpServerEvents_AppendEventHandler Append;
