@@ -1,0 +1,1 @@
+<%@ Application Language="C#" Inherits="Web_Client.Global_asax" %>
