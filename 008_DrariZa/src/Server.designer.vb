@@ -37,7 +37,7 @@ Partial Class Server
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
         components = New System.ComponentModel.Container()
-        Me.ServiceName = "Service1"
+        Me.ServiceName = "ValnoNia DNC Server"
     End Sub
 
 End Class

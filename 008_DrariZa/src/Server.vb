@@ -8,6 +8,10 @@ Public Class Server
 
     Private WithEvents Timer1 As New System.Timers.Timer(1000)
 
+    Public Sub New()
+        InitializeComponent()
+    End Sub
+
     Protected Overrides Sub OnStart(ByVal args() As String)
         ' Start server daemon
         stServerRoot = My.Application.Info.DirectoryPath

@@ -231,7 +231,7 @@ Public Class Main
         Catch ex As Exception
         End Try
 
-        FSW1 = New IO.FileSystemWatcher(stServer.MessagePath, "*.FWDNCCTS")
+        FSW1 = New IO.FileSystemWatcher(stServer.MessagePath.Replace("\", IO.Path.DirectorySeparatorChar), "*.FWDNCCTS")
         FSW1.EnableRaisingEvents = True
 
         LogServerStart("About to start loader thread")
@@ -481,7 +481,7 @@ Public Class Main
                             If fcollNew IsNot Nothing Then
 
                                 For Each strFile As String In fcollNew
-                                    Do While strFile.Contains("\")
+                                    Do While strFile.Contains("\") Or strFile.Contains("/")
                                         strFile = strFile.Substring(1)
                                     Loop
 
@@ -1158,23 +1158,23 @@ Public Class Main
                 ' need to figure out what we're processing here - if it's a connection attempt, deal with it.  Otherwise, one of
                 ' the threads should theoretically be observing it.
 
-                If e.FullPath.ToUpper.Contains("\REQUEST-") Then
+                If e.Name.ToUpper.StartsWith("REQUEST-") Then
 
                     ProcessIncomingConnection(e.FullPath)
 
-                ElseIf e.FullPath.ToUpper.Contains("\NEWLICENSE.") Then
+                ElseIf e.Name.ToUpper.StartsWith("NEWLICENSE.") Then
 
                     ProcessNewLicense(e.FullPath)
 
-                ElseIf e.FullPath.ToUpper.Contains("\WIPELICENSE.") Then
+                ElseIf e.Name.ToUpper.StartsWith("WIPELICENSE.") Then
 
                     WipeLicense(e.FullPath)
 
-                ElseIf e.FullPath.ToUpper.Contains("\VAPORIZE.") Then
+                ElseIf e.Name.ToUpper.StartsWith("VAPORIZE.") Then
 
                     VmInitializeLicense(e.FullPath)
 
-                ElseIf e.FullPath.ToUpper.Contains("\MAXVERSION.") Then
+                ElseIf e.Name.ToUpper.StartsWith("MAXVERSION.") Then
 
                     LoadMaxVersion(e.FullPath)
 
@@ -1216,23 +1216,23 @@ Public Class Main
                 ' need to figure out what we're processing here - if it's a connection attempt, deal with it.  Otherwise, one of
                 ' the threads should theoretically be observing it.
 
-                If e.FullPath.ToUpper.Contains("\REQUEST-") Then
+                If e.Name.ToUpper.StartsWith("REQUEST-") Then
 
                     ProcessIncomingConnection(e.FullPath)
 
-                ElseIf e.FullPath.ToUpper.Contains("\NEWLICENSE.") Then
+                ElseIf e.Name.ToUpper.StartsWith("NEWLICENSE.") Then
 
                     ProcessNewLicense(e.FullPath)
 
-                ElseIf e.FullPath.ToUpper.Contains("\WIPELICENSE.") Then
+                ElseIf e.Name.ToUpper.StartsWith("WIPELICENSE.") Then
 
                     WipeLicense(e.FullPath)
 
-                ElseIf e.FullPath.ToUpper.Contains("\VAPORIZE.") Then
+                ElseIf e.Name.ToUpper.StartsWith("VAPORIZE.") Then
 
                     VmInitializeLicense(e.FullPath)
 
-                ElseIf e.FullPath.ToUpper.Contains("\MAXVERSION.") Then
+                ElseIf e.Name.ToUpper.StartsWith("MAXVERSION.") Then
 
                     LoadMaxVersion(e.FullPath)
 
@@ -1271,7 +1271,7 @@ Public Class Main
 
             Dim strName As String = inPath.ToUpper.Replace(".FWDNCCTS", "")
 
-            Do While strName.Contains("\")
+            Do While strName.Contains("\") Or strName.Contains("/")
                 strName = strName.Substring(1)
             Loop
 
@@ -1552,11 +1552,11 @@ Public Class Main
                                 If fcoll IsNot Nothing Then
 
                                     For Each strFile As String In fcoll
-                                        If strFile.ToUpper.Replace(stServer.ConfigPath.ToUpper, "").Replace(".FWDNCCONFIG", "").Replace("\", "").Trim = s(1).ToUpper.Trim Then
+                                        If strFile.Substring(strFile.LastIndexOfAny(New Char() {"\"c, "/"c}) + 1).ToUpper.Replace(".FWDNCCONFIG", "").Trim = s(1).ToUpper.Trim Then
                                             For intctr As Integer = 0 To stPorts.Length - 1
                                                 If stPorts(intctr) Is Nothing Then
                                                     InitializePort(intctr, strFile, cfgFtpEnabled)
-                                                    Exit Sub
+                                                    Exit For
                                                 End If
                                             Next
                                         End If
@@ -1944,7 +1944,7 @@ Public Class Main
 
             ' clean up the port name provided (this should no longer be neccessary - keep for the moment in case failures are seen in the field)
 
-            Do While inName.Contains("\") And inName.Length > 1
+            Do While (inName.Contains("\") Or inName.Contains("/")) And inName.Length > 1
 
                 inName = inName.Substring(1)
 
@@ -2121,7 +2121,7 @@ Public Class Main
 
             Dim strInstanceNumber As String = inPath.ToUpper.Replace(".FWDNCCTS", "").Replace("REQUEST-", "")
 
-            Do While strInstanceNumber.Contains("\")
+            Do While strInstanceNumber.Contains("\") Or strInstanceNumber.Contains("/")
                 strInstanceNumber = strInstanceNumber.Substring(1)
             Loop
 
@@ -2159,7 +2159,7 @@ Public Class Main
 
                 If cfgWebClientLicensed Then
 
-                    My.Computer.FileSystem.WriteAllText(inPath.ToUpper.Replace(".FWDNCCTS", ".2FWDNCSTC").Replace("\REQUEST-", "\REPLY-"), intinstancenumber.ToString.Trim, False)
+                    My.Computer.FileSystem.WriteAllText(inPath.Replace(".FWDNCCTS", ".2FWDNCSTC").Replace("REQUEST-", "REPLY-"), intinstancenumber.ToString.Trim, False)
 
                     cfgConnections(0).Began = Now()
                     cfgConnections(0).LastComm = Now()
@@ -2175,7 +2175,7 @@ Public Class Main
 
                 Else
 
-                    My.Computer.FileSystem.WriteAllText(inPath.ToUpper.Replace(".FWDNCCTS", ".2FWDNCSTC").Replace("\REQUEST-", "\REPLY-"), "LICENSE-EXCEEDED", False)
+                    My.Computer.FileSystem.WriteAllText(inPath.Replace(".FWDNCCTS", ".2FWDNCSTC").Replace("REQUEST-", "REPLY-"), "LICENSE-EXCEEDED", False)
 
                 End If
 
@@ -2187,7 +2187,7 @@ Public Class Main
 
                 ClientConnectionLog("License Exceeded #" & intinstancenumber.ToString.Trim)
 
-                My.Computer.FileSystem.WriteAllText(inPath.ToUpper.Replace(".FWDNCCTS", ".2FWDNCSTC").Replace("\REQUEST-", "\REPLY-"), "LICENSE-EXCEEDED", False)
+                My.Computer.FileSystem.WriteAllText(inPath.Replace(".FWDNCCTS", ".2FWDNCSTC").Replace("REQUEST-", "REPLY-"), "LICENSE-EXCEEDED", False)
 
                 Exit Sub
 
@@ -2203,7 +2203,7 @@ Public Class Main
 
                         Try
 
-                            My.Computer.FileSystem.WriteAllText(inPath.ToUpper.Replace(".FWDNCCTS", ".2FWDNCSTC").Replace("\REQUEST-", "\REPLY-"), intinstancenumber.ToString.Trim, False)
+                            My.Computer.FileSystem.WriteAllText(inPath.Replace(".FWDNCCTS", ".2FWDNCSTC").Replace("REQUEST-", "REPLY-"), intinstancenumber.ToString.Trim, False)
 
                             cfgConnections(intcxi).Began = Now()
                             cfgConnections(intcxi).LastComm = Now()
@@ -2231,7 +2231,7 @@ Public Class Main
 
             ClientConnectionLog("License Exceeded #" & intinstancenumber.ToString.Trim)
 
-            My.Computer.FileSystem.WriteAllText(inPath.ToUpper.Replace(".FWDNCCTS", ".2FWDNCSTC").Replace("\REQUEST-", "\REPLY-"), "LICENSE-EXCEEDED", False)
+            My.Computer.FileSystem.WriteAllText(inPath.Replace(".FWDNCCTS", ".2FWDNCSTC").Replace("REQUEST-", "REPLY-"), "LICENSE-EXCEEDED", False)
             Exit Sub
 
 

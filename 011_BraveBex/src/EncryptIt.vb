@@ -1036,11 +1036,11 @@ Friend Class EncryptIt
 
     Private Function GetProcessorID() As String
 
-        Dim classInstance As New ManagementClass("Win32_Processor")
-        Dim moCollection As ManagementObjectCollection = classInstance.GetInstances
         Dim mobj As ManagementObject
 
         Try
+            Dim classInstance As New ManagementClass("Win32_Processor")
+            Dim moCollection As ManagementObjectCollection = classInstance.GetInstances
 
             For Each mobj In moCollection
 
@@ -1068,11 +1068,11 @@ Friend Class EncryptIt
 
     Private Function GetMotherboardSN() As String
 
-        Dim classInstance As New ManagementClass("Win32_BaseBoard")
-        Dim moCollection As ManagementObjectCollection = classInstance.GetInstances
         Dim mobj As ManagementObject
 
         Try
+            Dim classInstance As New ManagementClass("Win32_BaseBoard")
+            Dim moCollection As ManagementObjectCollection = classInstance.GetInstances
 
             For Each mobj In moCollection
 

@@ -78,7 +78,7 @@ Partial Friend MustInherit Class Port
         If stAborting Then Exit Sub
         ServerInfo = inServerInfo
         Config = New ConfigFunctions(ServerInfo.ConfigPath, inCncName, inConfigArray)
-        Queue = New QueueFunctions(ServerInfo.QueuePath, inCncName)
+        Queue = New QueueFunctions(ServerInfo.ServerRoot & "SHARED\", inCncName)
         Queue.FSWInitialize()
         ' A port licence is taken only while one is free. Ports beyond the licensed count stay
         ' disabled, and AutoQueueInitialize does nothing for them.
