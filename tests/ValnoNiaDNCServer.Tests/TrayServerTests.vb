@@ -39,5 +39,8 @@ Public Class TrayServerTests
         Assert.True(form.IsDisposed)
         Pump(Function() server.Status = BraveBex.Main.ServerStatusEnum.Stopped, 15)
         Assert.Equal(BraveBex.Main.ServerStatusEnum.Stopped, server.Status)
+        ' The program takes the test host's folder as the server root: leave it as it was.
+        IO.Directory.Delete(IO.Path.Combine(Application.StartupPath, "SHARED"), True)
+        IO.File.Delete(IO.Path.Combine(Application.StartupPath, "VASTAT.TXT"))
     End Sub
 End Class
