@@ -235,7 +235,7 @@ Public Class FtpProcessor
         End If
 
         'Set up message watcher for configuration changes
-        MessageWatcher = New FileSystemWatcher(cfgSharedFolder & "\MESSAGES", "*.FWDNCCommandFTP")
+        MessageWatcher = New FileSystemWatcher(Path.GetFullPath(cfgSharedFolder & "\MESSAGES"), "*.FWDNCCommandFTP")
         MessageWatcher.EnableRaisingEvents = True
 
         'Set up email server information
@@ -1215,7 +1215,7 @@ Public Class FtpProcessor
                             'True if the blank line deletion is enabled
                             Dim blDeleteThisLine As Boolean = False
                             Dim blDeleteLineIfBlank As Boolean = False
-                            If stNextLine = "" Then blDeleteLineIfBlank = True
+                            If stNextLine.Replace(vbCr, "").Replace(vbLf, "") = "" Then blDeleteLineIfBlank = True
 
                             'Put skippy processing in an if routine
                             If blIgnore1 Then
