@@ -14,13 +14,13 @@ Public Class Form1
             ' The name is cleared first, so a cancelled dialog leaves it empty and the text box
             ' keeps its value.
             dialog.FileName = ""
-            dialog.Filter = "PC-DNC plus IO Device List|PC-DNC plus IO Device List*.*"
+            dialog.Filter = "PC-DNC plus IO Device List|PC-DNC plus IO device list*.*"
             If dialog.ShowDialog Then
                 If dialog.FileName <> "" Then
                     Dim base = dialog.FileName
                     ' This cuts the file name off the picked path and keeps the trailing
                     ' backslash, so "C:\Dir\file" gives "C:\Dir\".
-                    Do Until base.EndsWith("\")
+                    Do Until base.EndsWith(IO.Path.DirectorySeparatorChar)
                         base = base.Substring(0, base.Length - 1)
                     Loop
                     txtSource.Text = base
@@ -36,8 +36,8 @@ Public Class Form1
         Try
             Dim dialog As New OpenFileDialog()
             dialog.Title = "Select any ValnoNia DNC configuration file"
-            If My.Computer.FileSystem.DirectoryExists(My.Application.Info.DirectoryPath & "\Shared\Configurations") = True Then
-                dialog.InitialDirectory = My.Application.Info.DirectoryPath & "\Shared\Configurations"
+            If My.Computer.FileSystem.DirectoryExists(My.Application.Info.DirectoryPath & "\SHARED\CONFIGURATIONS") = True Then
+                dialog.InitialDirectory = My.Application.Info.DirectoryPath & "\SHARED\CONFIGURATIONS"
             ElseIf My.Computer.FileSystem.DirectoryExists("C:\ZENDERIA\ValnoNia DNC Server\Shared\Configurations") = True Then
                 dialog.InitialDirectory = "C:\ZENDERIA\ValnoNia DNC Server\Shared\Configurations"
             ElseIf My.Computer.FileSystem.DirectoryExists("C:\Program Files (x86)\ZENDERIA\ValnoNia DNC Server\Shared\Configurations") = True Then
@@ -52,7 +52,7 @@ Public Class Form1
             If dialog.ShowDialog Then
                 If dialog.FileName <> "" Then
                     Dim base = dialog.FileName
-                    Do Until base.EndsWith("\")
+                    Do Until base.EndsWith(IO.Path.DirectorySeparatorChar)
                         base = base.Substring(0, base.Length - 1)
                     Loop
                     txtDestination.Text = base
@@ -86,7 +86,7 @@ Public Class Form1
                         ' .FWDNCConfig, so the renamed file drops out of the "*.FWDNCConfig"
                         ' filter.
                         Dim moveTo = $"{thisFile}{thisFile} (Old_{now.ToString("yyyyMMdd_HHmmss")})"
-                        Do While moveTo.Contains("\")
+                        Do While moveTo.Contains(IO.Path.DirectorySeparatorChar)
                             moveTo = moveTo.Substring(1)
                         Loop
                         My.Computer.FileSystem.RenameFile(thisFile, moveTo)
