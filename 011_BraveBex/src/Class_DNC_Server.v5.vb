@@ -927,6 +927,8 @@ Public Class Main
         ' the main shutdown for the server program - it shuts down all open connections cleanly and manages the clean disconnection from the machine
 
         stAborting = True
+        ' A halted server answers no more messages (a host may build a new one on the same folder).
+        FSW1.EnableRaisingEvents = False
 
         KillFtpServer()
 
@@ -1152,6 +1154,8 @@ Public Class Main
 
         Try
 
+            ' Mono raises Created and Changed at once on two threads: one handles the file at a time.
+            SyncLock FSW1
             If My.Computer.FileSystem.FileExists(e.FullPath) Then
                 Thread.Sleep(100)
 
@@ -1185,6 +1189,7 @@ Public Class Main
                 End If
 
             End If
+            End SyncLock
 
         Catch ex As Exception
 
@@ -1210,6 +1215,8 @@ Public Class Main
         End Try
 
         Try
+            ' Mono raises Created and Changed at once on two threads: one handles the file at a time.
+            SyncLock FSW1
             If My.Computer.FileSystem.FileExists(e.FullPath) Then
                 Thread.Sleep(100)
 
@@ -1243,6 +1250,7 @@ Public Class Main
                 End If
 
             End If
+            End SyncLock
 
 
         Catch ex As Exception
@@ -2373,7 +2381,7 @@ Public Class Main
 
             For Each objprocess As Process In Process.GetProcesses()
 
-                If objprocess.ProcessName.ToLower.Contains("valnonia ftp server") Then
+                If IsFtpServerProcess(objprocess) Then
 
                     objprocess.Kill()
 
@@ -2386,6 +2394,13 @@ Public Class Main
         End Try
 
     End Sub
+
+    ''' <summary>
+    ''' True for a process of the FTP server program: under Mono the process is mono's, so its command line names the exe.
+    ''' </summary>
+    Friend Shared Function IsFtpServerProcess(ByVal inProcess As Process) As Boolean
+        Return inProcess.ProcessName.ToLower.Contains("valnonia ftp server") OrElse (inProcess.ProcessName.StartsWith("mono") AndAlso IO.File.Exists("/proc/" & inProcess.Id & "/cmdline") AndAlso IO.File.ReadAllText("/proc/" & inProcess.Id & "/cmdline").Contains("ValnoNia FTP Server.exe"))
+    End Function
 
     Private Sub FtpCheckup()
 
@@ -2403,7 +2418,7 @@ Public Class Main
 
                     For Each objprocess As Process In Process.GetProcesses()
 
-                        If objprocess.ProcessName.ToLower.Contains("valnonia ftp server") Then
+                        If IsFtpServerProcess(objprocess) Then
                             Exit Sub
                         End If
                     Next
