@@ -213,7 +213,7 @@ Friend Class PortUnc
                 Exit Sub
             End If
             Dim sCncFilename As String = inFilePath.ToUpper.Trim
-            While sCncFilename.Contains("\") = True
+            While sCncFilename.Contains("\") OrElse sCncFilename.Contains("/")
                 sCncFilename = sCncFilename.Substring(1)
             End While
             Dim remoteFileName As String = Config.RemoteUNCFile.ToUpper.Trim
@@ -359,7 +359,7 @@ Friend Class PortUnc
                 Exit Sub
             End If
             Dim sCncFilename As String = inFilePath.ToUpper.Trim
-            While sCncFilename.Contains("\") = True
+            While sCncFilename.Contains("\") OrElse sCncFilename.Contains("/")
                 sCncFilename = sCncFilename.Substring(1)
             End While
             Dim remoteFileName As String = Config.RemoteUNCFile.ToUpper.Trim
@@ -495,7 +495,7 @@ Friend Class PortUnc
                 Exit Sub
             End If
             Dim sCncFilename As String = inFilePath.ToUpper.Trim
-            While sCncFilename.Contains("\") = True
+            While sCncFilename.Contains("\") OrElse sCncFilename.Contains("/")
                 sCncFilename = sCncFilename.Substring(1)
             End While
             Dim remoteFileName As String = Config.RemoteUNCFile.ToUpper.Trim
@@ -907,7 +907,7 @@ Friend Class PortUnc
             Catch outer As Exception
             End Try
 
-            While Queue.Items.Length > 0
+            While Queue.Items IsNot Nothing AndAlso Queue.Items.Length > 0
                 Dim success As Boolean = True
                 Dim fn As String = Queue.Items(0).FileName
                 If Queue.Items(0).TargetLocation Is Nothing Then
@@ -1090,7 +1090,7 @@ Friend Class PortUnc
                 UpdateStatusFile(PortStates.Idle, "", 0, 0)
                 Exit Try
             End If
-            If Config.UncUsername.Length > 0 Then
+            If Config.UncUsername.Length > 0 AndAlso Environment.OSVersion.Platform = PlatformID.Win32NT Then
                 If Config.UncPassword.Trim = "" Then
                     AddLogEntry("Reinitializing connection with UNC folder """ & Config.UncTarget & """ using saved username: """ & Config.UncUsername & """ and no password")
                 Else

@@ -198,18 +198,17 @@ Start:
                         End If
                         '''''' If we made it here then there is more than 1 message and the first is over the threshold, so we'll process the first and all following files ''''''
                         Dim gTargetFolder As String = ""
-                        ' The first iteration handles gFirstFile whatever loop1 points at; later
-                        ' iterations skip it so it is not handled twice.
+                        ' The first iteration handles gFirstFile before the entry loop1 points at;
+                        ' every iteration skips gFirstFile so it is not handled twice.
                         For loop1 As Integer = 0 To stLastReceivedFiles.Length - 1
                             ' A string set to Nothing compares equal to "" in VB, so when the
                             ' first-file handler returns Nothing this branch runs again on the
                             ' next iteration.
                             If gTargetFolder = "" Then
                                 ProcessLastReceivedFilesGroupFirst(gFirstFile, gTargetFolder)
-                            Else
-                                If stLastReceivedFiles(loop1).Filename <> gFirstFile Then
-                                    ProcessLastReceivedFilesGroupSubsequent(stLastReceivedFiles(loop1).Filename, gTargetFolder)
-                                End If
+                            End If
+                            If stLastReceivedFiles(loop1).Filename <> gFirstFile Then
+                                ProcessLastReceivedFilesGroupSubsequent(stLastReceivedFiles(loop1).Filename, gTargetFolder)
                             End If
                         Next 'loop1
                         ' Every entry has been handed off, so the list is cleared.
@@ -235,7 +234,7 @@ Start:
             ' Trims, uppercases and drops everything up to the last backslash, one character at a
             ' time. "\\srv\cnc\o1234.nc " gives "O1234.NC".
             Dim strippedFilename = inFilePath.ToUpper.Trim
-            Do While strippedFilename.Contains("\")
+            Do While strippedFilename.Contains("\") OrElse strippedFilename.Contains("/")
                 strippedFilename = strippedFilename.Substring(1)
             Loop
             ' The configured request file name is reduced the same way, so it may be set as a bare
@@ -394,7 +393,7 @@ Start:
                 Exit Sub
             End If
             Dim strippedFilename = inFilePath.ToUpper.Trim
-            Do While strippedFilename.Contains("\")
+            Do While strippedFilename.Contains("\") OrElse strippedFilename.Contains("/")
                 strippedFilename = strippedFilename.Substring(1)
             Loop
             Dim cfgRemoteUNCFileStripped As String = Config.RemoteUNCFile.ToUpper.Trim
@@ -527,7 +526,7 @@ Start:
                 Exit Sub
             End If
             Dim strippedFilename = inFilePath.ToUpper.Trim
-            Do While strippedFilename.Contains("\")
+            Do While strippedFilename.Contains("\") OrElse strippedFilename.Contains("/")
                 strippedFilename = strippedFilename.Substring(1)
             Loop
             Dim cfgRemoteUNCFileStripped As String = Config.RemoteUNCFile.ToUpper.Trim
@@ -671,8 +670,8 @@ Start:
         stLastSentFiles(stLastSentFiles.Length - 1) = New LastSentFileStruct(inFilePath)
     End Sub
     ''' <summary>
-    ''' Compares trimmed and case-insensitive. Stored paths are UncTarget &amp; "\" &amp; name, so
-    ''' they match only when they have the same form as the watcher's FullPath.
+    ''' Compares trimmed and case-insensitive, with "/" and "\" alike, so a stored UncTarget &amp;
+    ''' "\" &amp; name matches the watcher's FullPath.
     ''' </summary>
     Private Function IsInLastSentFiles(ByVal inFilePath As String) As Boolean
         CleanupLastSentFiles()
@@ -680,7 +679,7 @@ Start:
         Try
             If stLastSentFiles Is Nothing Then Return False
             For loop1 As Integer = 0 To stLastSentFiles.Length - 1
-                If stLastSentFiles(loop1).Filename.ToUpper.Trim = inFilePath.ToUpper.Trim Then Return True
+                If stLastSentFiles(loop1).Filename.ToUpper.Trim.Replace("/", "\") = inFilePath.ToUpper.Trim.Replace("/", "\") Then Return True
             Next
             '''''' End Try ''''''
         Catch ex As Exception
@@ -1329,7 +1328,7 @@ Start:
                 Port.InitializeNet()
             End If
             '''''' Aftermath - UNC availability ''''''
-            If My.Computer.FileSystem.DirectoryExists(Config.UncTarget) = False And Config.UncUsername.Length > 0 Then
+            If My.Computer.FileSystem.DirectoryExists(Config.UncTarget) = False And Config.UncUsername.Length > 0 And Environment.OSVersion.Platform = PlatformID.Win32NT Then
                 If Config.UncPassword.Trim = "" Then
                     AddLogEntry("Reinitializing connection with UNC folder """ & Config.UncTarget & """ using saved username: """ & Config.UncUsername & """ and no password")
                 Else
