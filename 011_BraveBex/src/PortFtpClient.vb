@@ -253,9 +253,10 @@ Class PortFtpClient : Inherits Port
         Try
             If Queue.Items Is Nothing Then Exit Sub
             If Queue.Items.Length < 1 Then Exit Sub
+            Dim QueueItems() As EvdeVan.QueueFunctions.QueueListItem = Queue.Items
 
-            For i = 0 To Queue.Items.Length - 1
-                Dim SendfileName As String = Queue.Items(i).FileName
+            For i = 0 To QueueItems.Length - 1
+                Dim SendfileName As String = QueueItems(i).FileName
                 Try
                     ' Strips a 26-character suffix that starts with "(" and ends with "AUTOQUEUE".
                     ' Names shorter than 26 characters throw inside Substring, and the empty catch
@@ -278,10 +279,10 @@ Class PortFtpClient : Inherits Port
                     ftpFolder = ftpFolder.Trim
                     If ftpFolder <> "" And ftpFolder.StartsWith("/") = False Then ftpFolder = "/" & ftpFolder
                     ' A TargetLocation, when set, replaces the adjusted file name completely.
-                    If Queue.Items(i).TargetLocation = "" Then
+                    If QueueItems(i).TargetLocation = "" Then
                         FinalFilename = "ftp://" & Config.IpAddress & ftpFolder & "/" & SendfileName
                     Else
-                        FinalFilename = "ftp://" & Config.IpAddress & ftpFolder & "/" & Queue.Items(i).TargetLocation
+                        FinalFilename = "ftp://" & Config.IpAddress & ftpFolder & "/" & QueueItems(i).TargetLocation
                     End If
 
                     AddLogEntry("File destination: " & FinalFilename)
@@ -301,9 +302,9 @@ Class PortFtpClient : Inherits Port
                 Try
                     ' ServerRoot is joined directly to "SHARED\HOLDING", so it is expected to end
                     ' in a backslash.
-                    Dim SendFile As String = Queue.Items(i).FullPath.Replace("%HOLDING%", ServerInfo.ServerRoot & "SHARED\HOLDING")
+                    Dim SendFile As String = QueueItems(i).FullPath.Replace("%HOLDING%", ServerInfo.ServerRoot & "SHARED\HOLDING")
                     AddLogEntry("Sending file: " & SendFile)
-                    UpdateStatusFile(PortStates.Sending, Queue.Items(i).FileName)
+                    UpdateStatusFile(PortStates.Sending, QueueItems(i).FileName)
 
                     Dim request As FtpWebRequest = FtpWebRequest.Create(FinalFilename)
                     request.UsePassive = Config.FtpClientPassive
@@ -315,7 +316,7 @@ Class PortFtpClient : Inherits Port
                     Dim BinaryFileExtensions() As String = Config.BinaryFileExtensions
                     If BinaryFileExtensions IsNot Nothing Then
                         For j = 0 To BinaryFileExtensions.Length - 1
-                            If BinaryFileExtensions(j).Trim.Length > 0 AndAlso Queue.Items(i).FileName.ToUpper.EndsWith(BinaryFileExtensions(j).Trim.ToUpper) = True Then
+                            If BinaryFileExtensions(j).Trim.Length > 0 AndAlso QueueItems(i).FileName.ToUpper.EndsWith(BinaryFileExtensions(j).Trim.ToUpper) = True Then
                                 request.UseBinary = True
                                 Exit For
                             End If
@@ -330,7 +331,7 @@ Class PortFtpClient : Inherits Port
 
                     'Copy data to upload
                     Dim filecontents As String = My.Computer.FileSystem.ReadAllText(SendFile)
-                    Dim PostData As Byte() = System.Text.ASCIIEncoding.ASCII.GetBytes(filecontents)
+                    Dim PostData As Byte() = If(request.UseBinary, My.Computer.FileSystem.ReadAllBytes(SendFile), System.Text.ASCIIEncoding.ASCII.GetBytes(filecontents))
                     filecontents = Nothing
                     request.ContentLength = PostData.Length
                     Dim stream As IO.Stream = Nothing
@@ -364,9 +365,10 @@ Class PortFtpClient : Inherits Port
         Try
             If Queue.Items Is Nothing Then Exit Sub
             If Queue.Items.Length < 1 Then Exit Sub
-            For i = 0 To Queue.Items.Length - 1
+            Dim QueueItems() As EvdeVan.QueueFunctions.QueueListItem = Queue.Items
+            For i = 0 To QueueItems.Length - 1
                 Try
-                    Dim SendfileName As String = Queue.Items(i).FileName
+                    Dim SendfileName As String = QueueItems(i).FileName
                     Try
                         If SendfileName.ToUpper.EndsWith("AUTOQUEUE") AndAlso SendfileName.Substring(SendfileName.Length - 26, 1) = "(" Then
                             SendfileName = SendfileName.Substring(0, SendfileName.Length - 26)
@@ -392,7 +394,7 @@ Class PortFtpClient : Inherits Port
                         Dim BinaryFileExtensions() As String = Config.BinaryFileExtensions
                         If BinaryFileExtensions IsNot Nothing Then
                             For e = 0 To BinaryFileExtensions.Length - 1
-                                If BinaryFileExtensions(e).Trim.Length > 0 AndAlso Queue.Items(i).FileName.ToUpper.EndsWith(BinaryFileExtensions(e).Trim.ToUpper) = True Then
+                                If BinaryFileExtensions(e).Trim.Length > 0 AndAlso QueueItems(i).FileName.ToUpper.EndsWith(BinaryFileExtensions(e).Trim.ToUpper) = True Then
                                     Client.UploadDataType = FluentFTP.FtpDataType.Binary
                                     Exit For
                                 End If
@@ -407,12 +409,12 @@ Class PortFtpClient : Inherits Port
                         End If
 
                         ' A TargetLocation, when set, replaces the adjusted name here as well.
-                        If Queue.Items(i).TargetLocation <> "" Then SendfileName = Queue.Items(i).TargetLocation
-                        Dim status As FluentFTP.FtpStatus = Client.UploadFile(Queue.Items(i).FullPath.Replace("%HOLDING%", ServerInfo.ServerRoot & "SHARED\HOLDING"), SendfileName, FluentFTP.FtpRemoteExists.Overwrite, False, FluentFTP.FtpVerify.None)
+                        If QueueItems(i).TargetLocation <> "" Then SendfileName = QueueItems(i).TargetLocation
+                        Dim status As FluentFTP.FtpStatus = Client.UploadFile(QueueItems(i).FullPath.Replace("%HOLDING%", ServerInfo.ServerRoot & "SHARED\HOLDING"), SendfileName, FluentFTP.FtpRemoteExists.Overwrite, False, FluentFTP.FtpVerify.None)
                         If status = FluentFTP.FtpStatus.Success Then
-                            AddLogEntry("File sent: " & Queue.Items(i).FullPath)
+                            AddLogEntry("File sent: " & QueueItems(i).FullPath)
                         Else
-                            AddLogEntry("File NOT sent: " & Queue.Items(i).FullPath)
+                            AddLogEntry("File NOT sent: " & QueueItems(i).FullPath)
                         End If
                         Queue.Advance(True)
                     Else
@@ -498,7 +500,7 @@ Class PortFtpClient : Inherits Port
             filePath = filePath.Trim
             If filePath <> "" And filePath.StartsWith("/") = False Then filePath = "/" & filePath
 
-            Dim request As FtpWebRequest = WebRequest.Create("ftp://" & Config.IpAddress & filePath)
+            Dim request As FtpWebRequest = WebRequest.Create("ftp://" & Config.IpAddress & filePath & "/")
             ' Active mode is used here whatever FtpClientPassive says.
             request.UsePassive = False
             request.Method = WebRequestMethods.Ftp.ListDirectory
