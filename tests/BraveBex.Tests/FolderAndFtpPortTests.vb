@@ -137,6 +137,27 @@ Public Class FolderAndFtpPortTests
         Assert.Equal({"PART7.NC"}, Directory.GetFiles(Rx).Select(Function(f) Path.GetFileName(f)))
     End Sub
 
+    <Fact>
+    Public Sub IntermediateGroupTakesEveryFileWhenTheFirstIsNotListedFirst()
+        Dim share As String = Folder("share")
+        Dim cnc As String = "I2"
+        StartPort(cnc, ConfigFunctions.PortTypes.UNC_Intermediate, Sub(c)
+                                                                      c.UncTarget = share
+                                                                      c.ReceiveGroupUNCFiles = True
+                                                                      c.ReceiveTimeout = 2
+                                                                  End Sub)
+        ' A is seen first but written again last, so B, the second entry, opens the group.
+        File.WriteAllText(Path.Combine(share, "A.NC"), "a")
+        Thread.Sleep(300)
+        File.WriteAllText(Path.Combine(share, "B.NC"), "b")
+        Thread.Sleep(300)
+        File.AppendAllText(Path.Combine(share, "A.NC"), "a")
+        Assert.True(WaitFor(Function() Directory.GetFiles(share).Length = 0, 30), Log(cnc))
+        Dim group As String = Directory.GetDirectories(Rx).Single
+        Assert.StartsWith("B.NC (", Path.GetFileName(group))
+        Assert.Equal({"A.NC", "B.NC"}, Directory.GetFiles(group).Select(Function(f) Path.GetFileName(f)).OrderBy(Function(f) f))
+    End Sub
+
     ' ---- FTP CLIENT against the local FTP server ----
 
     Private ReadOnly FtpFolder As String = "t" & Guid.NewGuid.ToString("N")
