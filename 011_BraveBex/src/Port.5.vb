@@ -350,10 +350,13 @@ Partial Friend MustInherit Class Port
         If stLastStatus = inStatus And stLastStatusUpdate.AddMinutes(1) > Now And stPortMonitoringNoStart = False Then Exit Sub
         stLastStatusUpdate = Now : stLastStatus = inStatus
         If inStatus = RTCncStatusCode.Running And stPortMonitoringNoStart = True And stPortMonitoringEnabled = True Then
-            If ServerInfo.MonitoringDBSoap Is Nothing = False AndAlso ServerInfo.MonitoringDBSoap.GetStatus(Config.MonitoringMachineName) = RTCncStatusCode.Idle Then
-                stLastStatus = RTCncStatusCode.Idle
-                Exit Sub
-            End If
+            Try
+                If ServerInfo.MonitoringDBSoap Is Nothing = False AndAlso ServerInfo.MonitoringDBSoap.GetStatus(Config.MonitoringMachineName) = RTCncStatusCode.Idle Then
+                    stLastStatus = RTCncStatusCode.Idle
+                    Exit Sub
+                End If
+            Catch ex As Exception
+            End Try
         End If
         If stPortMonitoringEnabled = True Then
             If Config.MonitoringType = EvdeVan.ConfigFunctions.MonitoringTypes.DPRNT_START_CMD And _

@@ -173,6 +173,12 @@ Public Class MonitoringTests
     End Sub
 
     <Fact>
+    Public Sub UnreachableServerLeavesStatusReadBackQuiet()
+        NewPort(ConfigFunctions.PortTypes.Standard, "127.0.0.1:" & FreePort(), startCommand:="")
+        [Call]("MonitoringSetStatus", RTCncStatusCode.Running)
+    End Sub
+
+    <Fact>
     Public Sub UnreachableMonitoringServerLeavesPortWorking()
         Dim queue As QueueFunctions = Queued(Path.Combine(Root, "O1000.NC"))
         Dim p As Port = NewPort(ConfigFunctions.PortTypes.Demo, "127.0.0.1:" & FreePort(), running:=True)
