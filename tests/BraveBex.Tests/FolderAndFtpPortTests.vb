@@ -100,11 +100,12 @@ Public Class FolderAndFtpPortTests
         File.WriteAllText(Path.Combine(back, "FIRST.NC"), "%" & vbCrLf & "M30" & vbCrLf & "%")
         Thread.Sleep(200)
         File.WriteAllText(Path.Combine(back, "SECOND.NC"), Program7)
-        Assert.True(WaitFor(Function() Directory.GetDirectories(Rx).Length = 1 AndAlso Directory.GetFiles(Directory.GetDirectories(Rx)(0)).Length = 2, 60), Log(cnc))
-        Dim group As String = Directory.GetDirectories(Rx)(0)
+        Dim group As String = Nothing
+        Assert.True(WaitFor(Function()
+                                group = Directory.GetDirectories(Rx).SingleOrDefault
+                                Return group IsNot Nothing AndAlso File.Exists(Path.Combine(group, "FIRST.NC")) AndAlso File.Exists(Path.Combine(group, "PART7.NC"))
+                            End Function, 60), Log(cnc))
         Assert.StartsWith("FIRST.NC (", Path.GetFileName(group))
-        Assert.True(File.Exists(Path.Combine(group, "FIRST.NC")))
-        Assert.True(File.Exists(Path.Combine(group, "PART7.NC")))
 
         File.WriteAllText(Path.Combine(back, "REQUEST.TXT"), "NOTHING TO DO")
         Assert.True(WaitFor(Function() Log(cnc).Contains("Remote request file received"), 60), Log(cnc))
