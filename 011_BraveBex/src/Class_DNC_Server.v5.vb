@@ -2361,8 +2361,9 @@ Public Class Main
 
         Try
 
+            ' A path that joins with "\" would give mono the wrong folder for the program's own dlls.
             If My.Computer.FileSystem.FileExists(My.Application.Info.DirectoryPath & "\ValnoNia FTP Server.exe") Then
-                Process.Start(My.Application.Info.DirectoryPath & "\ValnoNia FTP Server.exe")
+                Process.Start(IO.Path.Combine(My.Application.Info.DirectoryPath, "ValnoNia FTP Server.exe"))
             End If
 
         Catch ex As Exception
@@ -2399,7 +2400,12 @@ Public Class Main
     ''' True for a process of the FTP server program: under Mono the process is mono's, so its command line names the exe.
     ''' </summary>
     Friend Shared Function IsFtpServerProcess(ByVal inProcess As Process) As Boolean
-        Return inProcess.ProcessName.ToLower.Contains("valnonia ftp server") OrElse (inProcess.ProcessName.StartsWith("mono") AndAlso IO.File.Exists("/proc/" & inProcess.Id & "/cmdline") AndAlso IO.File.ReadAllText("/proc/" & inProcess.Id & "/cmdline").Contains("ValnoNia FTP Server.exe"))
+        ' A process that ends while it is looked at is none (the callers' loops go on).
+        Try
+            Return inProcess.ProcessName.ToLower.Contains("valnonia ftp server") OrElse (inProcess.ProcessName.StartsWith("mono") AndAlso IO.File.Exists("/proc/" & inProcess.Id & "/cmdline") AndAlso IO.File.ReadAllText("/proc/" & inProcess.Id & "/cmdline").Contains("ValnoNia FTP Server.exe"))
+        Catch ex As Exception
+            Return False
+        End Try
     End Function
 
     Private Sub FtpCheckup()
@@ -2424,7 +2430,7 @@ Public Class Main
                     Next
 
                     If My.Computer.FileSystem.FileExists(My.Application.Info.DirectoryPath & "\ValnoNia FTP Server.exe") Then
-                        Process.Start(My.Application.Info.DirectoryPath & "\ValnoNia FTP Server.exe")
+                        Process.Start(IO.Path.Combine(My.Application.Info.DirectoryPath, "ValnoNia FTP Server.exe"))
                     End If
 
                 Catch ex As Exception

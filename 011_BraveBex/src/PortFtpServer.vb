@@ -20,7 +20,7 @@ Friend Class PortFtpServer
                 'check if ftp server is already running
                 Dim p As Process() = Process.GetProcesses()
                 For i As Integer = 0 To p.Length - 1
-                    If p(i).ProcessName.ToLower.Contains("valnonia ftp server") Then
+                    If Main.IsFtpServerProcess(p(i)) Then
                         If My.Computer.Network.Ping(Config.IpAddress) And stPortEnabled = True Then
                             UpdateStatusFile(PortStates.Idle, "", 0, 0)
                         End If
