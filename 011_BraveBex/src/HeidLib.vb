@@ -18,7 +18,7 @@ Class HeidLib
     Public Sub New(ByVal inIpAddress As String, Optional ByVal inTcpPort As UInt16 = 19000)
         Try
 
-            LogData("New: " + cfgIpAddress)
+            LogData("New: " + inIpAddress)
 
             'initialize SuperCom license
             If Not cfgInitialized Then
@@ -294,8 +294,8 @@ Class HeidLib
         Dim strResult As String = "FAILED"
 
         ' ASCII encoding turns non-ASCII characters in a path into "?".
-        Dim bytStringTNC() As Byte = System.Text.Encoding.ASCII.GetBytes(inSourceFile)
-        Dim bytStringPC() As Byte = System.Text.Encoding.ASCII.GetBytes(inDestinationFile)
+        Dim bytStringTNC() As Byte = System.Text.Encoding.ASCII.GetBytes(inSourceFile & vbNullChar)
+        Dim bytStringPC() As Byte = System.Text.Encoding.ASCII.GetBytes(inDestinationFile & vbNullChar)
 
         ' This is passed as zero.
         Dim intStartMode As IntPtr
@@ -320,8 +320,8 @@ Class HeidLib
 
         ' As in GetFile, the first argument goes to the control-side name and the second to the
         ' PC-side name.
-        Dim bytStringTNC() As Byte = System.Text.Encoding.ASCII.GetBytes(inSourceFile)
-        Dim bytStringPC() As Byte = System.Text.Encoding.ASCII.GetBytes(inDestinationFile)
+        Dim bytStringTNC() As Byte = System.Text.Encoding.ASCII.GetBytes(inSourceFile & vbNullChar)
+        Dim bytStringPC() As Byte = System.Text.Encoding.ASCII.GetBytes(inDestinationFile & vbNullChar)
 
         Dim intStartMode As IntPtr
         Dim intRetVal As Integer = SuperCom.PLSV2.Heidenhain.HN_SendFile(cfgComId, bytStringTNC, bytStringPC, intStartMode)

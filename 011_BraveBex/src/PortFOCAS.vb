@@ -194,17 +194,19 @@ Class PortFOCAS
     End Sub
     Private Sub ReceiveSub()
         Try
-            If stReceiveParams Is Nothing = True Then Exit Sub
+            If stReceiveParams Is Nothing = True Then Exit Try
             Dim CombineFullPath As String = ""
             Dim ControllerPath As Int16 = 1
             Try
                 ControllerPath = CShort(stReceiveMetadata.Trim)
             Catch ex As Exception
             End Try
+            ' The new-filename array is padded (or cut) to one entry per request, as Port.Receive
+            ' does. An empty entry falls back to the requested name and is written back into the
+            ' same array.
+            If stReceiveNewFilenames Is Nothing Then stReceiveNewFilenames = New String() {}
+            ReDim Preserve stReceiveNewFilenames(stReceiveParams.Length - 1)
             For PassIx As Int32 = 0 To stReceiveParams.Length - 1
-                ' The new-filename array must have at least as many entries as the request array.
-                ' An empty entry falls back to the requested name and is written back into the
-                ' same array.
                 If stReceiveNewFilenames(PassIx) = "" Then
                     stReceiveNewFilenames(PassIx) = stReceiveParams(PassIx)
                 End If
@@ -344,7 +346,7 @@ Class PortFOCAS
     End Sub
     Public Overrides Sub Reset()
         Try
-            If My.Computer.FileSystem.DirectoryExists(Config.UncTarget) = True Then
+            If Config.IpAddress <> "" AndAlso Config.TcpPort > 0 AndAlso My.Computer.Network.Ping(Config.IpAddress) = True Then
                 UpdateStatusFile(PortStates.Idle, "", 0, 0)
             Else
                 UpdateStatusFile(PortStates.Closed, "", 0, 0)

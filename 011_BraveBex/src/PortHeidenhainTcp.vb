@@ -115,7 +115,7 @@ Class PortHeidenhainTcp : Inherits Port
             AddLogEntry("About to send file: " & Queue.Items(0).FullPath)
             Dim Heid As New HeidLib(Config.IpAddress, 19000)
             Heid.PortOpen()
-            Dim Results As String = Heid.SendFile(Queue.Items(0).FullPath, Queue.Items(0).FileName)
+            Dim Results As String = Heid.SendFile(Queue.Items(0).FullPath.Replace("%HOLDING%", ServerInfo.ServerRoot & "SHARED\HOLDING"), Queue.Items(0).FileName)
             AddLogEntry(Results)
             Heid.PortClose()
             Queue.Advance(True)

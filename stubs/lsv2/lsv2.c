@@ -79,7 +79,7 @@ static int bind_com(int com) {
     return 0;
 }
 
-/* the callers pass names without a terminating zero: a name ends at the first control byte */
+/* a name ends at its terminating zero (or any other control byte) */
 static void name_of(const unsigned char *b, char *out) {
     int k = 0;
     while (b && b[k] >= 0x20 && b[k] < 0x7f && k < PLEN - 1) { out[k] = b[k]; k++; }
