@@ -32,6 +32,7 @@ Public Class Connection
     ''' </summary>
     Public Sub New(ByVal inSharedFolder As String, ByVal inDncUser As String, ByVal inWindowsUser As String, ByVal inDesktopClient As Boolean)
         If Not inSharedFolder.EndsWith("\") Then inSharedFolder &= "\"
+        inSharedFolder = IO.Path.GetFullPath(inSharedFolder)
         cfgSharedFolder = inSharedFolder
         cfgMessagesFolder = inSharedFolder & "MESSAGES\"
         cfgDncUser = If(inDncUser, "")
