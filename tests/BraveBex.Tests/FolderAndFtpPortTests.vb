@@ -84,6 +84,7 @@ Public Class FolderAndFtpPortTests
         Assert.True(WaitFor(Function() File.Exists(Path.Combine(Rx, "PART7.NC")), 60), Log(cnc))
         Assert.Equal(Program7, File.ReadAllText(Path.Combine(Rx, "PART7.NC")))
         Assert.False(File.Exists(Path.Combine(back, "DROP.NC")))
+        Assert.DoesNotContain("Unable to send", Log(cnc))
     End Sub
 
     <Fact>
