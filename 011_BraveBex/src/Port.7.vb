@@ -307,7 +307,7 @@ Partial Friend MustInherit Class Port
         Else
             tms = "COM" & Config.BarcodeComPort.ToString.Trim
             For i As Integer = 0 To portnames.Length - 1
-                If portnames(i).ToUpper = tms Then
+                If portnames(i).ToUpper = tms OrElse IO.File.Exists(Environ("SUPERCOM_" & tms)) Then
                     Exit For
                 ElseIf i = portnames.Length - 1 Then
                     Exit Sub

@@ -315,7 +315,7 @@ Partial Friend MustInherit Class PortRS232Common
         'If so, there is at least 1 newline
         If inInputString.Contains(vbCr) = True Or inInputString.Contains(vbLf) = True Or inInputString.Contains(Chr(0)) Or inInputString.Contains(Chr(37)) = True Then
             'Start with a loop to strip off any leading newlines.
-            Do While inInputString.StartsWith(vbCr) Or inInputString.StartsWith(vbLf) Or inInputString.StartsWith(Chr(0)) Or inInputString.StartsWith(Chr(37)) Or inInputString.StartsWith(Chr(20)) Or inInputString.StartsWith(Chr(18))
+            Do While inInputString.StartsWith(vbCr) Or inInputString.StartsWith(vbLf) Or inInputString.StartsWith(Chr(0), StringComparison.Ordinal) Or inInputString.StartsWith(Chr(37)) Or inInputString.StartsWith(Chr(20)) Or inInputString.StartsWith(Chr(18))
                 inOutputString = inOutputString & inInputString(0)
                 If inInputString.Length > 1 Then
                     inInputString = inInputString.Substring(1)
@@ -332,7 +332,7 @@ Partial Friend MustInherit Class PortRS232Common
                 Dim output As String = ""
                 'Keep adding characters to the string until we find the next end of line/new
                 'command string
-                Do While inInputString.StartsWith(vbCr) = False And inInputString.StartsWith(vbLf) = False And inInputString.StartsWith(Chr(0)) = False And inInputString.StartsWith(Chr(37)) = False And inInputString.StartsWith(Chr(18)) = False And inInputString.StartsWith(Chr(20)) = False _
+                Do While inInputString.StartsWith(vbCr) = False And inInputString.StartsWith(vbLf) = False And inInputString.StartsWith(Chr(0), StringComparison.Ordinal) = False And inInputString.StartsWith(Chr(37)) = False And inInputString.StartsWith(Chr(18)) = False And inInputString.StartsWith(Chr(20)) = False _
                     And (inInputString.Contains(vbCr) Or inInputString.Contains(vbLf) Or inInputString.Contains(Chr(18)) Or inInputString.Contains(Chr(20)))
                     output = output & (inInputString(0))
                     inOutputString = inOutputString & inInputString(0)
@@ -343,7 +343,7 @@ Partial Friend MustInherit Class PortRS232Common
                     End If
                 Loop
                 'return the end of line characters as well
-                Do While inInputString.StartsWith(vbCr) Or inInputString.StartsWith(vbLf) Or inInputString.StartsWith(Chr(0)) Or inInputString.StartsWith(Chr(37)) Or inInputString.StartsWith(Chr(18)) Or inInputString.StartsWith(Chr(20))
+                Do While inInputString.StartsWith(vbCr) Or inInputString.StartsWith(vbLf) Or inInputString.StartsWith(Chr(0), StringComparison.Ordinal) Or inInputString.StartsWith(Chr(37)) Or inInputString.StartsWith(Chr(18)) Or inInputString.StartsWith(Chr(20))
                     inOutputString = inOutputString & inInputString(0)
                     If inInputString.Length > 1 Then
                         inInputString = inInputString.Substring(1)

@@ -231,7 +231,7 @@ Friend Class PortSupercomm
         ' ComPort 3 gives "COM3", which is compared against upper-cased system names.
         Dim stsupercomPort As String = (s & CInt(Config.ComPort).ToString.Trim)
         For i As Integer = 0 To strSerialPorts.Length - 1
-            If (strSerialPorts(i).ToUpper = stsupercomPort) Then
+            If (strSerialPorts(i).ToUpper = stsupercomPort) OrElse IO.File.Exists(Environ("SUPERCOM_" & stsupercomPort)) Then
                 Exit For
             ElseIf (i = strSerialPorts.Length - 1) Then
                 Exit Sub  'Can't find one of the serial ports!

@@ -1,0 +1,141 @@
+Imports System.Text
+Imports Item = EvdeVan.QueueFunctions.QueueListItem
+
+' RS-232 ports (STANDARD, DIAGNOSTIC, DEMO) as Main loads them. The machine is the far end of a
+' socat pty pair; SUPERCOM_COM<n> points the port's COM number at the near end.
+Public Class Rs232PortTests
+    Implements IDisposable
+
+    Private ReadOnly Root As String = Path.Combine(Path.GetTempPath(), "bbrs" & Guid.NewGuid.ToString("N"))
+    Private ReadOnly ConfigFolder As String = Path.Combine(Root, "SHARED", "CONFIGURATIONS")
+    Private ReadOnly RxFolder As String = Path.Combine(Root, "RX")
+    Private ReadOnly TxFolder As String = Path.Combine(Root, "TX")
+    Private Server As Main
+    Private Client As Connection
+    Private Peer As Machine
+
+    Public Sub New()
+        Directory.CreateDirectory(ConfigFolder)
+        Directory.CreateDirectory(RxFolder)
+        Directory.CreateDirectory(TxFolder)
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        If Client IsNot Nothing Then Client.Disconnect()
+        If Server IsNot Nothing Then Server.Halt()
+        If Peer IsNot Nothing Then Peer.Dispose()
+    End Sub
+
+    ''' <summary>The machine: the far end of a pty pair whose near end is COM com.</summary>
+    Private Class Machine
+        Implements IDisposable
+        Private ReadOnly Socat As Process
+        Private ReadOnly Stream, Output As FileStream
+        Private ReadOnly Received As New StringBuilder
+
+        Public Sub New(com As Integer)
+            Dim near As String = Path.Combine(Path.GetTempPath(), "com" & Guid.NewGuid.ToString("N"))
+            Dim far As String = near & "m"
+            Socat = Process.Start(New ProcessStartInfo("socat", $"pty,raw,echo=0,link={near} pty,raw,echo=0,link={far}") With {.UseShellExecute = False})
+            Assert.True(WaitFor(Function() File.Exists(near) AndAlso File.Exists(far), 10), "socat")
+            Environment.SetEnvironmentVariable("SUPERCOM_COM" & com, near)
+            Stream = New FileStream(far, FileMode.Open, FileAccess.Read, FileShare.ReadWrite, 1)
+            Output = New FileStream(far, FileMode.Open, FileAccess.Write, FileShare.ReadWrite, 1)
+            Dim reader As New Thread(Sub()
+                                         Dim buf(4095) As Byte
+                                         Try
+                                             Do
+                                                 Dim n As Integer = Stream.Read(buf, 0, buf.Length)
+                                                 If n <= 0 Then Exit Do
+                                                 SyncLock Received
+                                                     Received.Append(Encoding.GetEncoding(28591).GetString(buf, 0, n))
+                                                 End SyncLock
+                                             Loop
+                                         Catch ex As Exception
+                                         End Try
+                                     End Sub) With {.IsBackground = True}
+            reader.Start()
+        End Sub
+
+        Public ReadOnly Property Text As String
+            Get
+                SyncLock Received
+                    Return Received.ToString
+                End SyncLock
+            End Get
+        End Property
+
+        Public Sub Send(data As String)
+            Dim bytes As Byte() = Encoding.GetEncoding(28591).GetBytes(data)
+            Output.Write(bytes, 0, bytes.Length)
+            Output.Flush()
+        End Sub
+
+        Public Sub Dispose() Implements IDisposable.Dispose
+            Try
+                Socat.Kill()
+            Catch ex As Exception
+            End Try
+            Stream.Dispose()
+            Output.Dispose()
+        End Sub
+    End Class
+
+    ''' <summary>A serial port config COM com (9600,E,7,1, XON/XOFF) with RX/TX folders.</summary>
+    Private Function SerialConfig(name As String, type As ConfigFunctions.PortTypes, com As Integer) As ConfigFunctions
+        Dim cfg As New ConfigFunctions(ConfigFolder, name, New String(511) {})
+        cfg.PortType = type
+        cfg.ComPort = com
+        cfg.BaudRate = 9600
+        cfg.Parity = ConfigFunctions.ParityTypes.Even
+        cfg.DataBits = 7
+        cfg.StopBits = 1
+        cfg.Handshake = ConfigFunctions.HandshakeTypes.XON_XOFF
+        cfg.ReceiveDirectories = {RxFolder}
+        cfg.SendDirectories = {TxFolder}
+        cfg.ProgramIdString1 = "O"
+        cfg.ReceiveTimeout = 2
+        Return cfg
+    End Function
+
+    ''' <summary>Starts Main on the saved configs, licenses them and connects a client.</summary>
+    Private Function StartServer(count As Integer) As PortFunctions()
+        Server = TestServer.Start(Root)
+        TestServer.LicensePorts(Server, count)
+        Client = New Connection(Path.Combine(Root, "SHARED"), "tester", Nothing, True)
+        Assert.True(Client.Connect("pw"))
+        Dim ports As PortFunctions() = Client.Ports
+        Assert.True(WaitFor(Function() ports.All(Function(p) p.Status = PortFunctions.PortStatuses.Idle), 30), ports(0).ActivityLog)
+        Return ports
+    End Function
+
+    Private Function Program(name As String, ParamArray lines As String()) As String
+        Dim file As String = Path.Combine(TxFolder, name)
+        IO.File.WriteAllText(file, String.Join(vbCrLf, lines) & vbCrLf)
+        Return file
+    End Function
+
+    <Fact>
+    Public Sub StandardPortSendsQueuedProgramOnXonAndSavesPunchedProgram()
+        Peer = New Machine(5)
+        Dim cfg As ConfigFunctions = SerialConfig("M1", ConfigFunctions.PortTypes.Standard, 5)
+        cfg.Leader = "<18>"
+        cfg.Trailer = "<20>"
+        cfg.EOB = "<13><10>"
+        cfg.Save()
+        Dim m1 As PortFunctions = StartServer(1)(0)
+
+        m1.Queue.Add(New Item(Program("O1000.NC", "%", "O1000", "G0 X1", "M30", "%")), Item.QueueLocationTypes.Back)
+        Thread.Sleep(1500)
+        Assert.Equal("", Peer.Text)
+        Peer.Send(ChrW(17))
+        Assert.True(WaitFor(Function() Peer.Text.Contains(ChrW(20)), 30), m1.ActivityLog & "|" & Peer.Text)
+        Assert.Equal(ChrW(18) & "%" & vbCrLf & "O1000" & vbCrLf & "G0 X1" & vbCrLf & "M30" & vbCrLf & "%" & vbCrLf & ChrW(20), Peer.Text)
+
+        Assert.True(WaitFor(Function() m1.Status = PortFunctions.PortStatuses.Idle, 20))
+        Peer.Send("%" & vbCrLf & "O2000 (PART)" & vbCrLf & "G1 X2" & vbCrLf & "M30" & vbCrLf & "%" & vbCrLf)
+        Dim saved As String = Path.Combine(RxFolder, "2000 (PART)")
+        Assert.True(WaitFor(Function() File.Exists(saved) AndAlso File.ReadAllText(saved).Contains("M30"), 30), m1.ActivityLog)
+        Assert.Equal("O2000 (PART)" & vbCrLf & "G1 X2" & vbCrLf & "M30" & vbCrLf & "%" & vbCrLf, File.ReadAllText(saved))
+    End Sub
+End Class
