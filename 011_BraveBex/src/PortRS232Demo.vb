@@ -203,7 +203,6 @@ Friend Class PortRS232Demo
         Else
             TxData = maxBaud
             inData = inData.Substring(maxBaud)
-            TxData = 1
         End If
     End Function
 

@@ -138,4 +138,48 @@ Public Class Rs232PortTests
         Assert.True(WaitFor(Function() File.Exists(saved) AndAlso File.ReadAllText(saved).Contains("M30"), 30), m1.ActivityLog)
         Assert.Equal("O2000 (PART)" & vbCrLf & "G1 X2" & vbCrLf & "M30" & vbCrLf & "%" & vbCrLf, File.ReadAllText(saved))
     End Sub
+
+    <Fact>
+    Public Sub DiagnosticPortSendsAndReceivesAndLogsRawTraffic()
+        Peer = New Machine(6)
+        SerialConfig("D1", ConfigFunctions.PortTypes.Diagnostic, 6).Save()
+        Dim d1 As PortFunctions = StartServer(1)(0)
+        Assert.IsType(Of PortSupercommDiag)(TestServer.ServerPort(Server, "D1"))
+
+        d1.Queue.Add(New Item(Program("O1000.NC", "O1000", "M30")), Item.QueueLocationTypes.Back)
+        Peer.Send(ChrW(17))
+        Assert.True(WaitFor(Function() Peer.Text.Contains("M30"), 30), d1.ActivityLog)
+        Assert.True(WaitFor(Function() d1.Status = PortFunctions.PortStatuses.Idle, 20))
+        Peer.Send("O3000" & vbCrLf & "M30" & vbCrLf)
+        Dim saved As String = Path.Combine(RxFolder, "3000")
+        Assert.True(WaitFor(Function() File.Exists(saved) AndAlso File.ReadAllText(saved).Contains("M30"), 30), d1.ActivityLog)
+
+        Dim diag As String = Path.Combine(ConfigFolder, "D1.FWDNCDiagOutput")
+        Assert.Contains("O1000" & vbCrLf & "M30", File.ReadAllText(diag & "TX"))
+        Assert.Contains(CStr(ChrW(17)), File.ReadAllText(diag & "RX"))
+        Assert.Contains("O3000" & vbCrLf & "M30", File.ReadAllText(diag & "RX"))
+    End Sub
+
+    <Fact>
+    Public Sub DemoMachineTakesQueuedProgramAndReturnsOneOnReceive()
+        Dim cfg As New ConfigFunctions(ConfigFolder, "DEMO1", New String(511) {})
+        cfg.PortType = ConfigFunctions.PortTypes.Demo
+        cfg.Handshake = ConfigFunctions.HandshakeTypes.XON_XOFF
+        cfg.ReceiveDirectories = {RxFolder}
+        cfg.ReceiveTimeout = 2
+        cfg.Save()
+        Dim demo As PortFunctions = StartServer(1)(0)
+
+        demo.Queue.Add(New Item(Program("O1000.NC", "O1000", "M30")), Item.QueueLocationTypes.Back)
+        Assert.True(WaitFor(Function() demo.ActivityLog.Contains("Send completed"), 30), demo.ActivityLog)
+        Assert.Contains("XON received", demo.ActivityLog)
+        demo.Queue.Refresh()
+        Assert.Null(demo.Queue.Items)
+
+        Assert.True(WaitFor(Function() demo.Status = PortFunctions.PortStatuses.Idle, 20), demo.Status.ToString)
+        demo.Receive("DEMO.NC")
+        Dim saved As String = Path.Combine(RxFolder, "DEMO.NC")
+        Assert.True(WaitFor(Function() File.Exists(saved) AndAlso File.ReadAllText(saved).Contains("M30"), 40), demo.ActivityLog)
+        Assert.Contains("O5555(DNC TEST FILE)", File.ReadAllText(saved))
+    End Sub
 End Class
