@@ -272,7 +272,7 @@ Public Class PortFunctions
 
                 Dim term_file As String = Name & ".FWDNCRxTerminal"
 
-                Dim fullpath As String = cfgRootFolder & "Messages\" & term_file
+                Dim fullpath As String = cfgRootFolder & "MESSAGES\" & term_file
 
                 Dim outContents As String = ""
 
@@ -307,7 +307,7 @@ Public Class PortFunctions
 
                 Dim term_file As String = Name & ".FWDNCTxTerminal"
 
-                Dim fullpath As String = cfgRootFolder & "Messages\" & term_file
+                Dim fullpath As String = cfgRootFolder & "MESSAGES\" & term_file
 
                 ' Outgoing terminal text is appended to the transmit file, never overwritten.
                 My.Computer.FileSystem.WriteAllText(fullpath, value, True)

@@ -328,7 +328,7 @@ Partial Friend MustInherit Class Port
                 End If
                 If stPreSendLaunchNow = True Then
                     stLastLaunchBefore = Now
-                    PreSendLaunch2(Queue.Items(i).FullPath)
+                    PreSendLaunch2(stItemsListing(i).FullPath)
                 End If
             Catch ex As Exception
             End Try

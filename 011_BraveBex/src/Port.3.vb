@@ -269,6 +269,11 @@ Partial Friend MustInherit Class Port
             ' The name goes inside a quoted cmd.exe argument, and a quote in it would end that
             ' argument early.
             If (inFileSpec IsNot Nothing AndAlso inFileSpec.Contains("""")) OrElse inDirectory.Contains("""") Then Return Nothing
+            ' No cmd.exe off Windows: the same first match, a bare name, or a full path with subfolders.
+            If IO.Path.DirectorySeparatorChar = "/"c Then
+                Dim Found As String = IO.Directory.EnumerateFiles(inDirectory, inFileSpec, If(inSubdirectories, IO.SearchOption.AllDirectories, IO.SearchOption.TopDirectoryOnly)).FirstOrDefault
+                Return If(Found Is Nothing, Nothing, {If(inSubdirectories, Found, IO.Path.GetFileName(Found))})
+            End If
 
             Dim Params As String = ""
             If inSubdirectories = True Then

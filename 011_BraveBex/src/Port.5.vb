@@ -277,7 +277,7 @@ Partial Friend MustInherit Class Port
                 AddLogEntry("Requested file found: " & tmpVariableString)
             End If
             Dim tmpItem As New EvdeVan.QueueFunctions.QueueListItem(tmpVariableString, _
-                                   EvdeVan.QueueFunctions.QueueListItem.QueueTypes.PUT, 0, 1)
+                                   EvdeVan.QueueFunctions.QueueListItem.QueueTypes.Send_Once, 0, 1)
             If Config.RequestClearsQueue = True Then Queue.Clear()
             Queue.Add(tmpItem, EvdeVan.QueueFunctions.QueueListItem.QueueLocationTypes.Front)
             Return True

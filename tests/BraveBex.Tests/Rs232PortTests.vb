@@ -24,6 +24,10 @@ Public Class Rs232PortTests
         If Client IsNot Nothing Then Client.Disconnect()
         If Server IsNot Nothing Then Server.Halt()
         If Peer IsNot Nothing Then Peer.Dispose()
+        Try
+            Directory.Delete(Root, True)
+        Catch ex As Exception
+        End Try
     End Sub
 
     ''' <summary>The machine: the far end of a pty pair whose near end is COM com.</summary>
@@ -181,5 +185,58 @@ Public Class Rs232PortTests
         Dim saved As String = Path.Combine(RxFolder, "DEMO.NC")
         Assert.True(WaitFor(Function() File.Exists(saved) AndAlso File.ReadAllText(saved).Contains("M30"), 40), demo.ActivityLog)
         Assert.Contains("O5555(DNC TEST FILE)", File.ReadAllText(saved))
+    End Sub
+
+    <Fact>
+    Public Sub RemoteCommandsFromMachineQueueOrSaveTheNamedFile()
+        Peer = New Machine(7)
+        Dim cfg As ConfigFunctions = SerialConfig("M1", ConfigFunctions.PortTypes.Standard, 7)
+        cfg.RemoteCommandGet = "(GET-"
+        cfg.RemoteCommandDNC = "(DNC-"
+        cfg.RemoteCommandPut = "(PUT-"
+        cfg.SendFilenameSuffix = ".NC"
+        cfg.Save()
+        Dim m1 As PortFunctions = StartServer(1)(0)
+        Directory.CreateDirectory(Path.Combine(TxFolder, "SUB"))
+        File.WriteAllText(Path.Combine(TxFolder, "SUB", "O1000.NC"), "O1000" & vbCrLf & "M30" & vbCrLf)
+        File.WriteAllText(Path.Combine(TxFolder, "O2000.NC"), "O2000" & vbCrLf & "M30" & vbCrLf)
+
+        ' GET searches the send folders and their subfolders, DNC the same; the request goes out on XON.
+        For Each request As String In {"(GET-O1000)", "(DNC-O2000)"}
+            Dim wanted As String = request.Substring(5, 5)
+            Peer.Send(request & vbCrLf)
+            Assert.True(WaitFor(Function() m1.ActivityLog.Contains("Requested file found"), 20), m1.ActivityLog)
+            Thread.Sleep(500)
+            Peer.Send(ChrW(17))
+            Assert.True(WaitFor(Function() Peer.Text.Contains(wanted & vbCrLf & "M30"), 20), m1.ActivityLog)
+            Assert.True(WaitFor(Function() m1.Status = PortFunctions.PortStatuses.Idle, 20))
+            File.WriteAllText(Path.Combine(Root, "SHARED", "CONFIGURATIONS", "M1.FWDNCLog"), "")
+        Next
+
+        ' PUT names the file the machine punches next.
+        Peer.Send("(PUT-P77)" & vbCrLf)
+        Assert.True(WaitFor(Function() m1.Status = PortFunctions.PortStatuses.Receiving, 20), m1.ActivityLog)
+        Peer.Send("O7700" & vbCrLf & "M30" & vbCrLf)
+        Dim saved As String = Path.Combine(RxFolder, "P77")
+        Assert.True(WaitFor(Function() File.Exists(saved) AndAlso File.ReadAllText(saved).Contains("M30"), 30), m1.ActivityLog)
+    End Sub
+
+    <Fact>
+    Public Sub TerminalFilesPassTextBothWays()
+        Peer = New Machine(8)
+        SerialConfig("M1", ConfigFunctions.PortTypes.Standard, 8).Save()
+        Dim m1 As PortFunctions = StartServer(1)(0)
+        m1.Terminal_Open()
+        Assert.True(WaitFor(Function() m1.Status = PortFunctions.PortStatuses.Terminal, 20), m1.Status.ToString)
+        m1.TerminalData = "HELLO<13><10>"
+        Assert.True(WaitFor(Function() Peer.Text = "HELLO" & vbCrLf, 20), Peer.Text)
+        Peer.Send("FROM MACHINE")
+        Dim got As String = ""
+        Assert.True(WaitFor(Function()
+                                got &= m1.TerminalData
+                                Return got = "FROM MACHINE"
+                            End Function, 20), got)
+        m1.Terminal_Close()
+        Assert.True(WaitFor(Function() m1.Status = PortFunctions.PortStatuses.Idle, 20))
     End Sub
 End Class
