@@ -745,9 +745,9 @@ Partial Friend MustInherit Class PortRS232Common
     Private Shared Function TrickleAppendPath(inBase As String, inName As String) As String
         Dim stPath As String = inBase & "\" & inName
         Try
-            Dim stBaseFull As String = Path.GetFullPath(inBase & "\")
-            If stBaseFull.EndsWith("\") = False Then stBaseFull &= "\"
-            Dim stFull As String = Path.GetFullPath(stPath)
+            Dim stBaseFull As String = Path.GetFullPath((inBase & "\").Replace("\"c, Path.DirectorySeparatorChar))
+            If stBaseFull.EndsWith(Path.DirectorySeparatorChar) = False Then stBaseFull &= Path.DirectorySeparatorChar
+            Dim stFull As String = Path.GetFullPath(stPath.Replace("\"c, Path.DirectorySeparatorChar))
             If stFull.Length > stBaseFull.Length AndAlso stFull.StartsWith(stBaseFull, StringComparison.OrdinalIgnoreCase) Then
                 Return stPath
             End If

@@ -166,12 +166,7 @@ Public Class Rs232PortTests
 
     <Fact>
     Public Sub DemoMachineTakesQueuedProgramAndReturnsOneOnReceive()
-        Dim cfg As New ConfigFunctions(ConfigFolder, "DEMO1", New String(511) {})
-        cfg.PortType = ConfigFunctions.PortTypes.Demo
-        cfg.Handshake = ConfigFunctions.HandshakeTypes.XON_XOFF
-        cfg.ReceiveDirectories = {RxFolder}
-        cfg.ReceiveTimeout = 2
-        cfg.Save()
+        SerialConfig("DEMO1", ConfigFunctions.PortTypes.Demo, 0).Save()
         Dim demo As PortFunctions = StartServer(1)(0)
 
         demo.Queue.Add(New Item(Program("O1000.NC", "O1000", "M30")), Item.QueueLocationTypes.Back)
@@ -238,5 +233,101 @@ Public Class Rs232PortTests
                             End Function, 20), got)
         m1.Terminal_Close()
         Assert.True(WaitFor(Function() m1.Status = PortFunctions.PortStatuses.Idle, 20))
+    End Sub
+
+    ''' <summary>Calls a port's own non-public rule method; ByRef arguments come back in args.</summary>
+    Private Shared Function Rule(target As Object, type As Type, name As String, ParamArray args As Object()) As Object
+        Dim m As Reflection.MethodInfo = type.GetMethods(Reflection.BindingFlags.Instance Or Reflection.BindingFlags.Static Or Reflection.BindingFlags.NonPublic).First(Function(x) x.Name = name AndAlso x.GetParameters.Length = args.Length)
+        Return m.Invoke(target, args)
+    End Function
+
+    <Fact>
+    Public Sub SendStartsAfterSendWithoutXonAfterAndXonCountsOnlyWithHandshake()
+        Peer = New Machine(9)
+        Dim cfg As ConfigFunctions = SerialConfig("M1", ConfigFunctions.PortTypes.Standard, 9)
+        cfg.Handshake = ConfigFunctions.HandshakeTypes.None
+        cfg.SendWithoutXonAfter = 4
+        cfg.Save()
+        Dim m1 As PortFunctions = StartServer(1)(0)
+
+        m1.Queue.Add(New Item(Program("O1000.NC", "O1000", "M30")), Item.QueueLocationTypes.Back)
+        Peer.Send(ChrW(17))
+        Thread.Sleep(2000)
+        Assert.Equal("", Peer.Text)
+        Assert.True(WaitFor(Function() Peer.Text.Contains("O1000" & vbCrLf & "M30"), 20), m1.ActivityLog)
+        Assert.Contains("Sending without XON (4 seconds elapsed)", m1.ActivityLog)
+        Assert.DoesNotContain("XON received", m1.ActivityLog)
+    End Sub
+
+    <Fact>
+    Public Sub DprntAppendCommandSavesLinesUntilCancelled()
+        Peer = New Machine(10)
+        Dim cfg As ConfigFunctions = SerialConfig("M1", ConfigFunctions.PortTypes.Standard, 10)
+        cfg.DprntAppendCommand = "(APPEND-"
+        cfg.Save()
+        Dim m1 As PortFunctions = StartServer(1)(0)
+
+        Peer.Send("(APPEND-PROBE.TXT)" & vbCrLf & "X1.0 Y2.0" & vbCrLf & "X3.0 Y4.0" & vbCrLf)
+        Dim saved As String = Path.Combine(RxFolder, "PROBE.TXT")
+        Assert.True(WaitFor(Function() File.Exists(saved) AndAlso File.ReadAllText(saved).Contains("X3.0"), 20), m1.ActivityLog)
+        Peer.Send("(APPEND-)" & vbCrLf & "X5.0" & vbCrLf)
+        Assert.True(WaitFor(Function() m1.ActivityLog.Contains("Append cancel command"), 20), m1.ActivityLog)
+        Thread.Sleep(500)
+        Assert.Equal("X1.0 Y2.0" & vbCrLf & "X3.0 Y4.0" & vbCrLf, File.ReadAllText(saved))
+
+        ' A name must stay inside the receive folder.
+        Dim append As Func(Of String, String) = Function(n) CStr(Rule(Nothing, GetType(PortRS232Common), "TrickleAppendPath", RxFolder, n))
+        Assert.Equal(RxFolder & "\PROBE.TXT", append("PROBE.TXT"))
+        Assert.Null(append("..\ESCAPE.TXT"))
+        Assert.Null(append(""))
+    End Sub
+
+    <Fact>
+    Public Sub ReceivedNamesFollowProgramIdAndAutoRename()
+        SerialConfig("M1", ConfigFunctions.PortTypes.Demo, 0).Save()
+        StartServer(1)
+        Dim port As Port = TestServer.ServerPort(Server, "M1")
+        Dim name As Func(Of String, String) = Function(n)
+                                                  Dim args As Object() = {n, True, True, ""}
+                                                  Rule(port, GetType(Port), "ValidateRxFilename", args)
+                                                  Return Path.GetFileName(CStr(args(0)).Replace("\", "/"))
+                                              End Function
+        port.Config.ReceiveFilenameSuffix = ".NC"
+        Assert.Equal("O100.NC", name("O100"))
+        File.WriteAllText(Path.Combine(RxFolder, "O100.NC"), "A")
+        port.Config.AutoRenameType = ConfigFunctions.AutoRenameTypes.None
+        Assert.Equal("O100.NC", name("O100"))
+        port.Config.AutoRenameType = ConfigFunctions.AutoRenameTypes.Increasing_REV
+        Assert.Equal("O100(REV 1).NC", name("O100"))
+        File.WriteAllText(Path.Combine(RxFolder, "O100(REV 1).NC"), "B")
+        Assert.Equal("O100(REV 2).NC", name("O100"))
+        port.Config.AutoRenameType = ConfigFunctions.AutoRenameTypes.Decreasing_REV
+        Assert.Equal("O100.NC", name("O100"))
+        Assert.Equal("A", File.ReadAllText(Path.Combine(RxFolder, "O100(REV 1).NC")))
+        Assert.Equal("B", File.ReadAllText(Path.Combine(RxFolder, "O100(REV 2).NC")))
+        port.Config.AutoRenameType = ConfigFunctions.AutoRenameTypes.BAK
+        File.WriteAllText(Path.Combine(RxFolder, "O100.NC"), "C")
+        Assert.Equal("O100.NC", name("O100"))
+        Assert.Equal("C", File.ReadAllText(Path.Combine(RxFolder, "O100.BAK")))
+        ' Separators and wildcards never reach the file name.
+        Assert.Equal("ab.NC", name("a*b?"))
+    End Sub
+
+    <Fact>
+    Public Sub RemoteCommandParameterIsCutFromTheLine()
+        SerialConfig("M1", ConfigFunctions.PortTypes.Demo, 0).Save()
+        StartServer(1)
+        Dim port As Port = TestServer.ServerPort(Server, "M1")
+        Dim match As Func(Of String, String, String) = Function(line, command)
+                                                           Dim args As Object() = {line, command, Nothing}
+                                                           Return If(CBool(Rule(port, GetType(Port), "ReceiveProcessMatch", args)), CStr(args(2)), Nothing)
+                                                       End Function
+        Assert.Equal("O1000", match("N10 (GET-O1000)", "(GET-"))
+        Assert.Equal("O1 (A)", match("GET-O1 (A)", "GET-"))
+        Assert.Equal("O1000", match("%(DNC-O1000" & ChrW(17) & ")", "(DNC-"))
+        Assert.Null(match("(PUT-O1)", "(GET-"))
+        Assert.Null(match("(GET-O1)", ""))
+        port.Config.RemoteCommandTruncate = "."
+        Assert.Equal("O1000", match("(GET-O1000.NC)", "(GET-"))
     End Sub
 End Class
