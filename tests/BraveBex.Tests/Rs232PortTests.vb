@@ -1,4 +1,5 @@
 Imports System.Text
+Imports System.Threading.Tasks
 Imports Item = EvdeVan.QueueFunctions.QueueListItem
 
 ' RS-232 ports (STANDARD, DIAGNOSTIC, DEMO) as Main loads them. The machine is the far end of a
@@ -329,5 +330,96 @@ Public Class Rs232PortTests
         Assert.Null(match("(GET-O1)", ""))
         port.Config.RemoteCommandTruncate = "."
         Assert.Equal("O1000", match("(GET-O1000.NC)", "(GET-"))
+    End Sub
+
+    <Fact>
+    Public Sub NetDprntExtensionConnectsKeepsAliveAndSavesLines()
+        Dim listener As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        listener.Start()
+        Try
+            Peer = New Machine(11)
+            Dim cfg As ConfigFunctions = SerialConfig("M1", ConfigFunctions.PortTypes.Standard, 11)
+            cfg.IpAddress = "127.0.0.1"
+            cfg.DprntTcpPort = CType(listener.LocalEndpoint, Net.IPEndPoint).Port
+            cfg.DprntAppendCommand = "APPEND-"
+            cfg.Save()
+            StartServer(1)
+            Dim accept As Task(Of Net.Sockets.TcpClient) = listener.AcceptTcpClientAsync
+            Assert.True(accept.Wait(20000), "no DPRNT connection")
+            Dim control As Net.Sockets.NetworkStream = accept.Result.GetStream
+            control.ReadTimeout = 20000
+            Assert.Equal(AscW(" "c), control.ReadByte)
+            Dim lines As Byte() = Encoding.ASCII.GetBytes("APPEND-DPRNT.TXT" & vbCrLf & "X1.5" & vbCrLf & "Y2.5" & vbCrLf)
+            control.Write(lines, 0, lines.Length)
+            Dim saved As String = Path.Combine(RxFolder, "DPRNT.TXT")
+            Assert.True(WaitFor(Function() File.Exists(saved), 20))
+            Assert.Equal("X1.5" & vbCrLf & "Y2.5" & vbCrLf, File.ReadAllText(saved))
+            accept.Result.Close()
+        Finally
+            listener.Stop()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ReceivedProgramIsMailedToTheConfiguredRecipient()
+        Dim listener As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        listener.Start()
+        Dim mail As New StringBuilder
+        ' A tiny SMTP server: one session, every command accepted, the DATA kept.
+        Dim smtp As Task = Task.Run(Sub()
+                                        Using c As Net.Sockets.TcpClient = listener.AcceptTcpClient, s As Net.Sockets.NetworkStream = c.GetStream
+                                            Dim r As New StreamReader(s), w As New StreamWriter(s) With {.AutoFlush = True, .NewLine = vbCrLf}
+                                            w.WriteLine("220 test")
+                                            Do
+                                                Dim line As String = r.ReadLine
+                                                If line Is Nothing Then Exit Do
+                                                If line.ToUpper.StartsWith("DATA") Then
+                                                    w.WriteLine("354 go")
+                                                    Do
+                                                        line = r.ReadLine
+                                                        If line Is Nothing OrElse line = "." Then Exit Do
+                                                        SyncLock mail
+                                                            mail.AppendLine(line)
+                                                        End SyncLock
+                                                    Loop
+                                                    w.WriteLine("250 ok")
+                                                ElseIf line.ToUpper.StartsWith("QUIT") Then
+                                                    w.WriteLine("221 bye")
+                                                    Exit Do
+                                                Else
+                                                    w.WriteLine("250 ok")
+                                                End If
+                                            Loop
+                                        End Using
+                                    End Sub)
+        Try
+            File.WriteAllLines(Path.Combine(ConfigFolder, "System.FWDNCSystemConfig"), {"SmtpServer=127.0.0.1", "SmtpTcpPort=" & CType(listener.LocalEndpoint, Net.IPEndPoint).Port, "SmtpReturnAddress=dnc@example.com"})
+            Dim cfg As ConfigFunctions = SerialConfig("DEMO1", ConfigFunctions.PortTypes.Demo, 0)
+            cfg.ReceiveNotificationRecipient = "shop@example.com"
+            cfg.Save()
+            Dim demo As PortFunctions = StartServer(1)(0)
+            demo.Receive("MAILED.NC")
+            Assert.True(WaitFor(Function() demo.ActivityLog.Contains("email notification sent"), 40), demo.ActivityLog)
+            Assert.True(smtp.Wait(10000))
+            Assert.Contains("received file", mail.ToString)
+            Assert.Contains("MAILED.NC", mail.ToString)
+            Assert.Contains("shop@example.com", mail.ToString)
+        Finally
+            listener.Stop()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub MoxaAndQuatechPortsLoadAndReportClosed()
+        SerialConfig("MOXA1", ConfigFunctions.PortTypes.Moxa_TCP, 0).Save()
+        SerialConfig("QUATECH1", ConfigFunctions.PortTypes.Quatech_TCP, 0).Save()
+        Server = TestServer.Start(Root)
+        TestServer.LicensePorts(Server, 2)
+        Assert.IsType(Of PortMoxaTcp)(TestServer.ServerPort(Server, "MOXA1"))
+        Assert.IsType(Of PortQuatechTcp)(TestServer.ServerPort(Server, "QUATECH1"))
+        Client = New Connection(Path.Combine(Root, "SHARED"), "tester", Nothing, True)
+        Assert.True(Client.Connect("pw"))
+        Assert.Equal({"MOXA1", "QUATECH1"}, Client.Ports.Select(Function(p) p.Config.Name))
+        Assert.True(WaitFor(Function() Client.Ports.All(Function(p) p.Status = PortFunctions.PortStatuses.Closed)))
     End Sub
 End Class
