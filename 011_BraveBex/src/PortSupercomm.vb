@@ -228,7 +228,8 @@ Friend Class PortSupercomm
             Exit Sub
         End If
         Dim s As String = "COM"
-        ' ComPort 3 gives "COM3", which is compared against upper-cased system names.
+        ' ComPort 3 gives "COM3", which is compared against upper-cased system names, or passes
+        ' when SUPERCOM_COM3 names an existing device (the stand-in's mapping; Mono lists /dev/tty*).
         Dim stsupercomPort As String = (s & CInt(Config.ComPort).ToString.Trim)
         For i As Integer = 0 To strSerialPorts.Length - 1
             If (strSerialPorts(i).ToUpper = stsupercomPort) OrElse IO.File.Exists(Environ("SUPERCOM_" & stsupercomPort)) Then
