@@ -126,7 +126,7 @@ Public Class Rs232PortTests
         Dim cfg As ConfigFunctions = SerialConfig("M1", ConfigFunctions.PortTypes.Standard, 5)
         cfg.Leader = "<18>"
         cfg.Trailer = "<20>"
-        cfg.EOB = "<13><10>"
+        cfg.EOB = "<10>"
         cfg.Save()
         Dim m1 As PortFunctions = StartServer(1)(0)
 
@@ -135,7 +135,7 @@ Public Class Rs232PortTests
         Assert.Equal("", Peer.Text)
         Peer.Send(ChrW(17))
         Assert.True(WaitFor(Function() Peer.Text.Contains(ChrW(20)), 30), m1.ActivityLog & "|" & Peer.Text)
-        Assert.Equal(ChrW(18) & "%" & vbCrLf & "O1000" & vbCrLf & "G0 X1" & vbCrLf & "M30" & vbCrLf & "%" & vbCrLf & ChrW(20), Peer.Text)
+        Assert.Equal(ChrW(18) & "%" & vbLf & "O1000" & vbLf & "G0 X1" & vbLf & "M30" & vbLf & "%" & vbLf & ChrW(20), Peer.Text)
 
         Assert.True(WaitFor(Function() m1.Status = PortFunctions.PortStatuses.Idle, 20))
         Peer.Send("%" & vbCrLf & "O2000 (PART)" & vbCrLf & "G1 X2" & vbCrLf & "M30" & vbCrLf & "%" & vbCrLf)
