@@ -13,6 +13,8 @@ Public Class Connection
 
     ''' <summary>The server keeps the web client's slot under this id.</summary>
     Private Const WebClientID As Integer = 99999999
+    ' One generator for all connections: two made in the same clock tick get different ids.
+    Private Shared ReadOnly IdGenerator As New Random
 
     Private cfgSharedFolder As String
     Private cfgMessagesFolder As String
@@ -37,7 +39,9 @@ Public Class Connection
         cfgMessagesFolder = inSharedFolder & "MESSAGES\"
         cfgDncUser = If(inDncUser, "")
         cfgWindowsUser = If(inWindowsUser, Environment.UserName)
-        cfgID = If(inDesktopClient, New Random().Next(1, WebClientID), WebClientID)
+        SyncLock IdGenerator
+            cfgID = If(inDesktopClient, IdGenerator.Next(1, WebClientID), WebClientID)
+        End SyncLock
     End Sub
 
     Public ReadOnly Property IsConnected As Boolean

@@ -288,7 +288,11 @@ namespace SYRAVIO.Comm
 			byte[] buf = new byte[4096];
 			int n = 0;
 			if (m_Serial != null)
-				n = m_Serial.Read(buf, 0, Math.Min(buf.Length, m_Serial.BytesToRead));
+			{
+				// Mono's SerialPort.Read waits for data even when none is there.
+				if (m_Serial.BytesToRead > 0)
+					n = m_Serial.Read(buf, 0, Math.Min(buf.Length, m_Serial.BytesToRead));
+			}
 			else if (m_Device != null)
 				n = m_Device.Read(buf, 0, buf.Length);
 			else if (m_Tcp != null && m_Tcp.Available > 0)
@@ -375,14 +379,18 @@ namespace SYRAVIO.Comm
 		private void Close()
 		{
 			Connect = false;
-			if (m_Serial != null)
-				m_Serial.Close();
-			if (m_Device != null)
-				m_Device.Close();
-			m_Serial = null;
-			m_Device = null;
-			m_Rx.Clear();
-			m_Open = false;
+			// Under the lock that Poll runs in, so a read on another thread never meets a closed port.
+			lock (m_Rx)
+			{
+				if (m_Serial != null)
+					m_Serial.Close();
+				if (m_Device != null)
+					m_Device.Close();
+				m_Serial = null;
+				m_Device = null;
+				m_Rx.Clear();
+				m_Open = false;
+			}
 		}
 	}
 }

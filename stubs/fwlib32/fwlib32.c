@@ -11,6 +11,7 @@
 #include <ctype.h>
 #include <dirent.h>
 #include <stdio.h>
+#include <pthread.h>
 #include <stdlib.h>
 #include <string.h>
 #include <sys/stat.h>
@@ -110,21 +111,26 @@ static int progname(const char *t, char *name) {
     return (k && !strchr(name, '/')) ? 0 : -1;
 }
 
+static pthread_mutex_t slots = PTHREAD_MUTEX_INITIALIZER;
+
 short cnc_allclibhndl3(const char *ip, short port, int timeout, int *h) {
     const char *r = getenv("FOCAS_STANDIN_ROOT"); char p[PLEN];
     (void)timeout;
     snprintf(p, PLEN, "%s/%s_%u", r ? r : ".", ip ? ip : "", (unsigned short)port);
     lasterr = -16;
     if (!isdir(p)) return -16;               /* nothing listens there: refused */
+    pthread_mutex_lock(&slots);              /* each port connects from its own thread */
     for (int i = 0; i < MAXH; i++) if (!ses[i].used) {
         SESSION *s = &ses[i];
         memset(s, 0, sizeof *s); s->used = 1; s->path_no = 1;
+        pthread_mutex_unlock(&slots);
         snprintf(s->root, PLEN, "%s", p);
         snprintf(p, PLEN, "%s/CNC_MEM", s->root); s->s30 = isdir(p);
         if (s->s30) setpathdirs(s);
         *h = i + 1; lasterr = 0;
         return 0;
     }
+    pthread_mutex_unlock(&slots);
     return -8;
 }
 

@@ -11,6 +11,7 @@
 #include <arpa/inet.h>
 #include <dirent.h>
 #include <stdio.h>
+#include <pthread.h>
 #include <stdlib.h>
 #include <string.h>
 #include <sys/socket.h>
@@ -107,7 +108,14 @@ static int copy(const char *from, const char *to) {
     return r;
 }
 
-int HN_SetConfig(int Com, const unsigned char *cfg) { (void)cfg; return bind_com(Com); }
+static pthread_mutex_t binding = PTHREAD_MUTEX_INITIALIZER;
+
+/* each port connects from its own thread: one binding at a time */
+int HN_SetConfig(int Com, const unsigned char *cfg) {
+    int r; (void)cfg;
+    pthread_mutex_lock(&binding); r = bind_com(Com); pthread_mutex_unlock(&binding);
+    return r;
+}
 
 int HN_SetBufferSize(int Com, int size) { char f[PLEN]; (void)size; return control(Com, f) ? HN_ERR_NO_RESPONSE : 0; }
 
