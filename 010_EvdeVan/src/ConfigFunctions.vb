@@ -79,7 +79,6 @@ Public Class ConfigFunctions
         RTS_CTS = 2
         Both = 3
         XModem = 4
-        Ctsrts_No_Parity = 5
     End Enum
     Enum HwHandshakeTypes As Short
         RTS_CTS = 0
@@ -221,9 +220,9 @@ Public Class ConfigFunctions
         Get
             If cfgSettingArray(1).Trim = "STANDARD" Then
                 Return PortTypes.Standard
-            ElseIf cfgSettingArray(1).Trim = "MOXA" Then
+            ElseIf cfgSettingArray(1).Trim = "MOXA_TCP" Then
                 Return PortTypes.Moxa_TCP
-            ElseIf cfgSettingArray(1).Trim = "QUATECH" Then
+            ElseIf cfgSettingArray(1).Trim = "QUATECH_TCP" Then
                 Return PortTypes.Quatech_TCP
             ElseIf cfgSettingArray(1).Trim = "FTP SERVER" Then
                 Return PortTypes.FTP_Server
@@ -253,9 +252,9 @@ Public Class ConfigFunctions
             If value = PortTypes.Standard Then
                 cfgSettingArray(1) = "STANDARD"
             ElseIf value = PortTypes.Moxa_TCP Then
-                cfgSettingArray(1) = "MOXA"
+                cfgSettingArray(1) = "MOXA_TCP"
             ElseIf value = PortTypes.Quatech_TCP Then
-                cfgSettingArray(1) = "QUATECH"
+                cfgSettingArray(1) = "QUATECH_TCP"
             ElseIf value = PortTypes.FTP_Server Then
                 cfgSettingArray(1) = "FTP SERVER"
             ElseIf value = PortTypes.FTP_Client Then

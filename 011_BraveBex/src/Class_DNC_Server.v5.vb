@@ -1966,11 +1966,11 @@ Public Class Main
 
                 stPorts(inIndex) = New PortSupercomm(stServer, inName, sa)
 
-            ElseIf sa(1).ToUpper = "MOXA" Then
+            ElseIf sa(1).ToUpper = "MOXA_TCP" Then
 
                 stPorts(inIndex) = New PortMoxaTcp(stServer, inName, sa)
 
-            ElseIf sa(1).ToUpper = "QUATECH" Then
+            ElseIf sa(1).ToUpper = "QUATECH_TCP" Then
 
                 stPorts(inIndex) = New PortQuatechTcp(stServer, inName, sa)
 

@@ -346,7 +346,7 @@ Class PortFOCAS
     End Sub
     Public Overrides Sub Reset()
         Try
-            If Config.IpAddress <> "" AndAlso Config.TcpPort > 0 AndAlso My.Computer.Network.Ping(Config.IpAddress) = True Then
+            If My.Computer.Network.Ping(Config.IpAddress) = True Then
                 UpdateStatusFile(PortStates.Idle, "", 0, 0)
             Else
                 UpdateStatusFile(PortStates.Closed, "", 0, 0)

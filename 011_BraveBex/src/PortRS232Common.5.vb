@@ -171,7 +171,7 @@ Partial Friend MustInherit Class PortRS232Common
             End If
             ' If it's a drip feed then don't advance (delete) the item from the Queue
             If Not objQueueCommand(0).Type = QueueFunctions.QueueListItem.QueueTypes.DNC_Loop Then
-                ' Only DripFeed stays queued. BinaryDripFeed items are advanced like normal sends,
+                ' Only DNC_Loop stays queued. DNC_Once items are advanced like normal sends,
                 ' though blnIsDripFeed is still set for them.
                 Me.Queue.Advance(True)
             End If

@@ -406,7 +406,7 @@ Partial Friend MustInherit Class PortRS232Common
             End If
         Else
             ' With CTS/RTS handshake, trickle starts whenever CTS is up and the queue has items.
-            If stHandshake2 = EvdeVan.ConfigFunctions.HandshakeTypes.Ctsrts_No_Parity Then
+            If stHandshake2 = EvdeVan.ConfigFunctions.HandshakeTypes.RTS_CTS Then
                 LocalStartTrickle = False
                 If Me.CTS = True Then
                     If Me.Queue.Items IsNot Nothing Then
