@@ -197,14 +197,17 @@ Partial Friend MustInherit Class Port
     End Sub
 
     ''' <summary>
-    ''' The flag is set before the launched check. That way a loop already running picks up this
-    ''' change on its next pass, and no second worker starts.
+    ''' The flag is set before the launched check, in one locked step with it; the launched flag is
+    ''' reset under the same lock only when no change came in during the pass. That way a loop
+    ''' already running picks up this change on its next pass, and no second worker starts.
     ''' </summary>
     Private Sub QueueChangedThreadSub()
         Dim stThisFunctionCall As String = Now.ToString("yyyyMMddHHmmss.fff")
-        stQueueChanged = True
-        If stQueueThreadLaunched = True Then Exit Sub
-        stQueueThreadLaunched = True
+        SyncLock stQueueThreadLock
+            stQueueChanged = True
+            If stQueueThreadLaunched = True Then Exit Sub
+            stQueueThreadLaunched = True
+        End SyncLock
         Do While stQueueChanged = True
             stQueueChanged = False
             Try
@@ -228,6 +231,9 @@ Partial Friend MustInherit Class Port
             Catch ex As Exception
                 AddLogEntry("QueueChanged2 exception: " & ex.Message)
             End Try
+            SyncLock stQueueThreadLock
+                If stQueueChanged = False Then stQueueThreadLaunched = False : Exit Sub
+            End SyncLock
         Loop
         stQueueThreadLaunched = False
     End Sub

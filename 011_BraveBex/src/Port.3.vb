@@ -482,6 +482,8 @@ Partial Friend MustInherit Class Port
         Return ""
     End Function
     Private Sub AutoQueue(inName As String, inFullPath As String)
+        ' One file at a time: the watcher raises its events on more than one thread at once.
+        SyncLock stAutoQueueLock
         ' Files dropped while the port is disabled are left in the watched folder.
         If stPortEnabled = True Then
             Thread.Sleep(250)
@@ -520,7 +522,7 @@ Partial Friend MustInherit Class Port
                 Else
                     For Each QueueScan In AutoQueueFiles
                         Dim MasterScan As String = QueueScan
-                        Do Until QueueScan.Contains("\") = False
+                        Do Until QueueScan.Contains("\") = False And QueueScan.Contains("/") = False
                             QueueScan = QueueScan.Substring(1)
                         Loop
 
@@ -543,6 +545,7 @@ Partial Friend MustInherit Class Port
 
             End Try
         End If
+        End SyncLock
     End Sub
     Private Sub AutoQueueWatcher_Changed(sender As Object, e As IO.FileSystemEventArgs) Handles AutoQueueWatcher.Changed
         AutoQueue(e.Name, e.FullPath)

@@ -50,6 +50,8 @@ Partial Friend MustInherit Class Port
     Protected WorkThread As Thread
     Private QueueChangedThread As Thread
     Private stQueueChanged As Boolean = False
+    Private stQueueThreadLock As New Object
+    Private stAutoQueueLock As New Object
     Private stLastQueueCheck As Date = Now
     Friend stPendingStatus As StatusFileStruct = New StatusFileStruct(Nothing, Nothing)
     Private WithEvents TxTimer As System.Timers.Timer = New System.Timers.Timer(1)
@@ -190,9 +192,9 @@ Partial Friend MustInherit Class Port
             If MyFiles.Count < 1 Then Exit Sub
             Dim sFilename As String
             For Each instance As String In MyFiles
-                ' This keeps only the text after the last backslash. A path with no backslash is
+                ' This keeps only the text after the last backslash or slash. A path with neither is
                 ' passed through whole.
-                sFilename = instance.Substring(instance.LastIndexOf("\") + 1)
+                sFilename = instance.Substring(instance.LastIndexOfAny(New Char() {"\"c, "/"c}) + 1)
                 AutoQueue(sFilename, instance)
             Next
             ' The watcher is rebuilt after every file has been queued.
