@@ -48,6 +48,7 @@ namespace SYRAVIO.Comm
 		private bool m_Open;
 		private bool m_Rts;
 		private bool m_Dtr;
+		private bool m_XoffHeld;
 		private Handshaking m_Handshaking = Handshaking.none;
 		private string m_Settings = "9600,N,8,1";
 
@@ -273,6 +274,15 @@ namespace SYRAVIO.Comm
 					m_Serial.Write(data, 0, data.Length);
 				else if (m_Device != null)
 				{
+					// Output waits here while an XOFF holds it (see Poll).
+					lock (m_Rx)
+						Poll();
+					while (m_XoffHeld)
+					{
+						System.Threading.Thread.Sleep(10);
+						lock (m_Rx)
+							Poll();
+					}
 					m_Device.Write(data, 0, data.Length);
 					m_Device.Flush();
 				}
@@ -298,7 +308,12 @@ namespace SYRAVIO.Comm
 			else if (m_Tcp != null && m_Tcp.Available > 0)
 				n = m_Tcp.GetStream().Read(buf, 0, Math.Min(buf.Length, m_Tcp.Available));
 			for (int i = 0; i < n; i++)
+			{
 				m_Rx.Add(buf[i]);
+				// SerialPort keeps XON/XOFF itself; on the stream fallback a DC3 holds output until a DC1.
+				if (m_Device != null && (m_Handshaking & Handshaking.usexoff) != 0 && (buf[i] == 0x13 || buf[i] == 0x11))
+					m_XoffHeld = buf[i] == 0x13;
+			}
 		}
 
 		private string DevicePath()
@@ -389,6 +404,7 @@ namespace SYRAVIO.Comm
 				m_Serial = null;
 				m_Device = null;
 				m_Rx.Clear();
+				m_XoffHeld = false;
 				m_Open = false;
 			}
 		}
