@@ -141,6 +141,8 @@ Public Class frmMain
 
         End Try
 
+        NotifyIcon1.Visible = False
+        NotifyIcon1.Dispose()
         Me.Close()
 
     End Sub
