@@ -71,7 +71,8 @@ Public Class FWDncClientMaster
         If Not Uri.TryCreate(url.Trim, UriKind.RelativeOrAbsolute, parsed) Then
             Return False
         End If
-        If Not parsed.IsAbsoluteUri Then
+        ' A site path (one leading slash) is relative, though Mono reads it as a file:// URI.
+        If Not parsed.IsAbsoluteUri OrElse url.Trim Like "/[!/\]*" Then
             Return True
         End If
         Return parsed.Scheme = Uri.UriSchemeHttp OrElse parsed.Scheme = Uri.UriSchemeHttps

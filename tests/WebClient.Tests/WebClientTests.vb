@@ -66,6 +66,8 @@ Public Class WebClientTests
     Public Sub ReturnParameterIsUsedOnlyWhenAllowed()
         Assert.Equal("https://mon.example/ui?CNC=M1", New TestMaster().Load("http://h/Default.aspx?LOCKED=TRUE&CNC=M1&RETURN=https%3A%2F%2Fmon.example%2Fui%3FCNC%3DM1").NavigateUrl)
         Assert.Equal("http://h/mdi/tabletui.aspx?CNC=M1", New TestMaster().Load("http://h/Default.aspx?LOCKED=TRUE&CNC=M1&RETURN=javascript%3Aalert(1)").NavigateUrl)
+        Assert.Equal("/mon/x.aspx", New TestMaster().Load("http://h/Default.aspx?LOCKED=TRUE&CNC=M1&RETURN=%2Fmon%2Fx.aspx").NavigateUrl)
+        Assert.Equal("http://h/mdi/tabletui.aspx?CNC=M1", New TestMaster().Load("http://h/Default.aspx?LOCKED=TRUE&CNC=M1&RETURN=%2F%2Fevil.example%2Fx").NavigateUrl)
     End Sub
 
     <Fact>
