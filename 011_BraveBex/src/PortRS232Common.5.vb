@@ -133,6 +133,18 @@ Partial Friend MustInherit Class PortRS232Common
                 Exit Sub
             End If
 
+            ' A name ending in one of BinaryFileExtensions (matched as the binary receive matches
+            ' them) is left queued for WorkSubSendingBinary.
+            If Config.BinaryFileExtensions IsNot Nothing Then
+                For Each f As String In Config.BinaryFileExtensions
+                    If f.Trim.Length > 0 AndAlso objQueueCommand(0).FullPath.ToUpper.EndsWith(f.Trim.ToUpper) Then
+                        tmeStaleDate = Date.MinValue
+                        Me.CurrentState = PortStates.Sending_Binary
+                        Exit Sub
+                    End If
+                Next
+            End If
+
             strBlockEnd = ""
             blnFirstBlock = True
             strLineSeparator = Config.EOB(True)
@@ -447,8 +459,96 @@ Partial Friend MustInherit Class PortRS232Common
         End If
     End Sub
 
+    ''' <summary>
+    ''' Mirror of WorkSubReceivingBinary for a queue item that WorkSubSending left for it: the file's
+    ''' bytes go out unchanged (no line handling, leader or trailer) at 8 data bits and no parity, one
+    ''' block per call. The backup parity and data bits are taken from Config when a file starts.
+    ''' </summary>
     Private Sub WorkSubSendingBinary()
-        Thread.Sleep(250)
+        Static SendData() As Byte = Nothing
+        Static SendCount As Integer = 0
+        Static SourceFile As String = ""
+        Static BackupParity As ConfigFunctions.ParityTypes = Config.Parity
+        Static BackupDatabits As Integer = Config.DataBits
+
+        If internalStateCommand = StateCommandTypes.ClosePort Then
+            ' STOP
+            CurrentState = PortStates.Closing
+
+            ' Restore the parameters to their original state
+            Parity = BackupParity
+            DataBits = BackupDatabits
+            SendData = Nothing
+
+            Exit Sub
+
+        ElseIf internalStateCommand = StateCommandTypes.Reset Then
+            ' RESET
+            CurrentState = PortStates.Idle
+
+            ' Drop the bytes not yet handed to the driver, then restore the parameters
+            Flush()
+            Parity = BackupParity
+            DataBits = BackupDatabits
+            SendData = Nothing
+
+            Exit Sub
+
+        Else
+            internalStateCommand = Nothing
+
+        End If
+
+        ' An unset SendData marks a new file. The queue item is advanced when it is taken, as the
+        ' text sender does.
+        If SendData Is Nothing Then
+            '  Initialization
+            Dim objQueueCommand As QueueFunctions.QueueListItem() = Queue.Items
+            If objQueueCommand Is Nothing OrElse objQueueCommand.Length = 0 Then
+                CurrentState = PortStates.Idle
+                Exit Sub
+            End If
+            SourceFile = objQueueCommand(0).FullPath.Replace("%HOLDING%", Me.ServerInfo.ServerRoot & "SHARED\HOLDING")
+            Me.Queue.Advance(True)
+            Try
+                SendData = My.Computer.FileSystem.ReadAllBytes(SourceFile)
+            Catch ex As Exception
+                AddLogEntry("Error opening data stream: " & ex.Message)
+                CurrentState = PortStates.Idle
+                Exit Sub
+            End Try
+            SendCount = 0
+            BackupParity = Config.Parity
+            BackupDatabits = Config.DataBits
+            ' Set all port parameters to allow for true binary data - no parity and 8 bits
+            Parity = ConfigFunctions.ParityTypes.None
+            DataBits = 8
+            AddLogEntry("Sending file (binary): " & SourceFile)
+        End If
+
+        If SendCount < SendData.Length Then
+            ' Latin-1 maps bytes 00-FF to characters 0-255 one to one, and TxData passes them on
+            ' as such. TxData takes nothing while the previous block is still pending.
+            Dim strBlock As String = System.Text.Encoding.GetEncoding(28591).GetString(SendData, SendCount, Math.Min(512, SendData.Length - SendCount))
+            Dim intSent As Integer = TxData(strBlock)
+            If intSent > 0 Then
+                SendCount += intSent
+                UpdateStatusFile(PortStates.Sending_Binary, SourceFile, SendCount, SendData.Length)
+            Else
+                Thread.Sleep(50)
+            End If
+        Else
+            ' The last bytes leave the port before its parameters change back
+            WaitForTx(15000, True)
+            AddLogEntry("Send completed")
+            SendData = Nothing
+            SourceFile = ""
+            CurrentState = PortStates.Idle
+
+            ' Restore the parameters to their original state
+            Parity = BackupParity
+            DataBits = BackupDatabits
+        End If
     End Sub
 
 End Class
