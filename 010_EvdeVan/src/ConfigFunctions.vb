@@ -2931,6 +2931,7 @@ Public Class ConfigFunctions
     Private Function ParseString(ByVal inString As String,
                                  Optional ByVal inDefault As String = "") As String
         Try
+            If inString = "" Then Return inDefault
             Dim outString As String = inString
             For i As Integer = 0 To 255
                 If i < 10 Then
