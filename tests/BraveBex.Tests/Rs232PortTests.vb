@@ -145,6 +145,65 @@ Public Class Rs232PortTests
     End Sub
 
     <Fact>
+    Public Sub StandardPortSendsQueuedBinaryFileByteForByte()
+        Peer = New Machine(12)
+        Dim cfg As ConfigFunctions = SerialConfig("M1", ConfigFunctions.PortTypes.Standard, 12)
+        cfg.BinaryFileExtensions = {".BIN"}
+        cfg.Save()
+        Dim m1 As PortFunctions = StartServer(1)(0)
+        Dim data As Byte() = Enumerable.Range(0, 256).Select(Function(i) CByte(i)).ToArray
+        File.WriteAllBytes(Path.Combine(TxFolder, "ALL256.BIN"), data)
+
+        m1.Queue.Add(New Item(Path.Combine(TxFolder, "ALL256.BIN")), Item.QueueLocationTypes.Back)
+        Peer.Send(ChrW(17))
+        Assert.True(WaitFor(Function() Peer.Text.Length >= 256 AndAlso m1.Status = PortFunctions.PortStatuses.Idle, 30), m1.ActivityLog)
+        Assert.Equal(data, Encoding.GetEncoding(28591).GetBytes(Peer.Text))
+    End Sub
+
+    <Fact>
+    Public Sub DripFeedPausesOnXoffAndCompletesAfterXon()
+        Peer = New Machine(14)
+        SerialConfig("M1", ConfigFunctions.PortTypes.Standard, 14).Save()
+        Dim m1 As PortFunctions = StartServer(1)(0)
+        Dim lines As String() = Enumerable.Range(1, 1500).Select(Function(i) $"N{i} G1 X{i}.0").ToArray
+
+        m1.Queue.Add(New Item(Program("O1000.NC", lines), Item.QueueTypes.DNC_Once), Item.QueueLocationTypes.Back)
+        Peer.Send(ChrW(17))
+        Assert.True(WaitFor(Function() Peer.Text.Length > 4000, 30), m1.ActivityLog)
+        Peer.Send(ChrW(19))
+        Thread.Sleep(500)
+        Dim held As Integer = Peer.Text.Length
+        Thread.Sleep(2000)
+        Assert.Equal(held, Peer.Text.Length)
+        Peer.Send(ChrW(17))
+        Assert.True(WaitFor(Function() Peer.Text.Contains(String.Join(vbCrLf, lines) & vbCrLf), 30), m1.ActivityLog)
+    End Sub
+
+    <Fact>
+    Public Sub ProgramsDroppedIntoTheAutoQueueFolderAreQueuedAndSent()
+        Peer = New Machine(15)
+        Dim drop As String = Path.Combine(Root, "AQ")
+        Directory.CreateDirectory(drop)
+        Dim cfg As ConfigFunctions = SerialConfig("M1", ConfigFunctions.PortTypes.Standard, 15)
+        cfg.AutoQueueDirectory = drop
+        cfg.Save()
+        File.WriteAllText(Path.Combine(drop, "O5001.NC"), "O5001" & vbCrLf & "M30" & vbCrLf)
+        Dim m1 As PortFunctions = StartServer(1)(0)
+        File.WriteAllText(Path.Combine(drop, "O5002.NC"), "O5002" & vbCrLf & "M30" & vbCrLf)
+
+        ' The one from before the start is taken by the server's 20 s check, under its own name.
+        Dim queued As Func(Of String()) = Function() Directory.GetFiles(Path.Combine(Root, "SHARED", "QUEUES"), "*.AUTOQUEUE").Select(Function(f) Path.GetFileName(f).Substring(0, 8)).OrderBy(Function(n) n).ToArray
+        Assert.True(WaitFor(Function() queued().SequenceEqual({"O5001.NC", "O5002.NC"}), 40), m1.ActivityLog)
+        Assert.Empty(Directory.GetDirectories(Path.Combine(Root, "SHARED", "QUEUES")))
+        For Each sent As Integer In {1, 2}
+            Peer.Send(ChrW(17))
+            Assert.True(WaitFor(Function() Peer.Text.Split({"M30"}, StringSplitOptions.None).Length > sent AndAlso m1.Status = PortFunctions.PortStatuses.Idle, 30), m1.ActivityLog)
+        Next
+        Assert.Contains("O5001" & vbCrLf & "M30", Peer.Text)
+        Assert.Contains("O5002" & vbCrLf & "M30", Peer.Text)
+    End Sub
+
+    <Fact>
     Public Sub DiagnosticPortSendsAndReceivesAndLogsRawTraffic()
         Peer = New Machine(6)
         SerialConfig("D1", ConfigFunctions.PortTypes.Diagnostic, 6).Save()
@@ -208,6 +267,14 @@ Public Class Rs232PortTests
             Assert.True(WaitFor(Function() m1.Status = PortFunctions.PortStatuses.Idle, 20))
             File.WriteAllText(Path.Combine(Root, "SHARED", "CONFIGURATIONS", "M1.FWDNCLog"), "")
         Next
+
+        ' A missing program: the machine gets the default file-not-found notice.
+        Peer.Send("(GET-O9999)" & vbCrLf)
+        Assert.True(WaitFor(Function() m1.ActivityLog.Contains("Requested file not found"), 20), m1.ActivityLog)
+        Thread.Sleep(500)
+        Peer.Send(ChrW(17))
+        Assert.True(WaitFor(Function() Peer.Text.Contains("O5555(FILE NOT FOUND)" & vbCrLf & "(DELETE THIS PROGRAM BEFORE TRYING AGAIN)"), 20), m1.ActivityLog & "|" & Peer.Text)
+        Assert.True(WaitFor(Function() m1.Status = PortFunctions.PortStatuses.Idle, 20))
 
         ' PUT names the file the machine punches next.
         Peer.Send("(PUT-P77)" & vbCrLf)
