@@ -182,11 +182,11 @@ Class PortFtpClient : Inherits Port
             Else
                 Client = New FluentFTP.FtpClient(Config.IpAddress)
             End If
-            If Config.FtpClientPassive Then Client.DataConnectionType = FluentFTP.FtpDataConnectionType.AutoPassive
+            If Config.FtpClientPassive Then Client.Config.DataConnectionType = FluentFTP.FtpDataConnectionType.AutoPassive
             If binary Then
-                Client.DownloadDataType = FluentFTP.FtpDataType.Binary
+                Client.Config.DownloadDataType = FluentFTP.FtpDataType.Binary
             Else
-                Client.DownloadDataType = FluentFTP.FtpDataType.ASCII
+                Client.Config.DownloadDataType = FluentFTP.FtpDataType.ASCII
             End If
             Client.Connect()
             If Client.IsConnected = True Then
@@ -385,17 +385,17 @@ Class PortFtpClient : Inherits Port
                     Else
                         Client = New FluentFTP.FtpClient(Config.IpAddress)
                     End If
-                    If Config.FtpClientPassive Then Client.DataConnectionType = FluentFTP.FtpDataConnectionType.AutoPassive
+                    If Config.FtpClientPassive Then Client.Config.DataConnectionType = FluentFTP.FtpDataConnectionType.AutoPassive
                     Client.Connect()
                     If Client.IsConnected = True Then
                         ' Reset to ASCII on every connection before the extension check, so an
                         ' earlier binary item does not carry over.
-                        Client.UploadDataType = FluentFTP.FtpDataType.ASCII
+                        Client.Config.UploadDataType = FluentFTP.FtpDataType.ASCII
                         Dim BinaryFileExtensions() As String = Config.BinaryFileExtensions
                         If BinaryFileExtensions IsNot Nothing Then
                             For e = 0 To BinaryFileExtensions.Length - 1
                                 If BinaryFileExtensions(e).Trim.Length > 0 AndAlso QueueItems(i).FileName.ToUpper.EndsWith(BinaryFileExtensions(e).Trim.ToUpper) = True Then
-                                    Client.UploadDataType = FluentFTP.FtpDataType.Binary
+                                    Client.Config.UploadDataType = FluentFTP.FtpDataType.Binary
                                     Exit For
                                 End If
                             Next
@@ -556,7 +556,7 @@ Class PortFtpClient : Inherits Port
             If DirectoryList Is Nothing Then Return Nothing
             Dim FileList As String() = Nothing
             For i = 0 To DirectoryList.Length - 1
-                If DirectoryList(i).Type = FluentFTP.FtpFileSystemObjectType.File Then
+                If DirectoryList(i).Type = FluentFTP.FtpObjectType.File Then
                     If FileList Is Nothing Then
                         FileList = {DirectoryList(i).Name}
                     Else
