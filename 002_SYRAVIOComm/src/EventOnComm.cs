@@ -155,20 +155,15 @@ namespace SYRAVIO.Comm
 					{
 						stUseCount -= 1;
 					}
-					// Teardown runs only when the shared count reaches zero, and then only for
-					// this instance's port.
-					if (stUseCount == 0)
+					// Each instance unhooks its own port; the shared callback stays for the others.
+					if (SuperCom.ComValid(m_CommId) == 1)
 					{
-						// there are no user events remaining, so disconnect all and remove proc for all...
-
-						if (SuperCom.ComValid(m_CommId) == 1)
-						{
-							SuperCom.ComGetSetEventProc(m_CommId, cbPrevUserEventProc);
-							SuperCom.ComDelegate(m_CommId, 
-								(1 | SuperCom.ExtraBitsForDelegates),
-								IntPtr.Zero, IntPtr.Zero);
-						}
+						SuperCom.ComGetSetEventProc(m_CommId, cbPrevUserEventProc);
+						SuperCom.ComDelegate(m_CommId, 
+							(1 | SuperCom.ExtraBitsForDelegates),
+							IntPtr.Zero, IntPtr.Zero);
 					}
+					stEvArray[m_CommId] = null;
 					// Cleared even when the port is no longer valid, so ReConnectEvent can
 					// register again.
 					m_UserEventProc = IntPtr.Zero;
