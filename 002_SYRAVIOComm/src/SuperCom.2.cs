@@ -104,11 +104,11 @@ namespace SYRAVIO.Comm {
                 TSOCKETPARAMS Config = new TSOCKETPARAMS();
                 Config.szIP = new byte[64]; // [64]
                 Config.wFlags = (short)SCOM_CFG.FLAG_CONFIG_IP;
-                // Reports true whenever the IP config query succeeds; the values returned in
-                // Config are not examined.
+                // Reports true only when the IP config query succeeds and the port type is a
+                // TCP server.
                 if (SuperCom.TRUE == SuperCom.ComGetSetConfig(Com, ref Config))
                 {
-                    bIsServer = true;
+                    bIsServer = (GetComType(Com) == (int)SCOM_DEV.SCOM_DEV_TCPSERVER);
                 }
             }
             return bIsServer;
@@ -247,10 +247,10 @@ namespace SYRAVIO.Comm {
 
         public static Boolean SCOM_DP_FAILED(int retcode)
         {
-            // Returns true when either half word equals SCOM_NO_ERROR; SCOM_DP_OK is its negation,
-            // so callers must read both with that in mind.
-            if (((LOWORD(retcode)) == (int)SCOM_ERR.SCOM_NO_ERROR) ||
-                ((HIWORD(retcode)) == (int)SCOM_ERR.SCOM_NO_ERROR))
+            // Returns true when either half word differs from SCOM_NO_ERROR; SCOM_DP_OK is its
+            // negation.
+            if (((LOWORD(retcode)) != (int)SCOM_ERR.SCOM_NO_ERROR) ||
+                ((HIWORD(retcode)) != (int)SCOM_ERR.SCOM_NO_ERROR))
                 return true;
             return false;
         }
