@@ -430,10 +430,24 @@ namespace SYRAVIO.Comm
                     // null Buffer.
                     if (BitsSet(Config.dwEvents, SuperCom.P3964.EV_3964_JOB) && Config.pJobData != IntPtr.Zero)
                     {
-                        // Marshal.PtrToStructure cannot fill the managed byte[] Buffer field from
-                        // native memory, so the payload is copied byte by byte afterwards from the
-                        // offset that field holds in the managed layout.
-                        JobData = (TJOB3964RK512)Marshal.PtrToStructure(Config.pJobData, typeof(TJOB3964RK512));
+                        // The managed byte[] Buffer field cannot be marshalled, so the header
+                        // fields are read one by one at their fixed offsets and the payload is
+                        // copied byte by byte afterwards from the offset that field holds in the
+                        // managed layout.
+                        JobData = new TJOB3964RK512();
+                        JobData.dwStructSize = Marshal.ReadInt32(Config.pJobData, 0);
+                        JobData.Com = Marshal.ReadInt32(Config.pJobData, 4);
+                        JobData.dwType = Marshal.ReadInt32(Config.pJobData, 8);
+                        JobData.dwAddress = Marshal.ReadInt32(Config.pJobData, 12);
+                        JobData.dwSize = Marshal.ReadInt32(Config.pJobData, 16);
+                        JobData.b3964Last = Marshal.ReadInt32(Config.pJobData, 20);
+                        JobData.bDK3964R = Marshal.ReadInt32(Config.pJobData, 24);
+                        JobData.bMaster = Marshal.ReadInt32(Config.pJobData, 28);
+                        JobData.dwJobAction = Marshal.ReadInt32(Config.pJobData, 32);
+                        JobData.dwStatus = Marshal.ReadInt32(Config.pJobData, 36);
+                        JobData.ErrorCode = Marshal.ReadInt32(Config.pJobData, 40);
+                        JobData.dwRes1 = Marshal.ReadInt32(Config.pJobData, 44);
+                        JobData.dwRes2 = Marshal.ReadInt32(Config.pJobData, 48);
                         if (JobData.dwSize > 0)
                         {
                             JobData.Buffer = new byte[JobData.dwSize];
