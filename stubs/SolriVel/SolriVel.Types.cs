@@ -1,5 +1,5 @@
 // STAND-IN, not the vendor's code: the SolriVel FTP server ActiveX control cannot be had here.
-// This file holds the SolriVel types that the interop files (007_SolriVel) use but lack, with only
+// This file holds the SolriVel types that the interop files (src/SolriVel) use but lack, with only
 // the members that the project's code calls: Request, Response/IResponse, Session, Sessions, User,
 // Parameters, DartStream/DartStreamClass, ErrorConstants, _IFtpServerEvents_Event and the
 // Finalize part of _IFtpServerEvents_EventProvider. The server itself is SolriVel.Server.cs.
