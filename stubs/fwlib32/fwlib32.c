@@ -5,7 +5,7 @@
  * connection (-16). A folder holding CNC_MEM/ is a 30 series (paths like
  * //CNC_MEM/USER/PATH1/O1234 are files under it, PATH<n> folders are the paths); any other
  * folder is a series 0 whose programs O<number> lie in the folder itself.
- * Only the cnc_* calls that Focas1.3.vb declares, with the layouts written there.
+ * Only the cnc_* calls that Focas1.NativeCalls.vb declares, with the layouts written there.
  * Built by build.sh into libfwlib32.so; BraveBex.dll.config maps FWLIB32.DLL onto it.
  */
 #include <ctype.h>

@@ -9,7 +9,7 @@ Imports System.Xml.Serialization
 
 Namespace AlviNixAPI
     
-    ' The slice between DataAccess.asmx.vb and DataAccess.14.vb: the members of it that the
+    ' The slice between DataAccess.asmx.vb and DataAccess.MachineLists.vb: the members of it that the
     ' proxy and its callers use.
     Partial Public Class DataAccess
         Inherits System.Web.Services.Protocols.SoapHttpClientProtocol

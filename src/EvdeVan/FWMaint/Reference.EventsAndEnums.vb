@@ -1,5 +1,5 @@
 ' The rest of the maintenance service proxy: the completion delegates, the two remaining
-' event-argument classes and the enums that Reference.vb and Reference.2.vb use. The service
+' event-argument classes and the enums that Reference.vb and Reference.DataTypes.vb use. The service
 ' description is not in the tree, so the enum members are the plainest names that fit the fields.
 Imports System.ComponentModel
 Imports System.Web.Services
