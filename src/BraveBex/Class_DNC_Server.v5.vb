@@ -790,9 +790,9 @@ Public Class Main
 
         ' as often as every twenty seconds, check for new files to auto-queue to existing connection - runs the ftp monitor and moxa file monitor
 
-        Static sdue As Date = Date.MinValue
+        Static lastRun As Date = Date.MinValue
 
-        If sdue.AddSeconds(20) > Now() Then
+        If lastRun.AddSeconds(20) > Now() Then
 
             Exit Sub
 
@@ -826,7 +826,7 @@ Public Class Main
 
         End Try
 
-        sdue = Now()
+        lastRun = Now()
 
     End Sub
 
@@ -839,9 +839,9 @@ Public Class Main
 
         ' as often as every five seconds, since the last files on the queue has not yet been sent, refresh - to restart the queue transmission if needed
 
-        Static sdue As Date = Date.MinValue
+        Static lastRun As Date = Date.MinValue
 
-        If sdue.AddSeconds(5) > Now() Then
+        If lastRun.AddSeconds(5) > Now() Then
 
             Exit Sub
 
@@ -876,7 +876,7 @@ Public Class Main
 
         End Try
 
-        sdue = Now()
+        lastRun = Now()
 
     End Sub
 
@@ -890,9 +890,9 @@ Public Class Main
 
         ' call to initialize the dnc network.  This is run at startup on a static thread and then periodically from the master thread.  Occasionally this appears to improve the response of the system to repair of cable/port failure/etc
 
-        Static sdue As Date = Date.MinValue
+        Static lastRun As Date = Date.MinValue
 
-        If sdue.AddMinutes(15) > Now Then
+        If lastRun.AddMinutes(15) > Now Then
 
             Exit Sub
 
@@ -901,7 +901,7 @@ Public Class Main
         ' using file based execution here rather than the inline option to avoid complexity
 
 
-        sdue = Now()
+        lastRun = Now()
 
         Try
 
@@ -1077,9 +1077,9 @@ Public Class Main
 
         ' exception handling added to avoid a "Manager isn't responding" crash
 
-        Static sDue As Date = Date.MinValue
+        Static lastRun As Date = Date.MinValue
 
-        If sDue.AddSeconds(15) > Now() Then
+        If lastRun.AddSeconds(15) > Now() Then
 
             Exit Sub
 
@@ -1118,7 +1118,7 @@ Public Class Main
 
         Try
 
-            If strNewError <> strError Or sDue = Date.MinValue Then
+            If strNewError <> strError Or lastRun = Date.MinValue Then
                 My.Computer.FileSystem.WriteAllText(stServer.ConfigPath & "PORTNAMES.DAT", strNewError, False, System.Text.Encoding.ASCII)
                 strError = strNewError
             End If
@@ -1129,7 +1129,7 @@ Public Class Main
 
         End Try
 
-        sDue = Now()
+        lastRun = Now()
 
     End Sub
 
@@ -2414,11 +2414,11 @@ Public Class Main
 
         If cfgFtpEnabled Then
 
-            Static sdue As Date = Now
+            Static lastRun As Date = Now
 
-            If sdue.AddMinutes(5) <= Now() Then
+            If lastRun.AddMinutes(5) <= Now() Then
 
-                sdue = Now()
+                lastRun = Now()
 
                 Try
 

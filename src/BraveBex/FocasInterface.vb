@@ -1142,7 +1142,7 @@ skipWrite2:
                 While (errorCount <= 9) 'try ten time
 
                     If returnVal = ReturnCodes.normal Then
-                        GoTo GoToAfterByRim
+                        GoTo FirstBlockRead
                     End If
 
                     If returnVal = ReturnCodes.error_FOCAS_buffer_empty_or_full Then
@@ -1169,7 +1169,7 @@ skipWrite2:
 
                     errorCount += 1
                 End While
-GoToAfterByRim:
+FirstBlockRead:
                 cncFileLine = New String(cncFileBuffer)
 
                 cncFileLine = cncFileLine.TrimEnd(charsToTrim)

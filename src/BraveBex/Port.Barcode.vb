@@ -351,9 +351,9 @@ Partial Friend MustInherit Class Port
         End Get
     End Property
     Private Sub BarcodeRetryOpen()
-        Static strLastTime As DateTime = DateTime.MinValue
-        If strLastTime.AddMinutes(5) > Now Then Exit Sub
-        strLastTime = Now
+        Static dtLastRetry As DateTime = DateTime.MinValue
+        If dtLastRetry.AddMinutes(5) > Now Then Exit Sub
+        dtLastRetry = Now
         Try
             If SCom2 Is Nothing Then
                 OpenBarcode()
@@ -376,18 +376,18 @@ Partial Friend MustInherit Class Port
     End Property
     Protected Sub WorkBarcode()
         Static strBuf As String = ""
-        Static strReadTime As DateTime = Now
-        Static strCheckTime As DateTime = DateTime.MinValue
-        If strCheckTime.AddMilliseconds(500) > Now Then Exit Sub
-        strCheckTime = Now
+        Static dtLastRead As DateTime = Now
+        Static dtLastCheck As DateTime = DateTime.MinValue
+        If dtLastCheck.AddMilliseconds(500) > Now Then Exit Sub
+        dtLastCheck = Now
         Try
             If RxBytesAvailableBarcode > 0 Then
                 Dim buffer As String = RxDataBarcode
                 strBuf &= buffer
-                strReadTime = Now
+                dtLastRead = Now
             End If
             If strBuf.Length < 1 Then Exit Sub
-            If strBuf.Contains(vbLf) Or strReadTime.AddSeconds(3) < Now Then
+            If strBuf.Contains(vbLf) Or dtLastRead.AddSeconds(3) < Now Then
                 Dim strData As String = ""
                 If strBuf.StartsWith(vbCr) Then
                     If strBuf.Length = 1 Then strBuf = "" Else strBuf = strBuf.Substring(1)
@@ -432,7 +432,7 @@ Partial Friend MustInherit Class Port
             End If
 
         Catch ex As Exception
-            strReadTime = Now
+            dtLastRead = Now
             strBuf = ""
         End Try
     End Sub

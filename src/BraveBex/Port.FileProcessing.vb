@@ -528,24 +528,24 @@ Partial Friend MustInherit Class Port
     ''' </summary>
     Private Function SplitRxFileAdjustFileName(inSourceName As String) As String
         Try
-            Dim stNameFolder As String = ""
+            Dim stFileName As String = ""
             If inSourceName.StartsWith("<") = True Then
-                stNameFolder = inSourceName.Substring(1)
-                If stNameFolder.Contains(">") = True Then stNameFolder = stNameFolder.Substring(0, stNameFolder.IndexOf(">"))
-                If stNameFolder.Contains("(") = True Then stNameFolder = stNameFolder.Substring(0, stNameFolder.IndexOf("("))
+                stFileName = inSourceName.Substring(1)
+                If stFileName.Contains(">") = True Then stFileName = stFileName.Substring(0, stFileName.IndexOf(">"))
+                If stFileName.Contains("(") = True Then stFileName = stFileName.Substring(0, stFileName.IndexOf("("))
             ElseIf inSourceName.StartsWith(":") = True Then
-                stNameFolder = "O" & inSourceName.Substring(1)
-                If stNameFolder.Contains("(") = True Then stNameFolder = stNameFolder.Substring(0, stNameFolder.IndexOf("("))
+                stFileName = "O" & inSourceName.Substring(1)
+                If stFileName.Contains("(") = True Then stFileName = stFileName.Substring(0, stFileName.IndexOf("("))
             ElseIf inSourceName.StartsWith("O") = True Then
-                stNameFolder = inSourceName
-                If stNameFolder.Contains("(") = True Then stNameFolder = stNameFolder.Substring(0, stNameFolder.IndexOf("("))
+                stFileName = inSourceName
+                If stFileName.Contains("(") = True Then stFileName = stFileName.Substring(0, stFileName.IndexOf("("))
             End If
 
-            stNameFolder = stNameFolder.Replace("?", "").Replace("\", "").Replace("/", "").Replace("|", "").Replace("*", "").Replace(":", "").Replace("""", "").Replace("<", "").Replace(">", "")
-            stNameFolder = stNameFolder.Trim
-            If stNameFolder.Length < 1 Then stNameFolder = "Unknown Name"
+            stFileName = stFileName.Replace("?", "").Replace("\", "").Replace("/", "").Replace("|", "").Replace("*", "").Replace(":", "").Replace("""", "").Replace("<", "").Replace(">", "")
+            stFileName = stFileName.Trim
+            If stFileName.Length < 1 Then stFileName = "Unknown Name"
 
-            Return stNameFolder
+            Return stFileName
         Catch ex As Exception
 
         End Try

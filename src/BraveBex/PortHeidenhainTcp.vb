@@ -48,32 +48,32 @@ Class PortHeidenhainTcp : Inherits Port
     End Sub
 
     Protected Overrides Sub Receive(ByVal inParams As String, Optional ByVal inDestination As String = "", Optional ByVal inMetaData As String = "", Optional inNewFilename As String = "")
-        Dim TxFinalPath As String = ""
-        InternalReceive(inParams, inDestination, TxFinalPath)
+        Dim RxFinalPath As String = ""
+        InternalReceive(inParams, inDestination, RxFinalPath)
     End Sub
     Private Sub InternalReceive(ByVal inParams As String, ByVal inDestination As String, ByRef outFinalPath As String)
         'Receive individual file
         Try
             AddLogEntry("Preparing to receive file: " & inParams)
-            Dim RxFileFolder As String = inParams
+            Dim RxRemoteName As String = inParams
             ' Keeps only the last path segment. "TNC\PROG\P1.H" becomes "P1.H".
-            Do While RxFileFolder.Contains("\")
-                RxFileFolder = RxFileFolder.Substring(1)
+            Do While RxRemoteName.Contains("\")
+                RxRemoteName = RxRemoteName.Substring(1)
             Loop
             Dim RxFileFull As String = Config.UncReturn
             If RxFileFull.EndsWith("\") = False Then RxFileFull = RxFileFull & "\"
-            RxFileFull = RxFileFull & RxFileFolder
+            RxFileFull = RxFileFull & RxRemoteName
 
-            Dim RxFileName As String = RxFileFolder
-            ' RxFileName becomes the local target. RxFileFolder stays the name asked of the
+            Dim RxFileName As String = RxRemoteName
+            ' RxFileName becomes the local target. RxRemoteName stays the name asked of the
             ' machine.
             ValidateRxFilename(RxFileName, True, True, inDestination)
 
-            UpdateStatusFile(PortStates.Receiving, RxFileFolder)
+            UpdateStatusFile(PortStates.Receiving, RxRemoteName)
 
             Dim Heid As New HeidLib(Config.IpAddress, 19000)
             Heid.PortOpen()
-            Dim Results As String = Heid.GetFile(RxFileFolder, RxFileName)
+            Dim Results As String = Heid.GetFile(RxRemoteName, RxFileName)
             AddLogEntry(Results)
             Heid.PortClose()
         Catch ex As Exception
@@ -90,8 +90,8 @@ Class PortHeidenhainTcp : Inherits Port
         Try
             If inParams Is Nothing Then Exit Sub
             For i = 0 To inParams.Length - 1
-                Dim TxFullPath As String = ""
-                InternalReceive(inParams(i), inDestination, TxFullPath)
+                Dim RxFinalPath As String = ""
+                InternalReceive(inParams(i), inDestination, RxFinalPath)
             Next
         Catch ex As Exception
 

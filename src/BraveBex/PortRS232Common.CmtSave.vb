@@ -65,9 +65,9 @@ Partial Friend MustInherit Class PortRS232Common
 			Catch ex As Exception
 				Try
 					' Destination directory may have permission problem => try to save to temp directory
-					Dim mTempDir As String = My.Computer.FileSystem.GetTempFileName()
-					My.Computer.FileSystem.WriteAllText(mTempDir, inCmtFile, False, System.Text.Encoding.ASCII)
-					RaiseRxEvent(mTempDir)
+					Dim mTempFile As String = My.Computer.FileSystem.GetTempFileName()
+					My.Computer.FileSystem.WriteAllText(mTempFile, inCmtFile, False, System.Text.Encoding.ASCII)
+					RaiseRxEvent(mTempFile)
 					AddLogEntry("Receiving CMT file (temp location due to permission problem): " & mFilename)
 				Catch ex2 As Exception
 					AddLogEntry("Unable to save CMT file: " & mFilename & " - please check your permissions to this folder and your temp folder")

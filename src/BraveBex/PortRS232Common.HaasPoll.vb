@@ -5,7 +5,7 @@ Partial Friend MustInherit Class PortRS232Common
 
 #Region "Work"
 
-    Private Function WorkSubHassPollParse(ByRef inString As String) As Boolean
+    Private Function WorkSubHaasPollParse(ByRef inString As String) As Boolean
 
         If inString Is Nothing Then Return False
         If inString = "" Then Return False
@@ -128,7 +128,7 @@ Partial Friend MustInherit Class PortRS232Common
 
         TxData("Q600 " & Config.HaasRefTimeMacro.ToString.Trim & vbCrLf)
 
-        TempHaas = WorkSubHassPollGet(500, 100)
+        TempHaas = WorkSubHaasPollGet(500, 100)
         If TempHaas = "" Then Exit Sub
         Dim a1 As String() = TempHaas.Split(New String() {vbCr, vbLf}, StringSplitOptions.RemoveEmptyEntries)
         If ProcessDPRNT(a1, True) = True Then Exit Sub
@@ -156,7 +156,7 @@ Partial Friend MustInherit Class PortRS232Common
         Dim SpecialHaasXPosMUM As Boolean = False
 
         TxData("Q600 5021" & vbCrLf)
-        TempHaas = WorkSubHassPollGet(500, 100)
+        TempHaas = WorkSubHaasPollGet(500, 100)
         ' Only an empty first reply aborts the status update; later empty replies exit without
         ' aborting, so Running is still reported and the movement check is skipped.
         If TempHaas = "" Then inPrematureAbort = True : Exit Sub
@@ -169,7 +169,7 @@ Partial Friend MustInherit Class PortRS232Common
         If TempHaas.Contains("UNKNOWN") Then
             SpecialHaasXPosMUM = True
             TxData("Q301" & vbCrLf)
-            TempHaas = WorkSubHassPollGet(500, 100)
+            TempHaas = WorkSubHaasPollGet(500, 100)
             If TempHaas = "" Then inPrematureAbort = True : Exit Sub
 
             Dim a1 As String() = TempHaas.Split(New String() {vbCr, vbLf}, StringSplitOptions.RemoveEmptyEntries)
@@ -180,7 +180,7 @@ Partial Friend MustInherit Class PortRS232Common
 
         If SpecialHaasXPosMUM = False Then
             TxData("Q600 5022" & vbCrLf)
-            TempHaas = WorkSubHassPollGet(500, 100)
+            TempHaas = WorkSubHaasPollGet(500, 100)
             If TempHaas = "" Then Exit Sub
 
             Dim a1 As String() = TempHaas.Split(New String() {vbCr, vbLf}, StringSplitOptions.RemoveEmptyEntries)
@@ -189,7 +189,7 @@ Partial Friend MustInherit Class PortRS232Common
 
             TempHaas = ""
             TxData("Q600 5023" & vbCrLf)
-            TempHaas = WorkSubHassPollGet(500, 100)
+            TempHaas = WorkSubHaasPollGet(500, 100)
             If TempHaas = "" Then Exit Sub
 
             Dim a2 As String() = TempHaas.Split(New String() {vbCr, vbLf}, StringSplitOptions.RemoveEmptyEntries)
@@ -197,7 +197,7 @@ Partial Friend MustInherit Class PortRS232Common
             If TempHaas <> inZPosition Then SomethingMoved = True : inZPosition = TempHaas
 
             TxData("Q600 3901" & vbCrLf)
-            TempHaas = WorkSubHassPollGet(500, 100)
+            TempHaas = WorkSubHaasPollGet(500, 100)
             If TempHaas = "" Then Exit Sub
 
             Dim a3 As String() = TempHaas.Split(New String() {vbCr, vbLf}, StringSplitOptions.RemoveEmptyEntries)
@@ -216,7 +216,7 @@ Partial Friend MustInherit Class PortRS232Common
             End If
 
             TxData("Q600 3902" & vbCrLf)
-            TempHaas = WorkSubHassPollGet(500, 100)
+            TempHaas = WorkSubHaasPollGet(500, 100)
             If TempHaas = "" Then Exit Sub
 
             Dim a4 As String() = TempHaas.Split(New String() {vbCr, vbLf}, StringSplitOptions.RemoveEmptyEntries)
@@ -255,7 +255,7 @@ Partial Friend MustInherit Class PortRS232Common
         If (TxBytesRemaining = 0) And (RxBytesAvailable = 0) Then
             TempHaas = ""
             TxData("Q201" & vbCrLf)
-            TempHaas = WorkSubHassPollGet(500, 100)
+            TempHaas = WorkSubHaasPollGet(500, 100)
 
             Dim b As String() = TempHaas.Split(New String() {vbCr, vbLf}, StringSplitOptions.RemoveEmptyEntries)
             If ProcessDPRNT(b, True) = True Then Exit Sub

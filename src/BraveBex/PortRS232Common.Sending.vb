@@ -18,7 +18,7 @@ Partial Friend MustInherit Class PortRS232Common
         Static strSourceFile As String = ""
         Static strTempFile As String = ""
         Static blnIsDripFeed As Boolean = False
-        Static blnClosed As Boolean = False
+        Static blnLeaderSent As Boolean = False
         Static strLineSeparator As String = vbCrLf
         Static intTxBytesRemaining As Integer = 0
         Static strBuffer As String = ""
@@ -57,7 +57,7 @@ Partial Friend MustInherit Class PortRS232Common
             objFileStream = Nothing
             objStreamReader = Nothing
             ' Cleared so the leader is prepended again to the next file sent.
-            blnClosed = False
+            blnLeaderSent = False
             Exit Sub
         End If
 
@@ -84,7 +84,7 @@ Partial Friend MustInherit Class PortRS232Common
             objStreamReader = Nothing
             objBufferedStream = Nothing
             objFileStream = Nothing
-            blnClosed = False
+            blnLeaderSent = False
             Exit Sub
         End If
 
@@ -328,10 +328,10 @@ Partial Friend MustInherit Class PortRS232Common
             End If
         Else
             ' Write the data stream
-            If strBuffer.Length > 0 And blnClosed = False Then
-                ' blnClosed marks that the leader was sent. It is prepended once per file, to the
+            If strBuffer.Length > 0 And blnLeaderSent = False Then
+                ' The leader is prepended once per file, to the
                 ' first non-empty buffer.
-                blnClosed = True
+                blnLeaderSent = True
                 strBuffer = Config.Leader(True) & strBuffer
             End If
             If strBuffer.Length > 0 Then
@@ -431,7 +431,7 @@ Partial Friend MustInherit Class PortRS232Common
                 objStreamReader = Nothing
                 objBufferedStream = Nothing
                 objFileStream = Nothing
-                blnClosed = False
+                blnLeaderSent = False
 
                 ' Only sources ending in ".AUTOQUEUE" (case-sensitive) or inside the shared
                 ' holding folder (any case) are deleted. Up to 50 tries are made 100 ms apart,

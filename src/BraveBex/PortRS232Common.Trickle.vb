@@ -678,8 +678,8 @@ Partial Friend MustInherit Class PortRS232Common
                             If bits(0).Length > 0 And bits(1).Length > 0 Then
                                 Try
                                     Dim varNumber As Integer = CInt(bits(0).Trim)
-                                    Dim varText As Double = CDbl(bits(1).Trim)
-                                    MonitoringSetMacroVariable(varNumber, varText)
+                                    Dim varValue As Double = CDbl(bits(1).Trim)
+                                    MonitoringSetMacroVariable(varNumber, varValue)
                                 Catch ex As Exception
 
                                 End Try

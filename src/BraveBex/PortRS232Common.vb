@@ -206,13 +206,13 @@ Partial Friend MustInherit Class PortRS232Common : Inherits Port
             TxData(outString)
             If showDebug Then AddLogEntry("Haas Q500 transmitted")
             Dim incomingString As String = ""
-            incomingString = WorkSubHassPollGet(500, 100)
+            incomingString = WorkSubHaasPollGet(500, 100)
             If incomingString.Length > 0 And showDebug Then AddLogEntry("Haas Data: " & incomingString)
             If incomingString.Length > 0 Then
                 ' Any reply resets the count, even one that does not parse. An unparsed reply is
                 ' kept in internalPassRxBytes.
                 unansweredPolls = 0
-                If WorkSubHassPollParse(incomingString) Then
+                If WorkSubHaasPollParse(incomingString) Then
                     If showDebug Then AddLogEntry("Haas response received")
                     incomingString = ""
                 Else
@@ -233,7 +233,7 @@ Partial Friend MustInherit Class PortRS232Common : Inherits Port
         ' Each poll hands control back to Idle, whatever its outcome.
         CurrentState = PortStates.Idle
     End Sub
-    Private Function WorkSubHassPollGet(ByVal inInitialWaitTime As Integer, ByVal inContinuingWaitTime As Integer) As String
+    Private Function WorkSubHaasPollGet(ByVal inInitialWaitTime As Integer, ByVal inContinuingWaitTime As Integer) As String
         Try
             ' The 2-second limit counts from before the initial wait. With the 500 ms initial wait
             ' used by the poll, about 1.5 s remain for further reads.

@@ -116,26 +116,26 @@ Friend Class PortRS232Demo
                 stDataLastReceived.AddSeconds(15) < Now Then
                 Return DummyProgram.Length
             Else
-                ' Static keeps inDelay between calls. Date.MaxValue means no countdown is running,
+                ' Static keeps xonDueAt between calls. Date.MaxValue means no countdown is running,
                 ' and an empty queue or a non-idle state resets it.
-                Static inDelay As Date = Date.MaxValue
+                Static xonDueAt As Date = Date.MaxValue
                 If Queue.Items Is Nothing Then
-                    inDelay = Date.MaxValue : Return 0
+                    xonDueAt = Date.MaxValue : Return 0
                 End If
                 If Queue.Items.Length < 1 Then
-                    inDelay = Date.MaxValue
+                    xonDueAt = Date.MaxValue
                     Return 0
                 End If
                 If State <> Port.PortStates.Idle Then
-                    inDelay = Date.MaxValue
+                    xonDueAt = Date.MaxValue
                     Return 0
                 End If
                 ' The first idle poll with queued items starts a 7 second countdown. After it
                 ' expires, 1 byte is reported, so the caller reads RxData and gets ChrW(17).
-                If Queue.Items.Length > 0 And inDelay = Date.MaxValue Then
-                    inDelay = Now.AddSeconds(7)
+                If Queue.Items.Length > 0 And xonDueAt = Date.MaxValue Then
+                    xonDueAt = Now.AddSeconds(7)
                     Return 0
-                ElseIf Queue.Items.Length > 0 And inDelay < Now Then
+                ElseIf Queue.Items.Length > 0 And xonDueAt < Now Then
                     Return 1
                 Else
                     Return 0

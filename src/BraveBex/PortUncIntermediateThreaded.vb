@@ -1109,33 +1109,33 @@ Start:
     ''' goes through ProcessSendData.
     ''' </summary>
     Private Function SendRequiresProcessing() As Boolean
-        Dim LocalOnlyFunctionsEnabled As Boolean
+        Dim requiresProcessing As Boolean
         If Config.Leader(True).Length > 0 Then
-            LocalOnlyFunctionsEnabled = True
+            requiresProcessing = True
         ElseIf Config.Trailer(True).Length > 0 Then
-            LocalOnlyFunctionsEnabled = True
+            requiresProcessing = True
         ElseIf Config.SkipAllDataAfter(True).Length > 0 Then
-            LocalOnlyFunctionsEnabled = True
+            requiresProcessing = True
         ElseIf Config.SkipDataStartingWith(True).Length > 0 Then
-            LocalOnlyFunctionsEnabled = True
+            requiresProcessing = True
         ElseIf Config.SkipDataUpToAndIncluding(True).Length > 0 Then
-            LocalOnlyFunctionsEnabled = True
+            requiresProcessing = True
         ElseIf Config.SkipLinesThatContain(True).Length > 0 Then
-            LocalOnlyFunctionsEnabled = True
+            requiresProcessing = True
         ElseIf Config.SkipLinesThatStartWith(True).Length > 0 Then
-            LocalOnlyFunctionsEnabled = True
+            requiresProcessing = True
         ElseIf Config.SendBlankLines = False Then
-            LocalOnlyFunctionsEnabled = True
+            requiresProcessing = True
         ElseIf Config.SendCharacterSubstitution IsNot Nothing Then
-            LocalOnlyFunctionsEnabled = True
+            requiresProcessing = True
         ElseIf Config.SendForceUpperCase Then
-            LocalOnlyFunctionsEnabled = True
+            requiresProcessing = True
         ElseIf Config.SendMaskCharacters IsNot Nothing AndAlso Config.SendMaskCharacters.Length > 0 Then
-            LocalOnlyFunctionsEnabled = True
+            requiresProcessing = True
         Else
-            LocalOnlyFunctionsEnabled = False
+            requiresProcessing = False
         End If
-        Return LocalOnlyFunctionsEnabled
+        Return requiresProcessing
     End Function
     Private Sub ProcessSendData(ByRef inData As String)
     End Sub

@@ -1,5 +1,5 @@
 Public Class Form1
-    Private Sub Button1_Click(sender As Object, e As EventArgs) Handles cmdBrowseSource.Click
+    Private Sub cmdBrowseSource_Click(sender As Object, e As EventArgs) Handles cmdBrowseSource.Click
         Try
 
             Dim dialog As New OpenFileDialog()

@@ -425,12 +425,12 @@ Public Class FtpProcessor
                         inRequest.Parameters.Clear()
                         cfgMachines(intIndex).CurrentDirectory = stTempDir
 
-                        Dim stTtTempDir As String = inRequest.Session.User.CurrentPath.Replace("\", "/")
-                        If stTtTempDir.EndsWith("/") Then stTtTempDir = stTtTempDir.Substring(0, stTtTempDir.Length - 1)
-                        Do Until stTtTempDir.EndsWith("/")
-                            stTtTempDir = stTtTempDir.Substring(0, stTtTempDir.Length - 1)
+                        Dim stParentDir As String = inRequest.Session.User.CurrentPath.Replace("\", "/")
+                        If stParentDir.EndsWith("/") Then stParentDir = stParentDir.Substring(0, stParentDir.Length - 1)
+                        Do Until stParentDir.EndsWith("/")
+                            stParentDir = stParentDir.Substring(0, stParentDir.Length - 1)
                         Loop
-                        inRequest.Parameters.Add(stTtTempDir, 0)
+                        inRequest.Parameters.Add(stParentDir, 0)
 
                         inResponse.Status = 250
                         inResponse.StatusText = "CWD command successful."
@@ -1133,17 +1133,17 @@ Public Class FtpProcessor
         If inFullPath.ToUpper.EndsWith(".PBQ") Then Exit Sub
 
         'Set up skippy, split, and unblank
-        Dim blIgnore1 As Boolean = True
+        Dim blSkipStartsWith As Boolean = True
         If cfgMachines(inIndex).Config.SkipLinesThatStartWith(True) Is Nothing Then
-            blIgnore1 = False
+            blSkipStartsWith = False
         Else
-            If cfgMachines(inIndex).Config.SkipLinesThatStartWith(True) = "" Then blIgnore1 = False
+            If cfgMachines(inIndex).Config.SkipLinesThatStartWith(True) = "" Then blSkipStartsWith = False
         End If
-        Dim blIgnore2 As Boolean = True
+        Dim blSkipContains As Boolean = True
         If cfgMachines(inIndex).Config.SkipLinesThatContain(True) Is Nothing Then
-            blIgnore2 = False
+            blSkipContains = False
         Else
-            If cfgMachines(inIndex).Config.SkipLinesThatContain(True) = "" Then blIgnore2 = False
+            If cfgMachines(inIndex).Config.SkipLinesThatContain(True) = "" Then blSkipContains = False
         End If
         Dim blSendBlank As Boolean = cfgMachines(inIndex).Config.SendBlankLines
 
@@ -1156,7 +1156,7 @@ Public Class FtpProcessor
 
         'Clean up unnecessary processing
         If cfgMachines(inIndex).Config.Leader(True) <> "" Or cfgMachines(inIndex).Config.Trailer(True) <> "" Then _DoPreProcess = True
-        If blIgnore1 Then _DoPreProcess = True
+        If blSkipStartsWith Then _DoPreProcess = True
         If cfgMachines(inIndex).Config.SkipLinesThatContain(True) <> "" Then _DoPreProcess = True
         If cfgMachines(inIndex).Config.SendBlankLines = False Then _DoPreProcess = True
 
@@ -1166,7 +1166,7 @@ Public Class FtpProcessor
                 Dim stProgramData As String = ""
                 Dim stMaskArray As String = cfgMachines(inIndex).Config.SendMaskCharacters
 
-                If blIgnore1 Or blIgnore2 Or blSendBlank = False Then
+                If blSkipStartsWith Or blSkipContains Or blSendBlank = False Then
 
                     'Slice up file into smaller chunks in order to not eat too much CPU bandwidth
                     Dim stAllData As String = My.Computer.FileSystem.ReadAllText(inFullPath)
@@ -1218,13 +1218,13 @@ Public Class FtpProcessor
                             If stNextLine.Replace(vbCr, "").Replace(vbLf, "") = "" Then blDeleteLineIfBlank = True
 
                             'Put skippy processing in an if routine
-                            If blIgnore1 Then
+                            If blSkipStartsWith Then
                                 If stNextLine.StartsWith(cfgMachines(inIndex).Config.SkipLinesThatStartWith(True)) Then
                                     stNextLine = ""
                                     blDeleteThisLine = True
                                 End If
                             End If
-                            If blIgnore2 Then
+                            If blSkipContains Then
                                 If stNextLine.Contains(cfgMachines(inIndex).Config.SkipLinesThatContain(True)) Then
                                     stNextLine = ""
                                     blDeleteThisLine = True
@@ -2062,8 +2062,8 @@ Public Class FtpProcessor
             Else
                 'Determine if resizing is required or if a regular addition will be good
                 Dim intLogSize As Integer = cfgMachines(inIndex).Config.ActivityLogSize
-                Dim Dart As IO.FileInfo = My.Computer.FileSystem.GetFileInfo(stFileName)
-                If Dart.Length > (intLogSize + 1) * 1024 Then
+                Dim fiLog As IO.FileInfo = My.Computer.FileSystem.GetFileInfo(stFileName)
+                If fiLog.Length > (intLogSize + 1) * 1024 Then
                     'resize files when 1kb above limit
                     Dim stNewLog As String = My.Computer.FileSystem.ReadAllText(stFileName) & stLogLine
                     Do Until stNewLog.Length <= (intLogSize * 1024)

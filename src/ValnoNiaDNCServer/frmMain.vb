@@ -18,7 +18,7 @@ Public Class frmMain
     Dim stContextMenu As New ContextMenu
     Friend WithEvents stMenuItem1 As New MenuItem
 
-  Private Sub Form1_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
+  Private Sub frmMain_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
         ' The prompt is shown only for a visible, running window. A hidden tray app, a failed
         ' start, or a close after the Stop menu item skips it.
         If Me.Visible And stInitialized And Not stHalting Then
@@ -51,7 +51,7 @@ Public Class frmMain
 
     End Sub
 
-    Private Sub Form1_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmMain_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         ' Machines whose name starts with this prefix use a fixed server root. All others use the
         ' executable's folder.
@@ -221,9 +221,9 @@ Public Class frmMain
 
         Try
             Dim sc As New ServiceProcess.ServiceController("ValnoNia DNC Server")
-            Dim stringer As String
-            If sc.DisplayName IsNot Nothing Then stringer = sc.DisplayName
-            If stringer IsNot Nothing Then
+            Dim displayName As String
+            If sc.DisplayName IsNot Nothing Then displayName = sc.DisplayName
+            If displayName IsNot Nothing Then
                 Select Case sc.Status
                     Case ServiceProcess.ServiceControllerStatus.Running
                         Return ServiceStates.Started
