@@ -22,7 +22,7 @@ Friend Class PortNetDprntExtension
 
         'Disable port if no DPRNT configured
         If Config.PortType = PortTypes.NONE Or Config.PortType = PortTypes.ETHERNET_UDP _
-                    Or Config.PortType = -2 Or Config.PortType = -3 Then
+                    Or Config.PortType = PortTypes.Demo Or Config.PortType = PortTypes.Diagnostic Then
             ' A disabled instance stays disabled. Every entry point checks stDisabled first.
             stDisabled = True : Exit Sub
         End If

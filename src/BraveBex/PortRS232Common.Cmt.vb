@@ -51,16 +51,16 @@ Partial Friend MustInherit Class PortRS232Common
 
         ' Only one request is handled per call, in this order. The buffer is cleared after each
         ' one so a request is not answered twice.
-        If rxString.Contains("pA" & Chr(4)) Then
+        If rxString.Contains("pA" & Chr(Port.CMT_EOT)) Then
             MazakLog("pA<04> received")
 
             System.Threading.Thread.Sleep(cmtResponseDelay)
 
-            TxData("p00" & Chr(4))
+            TxData("p00" & Chr(Port.CMT_EOT))
             MazakLog("p00<04> sent")
 
             rxString = ""
-        ElseIf rxString.Contains("p8" & Chr(4)) Then
+        ElseIf rxString.Contains("p8" & Chr(Port.CMT_EOT)) Then
             ' No reply is sent here. The p00 for this request comes from the sending state once a
             ' file is loaded.
             MazakLog("p8<04> received")
@@ -73,14 +73,14 @@ Partial Friend MustInherit Class PortRS232Common
             Me.CurrentState = PortStates.Sending_CMT
 
             System.Threading.Thread.Sleep(cmtResponseDelay)
-        ElseIf rxString.Contains("p9" & Chr(4)) Then
+        ElseIf rxString.Contains("p9" & Chr(Port.CMT_EOT)) Then
             MazakLog("p9<04> received")
 
             rxString = ""
 
             System.Threading.Thread.Sleep(cmtResponseDelay)
 
-            TxData("p00" & Chr(4))
+            TxData("p00" & Chr(Port.CMT_EOT))
             MazakLog("p00<04> sent")
 
             initStartTime = DateTime.MinValue
@@ -88,10 +88,10 @@ Partial Friend MustInherit Class PortRS232Common
 
             Me.CurrentState = PortStates.Receiving_CMT
 
-        ElseIf rxString.Contains("q" & Chr(4)) Then
+        ElseIf rxString.Contains("q" & Chr(Port.CMT_EOT)) Then
             MazakLog("q<04> received")
             System.Threading.Thread.Sleep(cmtResponseDelay)
-            TxData("q00" & Chr(4))
+            TxData("q00" & Chr(Port.CMT_EOT))
             rxString = ""
             MazakLog("q00<04> sent")
         ElseIf rxString.Length > 0 Then
@@ -133,7 +133,7 @@ Partial Friend MustInherit Class PortRS232Common
             cmtLines = Nothing
             restartTimer = DateTime.MinValue
         ElseIf restartTimer > DateTime.MinValue Then
-            TxData("p00" & Chr(4))
+            TxData("p00" & Chr(Port.CMT_EOT))
             MazakLog("p00<04> sent")
             restartTimer = DateTime.MinValue
         End If
@@ -169,7 +169,7 @@ Partial Friend MustInherit Class PortRS232Common
             If localQueue Is Nothing Then
                 AddLogEntry("CMT send requested but no files queued")
                 System.Threading.Thread.Sleep(blockDelay)
-                TxData("p01" & Chr(4))
+                TxData("p01" & Chr(Port.CMT_EOT))
                 MazakLog("p01<04> sent")
                 Me.CurrentState = PortStates.Idle
                 restartTimer = DateTime.MinValue
@@ -182,7 +182,7 @@ Partial Friend MustInherit Class PortRS232Common
             ElseIf localQueue.Length < 1 Then
                 AddLogEntry("CMT send requested but no files queued")
                 System.Threading.Thread.Sleep(blockDelay)
-                TxData("p01" & Chr(4))
+                TxData("p01" & Chr(Port.CMT_EOT))
                 MazakLog("p01<04> sent")
                 Me.CurrentState = PortStates.Idle
                 restartTimer = DateTime.MinValue
@@ -227,7 +227,7 @@ Partial Friend MustInherit Class PortRS232Common
                 Catch
                     AddLogEntry("Unable to load CMT file: " & localQueue(0).FileName)
                     System.Threading.Thread.Sleep(blockDelay)
-                    TxData("p01" & Chr(4))
+                    TxData("p01" & Chr(Port.CMT_EOT))
                     MazakLog("p01<04> sent")
                     Me.CurrentState = PortStates.Idle
                     restartTimer = DateTime.MinValue
@@ -248,7 +248,7 @@ Partial Friend MustInherit Class PortRS232Common
                 If cmtLines.Length < 8 Then
                     AddLogEntry("Invalid CMT file: " & localQueue(0).FileName)
                     System.Threading.Thread.Sleep(blockDelay)
-                    TxData("p01" & Chr(4))
+                    TxData("p01" & Chr(Port.CMT_EOT))
                     MazakLog("p01<04> sent")
                     Me.CurrentState = PortStates.Idle
                     restartTimer = DateTime.MinValue
@@ -261,12 +261,12 @@ Partial Friend MustInherit Class PortRS232Common
                 End If
                 ' This p00 answers the p8 that moved the port into this state, since the
                 ' initializing state does not reply to p8.
-                TxData("p00" & Chr(4))
+                TxData("p00" & Chr(Port.CMT_EOT))
                 MazakLog("p00<04> sent")
             Else
                 AddLogEntry("CMT send requested but next file not CMT: " & localQueue(0).FileName)
                 System.Threading.Thread.Sleep(blockDelay)
-                TxData("p01" & Chr(4))
+                TxData("p01" & Chr(Port.CMT_EOT))
                 MazakLog("p01<04> sent")
                 Me.CurrentState = PortStates.Idle
                 restartTimer = DateTime.MinValue
@@ -285,7 +285,7 @@ Partial Friend MustInherit Class PortRS232Common
             ' Any received data restarts the five-second silence limit below.
             startTime = Now
 
-            If rxString.Contains("pA" & Chr(4)) Then
+            If rxString.Contains("pA" & Chr(Port.CMT_EOT)) Then
                 MazakLog("pA<04> received")
                 ' aCount counts pD requests. A pA after two or more pD requests ends the send. An
                 ' earlier pA closes with EOT and opens the five-minute restart window.
@@ -296,7 +296,7 @@ Partial Friend MustInherit Class PortRS232Common
                     rxString = ""
 
                     System.Threading.Thread.Sleep(blockDelay)
-                    TxData("p00" & Chr(4))
+                    TxData("p00" & Chr(Port.CMT_EOT))
                     MazakLog("p00<04> sent")
                     Me.CurrentState = PortStates.Idle
                     restartTimer = DateTime.MinValue
@@ -306,7 +306,7 @@ Partial Friend MustInherit Class PortRS232Common
                     cmtLineIndex = 0
                     aCount = 0
                     rxString = ""
-                    TxData("p00" & Chr(4))
+                    TxData("p00" & Chr(Port.CMT_EOT))
                     MazakLog("p00<04> sent")
                     ' Wait at least 250 ms, or blockDelay if that is longer, before the trailing
                     ' EOT.
@@ -315,7 +315,7 @@ Partial Friend MustInherit Class PortRS232Common
                     Else
                         System.Threading.Thread.Sleep(250)
                     End If
-                    TxData(Chr(4))
+                    TxData(Chr(Port.CMT_EOT))
                     MazakLog("<04> sent")
                     Me.CurrentState = PortStates.Idle
                     startTime = DateTime.MinValue
@@ -323,22 +323,22 @@ Partial Friend MustInherit Class PortRS232Common
                     Exit Sub
                 End If
 
-            ElseIf rxString.Contains("p8" & Chr(4)) Then
+            ElseIf rxString.Contains("p8" & Chr(Port.CMT_EOT)) Then
                 MazakLog("p8<04> received")
                 rxString = ""
                 System.Threading.Thread.Sleep(blockDelay)
-                TxData("p00" & Chr(4))
+                TxData("p00" & Chr(Port.CMT_EOT))
                 MazakLog("p00<04> sent")
                 Exit Sub
-            ElseIf rxString.StartsWith("q" & Chr(4)) Then
+            ElseIf rxString.StartsWith("q" & Chr(Port.CMT_EOT)) Then
                 ' Unlike the other requests, q<04> only matches at the start of the buffer.
                 MazakLog("q<04> received")
                 rxString = ""
                 System.Threading.Thread.Sleep(blockDelay)
-                TxData("p00" & Chr(4))
+                TxData("p00" & Chr(Port.CMT_EOT))
                 MazakLog("p00<04> sent")
                 Exit Sub
-            ElseIf rxString.Contains("pD" & Chr(4)) Then
+            ElseIf rxString.Contains("pD" & Chr(Port.CMT_EOT)) Then
                 MazakLog("pD<04> received")
                 aCount += 1
 
@@ -353,14 +353,14 @@ Partial Friend MustInherit Class PortRS232Common
                     ' accepted.
                     If ln = cmtLines.Length - 1 Then
                         AddLogEntry("Invalid or incomplete CMT file")
-                        TxData("p01" & Chr(4))
+                        TxData("p01" & Chr(Port.CMT_EOT))
                         MazakLog("p01<04> sent (incomplete file)")
                         If blockDelay > 250 Then
                             System.Threading.Thread.Sleep(blockDelay)
                         Else
                             System.Threading.Thread.Sleep(250)
                         End If
-                        TxData(Chr(4))
+                        TxData(Chr(Port.CMT_EOT))
                         MazakLog("<04> sent")
                         Me.CurrentState = PortStates.Idle
                         restartTimer = DateTime.MinValue
@@ -375,24 +375,24 @@ Partial Friend MustInherit Class PortRS232Common
 
                 rxString = ""
                 System.Threading.Thread.Sleep(blockDelay)
-                TxData("p00" & Chr(4))
+                TxData("p00" & Chr(Port.CMT_EOT))
                 MazakLog("p00<04> sent")
                 Exit Sub
-            ElseIf rxString.Contains("p4" & Chr(4)) Then
+            ElseIf rxString.Contains("p4" & Chr(Port.CMT_EOT)) Then
                 MazakLog("p4<04> received")
                 rxString = ""
                 ' Every data block must be exactly 131 characters as stored, before underscores
                 ' are replaced and the line is trimmed.
                 If cmtLines(cmtLineIndex).Length <> 131 Then
                     AddLogEntry("Invalid or incomplete CMT file")
-                    TxData("p01" & Chr(4))
+                    TxData("p01" & Chr(Port.CMT_EOT))
                     MazakLog("p01<04> sent")
                     If blockDelay > 250 Then
                         System.Threading.Thread.Sleep(blockDelay)
                     Else
                         System.Threading.Thread.Sleep(250)
                     End If
-                    TxData(Chr(4))
+                    TxData(Chr(Port.CMT_EOT))
                     MazakLog("<04> sent")
                     Me.CurrentState = PortStates.Idle
                     restartTimer = DateTime.MinValue
@@ -406,7 +406,7 @@ Partial Friend MustInherit Class PortRS232Common
                 System.Threading.Thread.Sleep(blockDelay)
                 ' The frame is p00, STX, block, EOT. Underscores in the file become ETX on the
                 ' wire, the reverse of what the receiving state stores.
-                TxData("p00" & Chr(2) & cmtLines(cmtLineIndex).Replace("_", Chr(3)).Trim & Chr(4))
+                TxData("p00" & Chr(2) & cmtLines(cmtLineIndex).Replace("_", Chr(3)).Trim & Chr(Port.CMT_EOT))
                 MazakLog("p00" & "<02>" & cmtLines(cmtLineIndex).Replace("_", "<03>").Trim & "<04> sent")
                 cmtLineIndex += 1
                 Exit Sub
@@ -421,7 +421,7 @@ Partial Friend MustInherit Class PortRS232Common
             If startTime.AddSeconds(5).CompareTo(Now) < 0 Then
                 ' Five seconds without data abandons the send and returns to idle.
                 AddLogEntry("CMT Send Timeout")
-                TxData("p01" & Chr(4))
+                TxData("p01" & Chr(Port.CMT_EOT))
                 MazakLog("p01<04> sent (timeout)")
                 Me.CurrentState = PortStates.Idle
                 restartTimer = DateTime.MinValue
@@ -464,13 +464,13 @@ Partial Friend MustInherit Class PortRS232Common
         If restartTimer = #12:00:00 AM# Then restartTimer = Now
 
         ' Tokens are checked in this order and only one is handled per call.
-        If rxString.Contains("p3" & Chr(4)) Then
+        If rxString.Contains("p3" & Chr(Port.CMT_EOT)) Then
             MazakLog("p3<04> received")
             System.Threading.Thread.Sleep(blockDelay)
-            TxData("p00" & Chr(4))
+            TxData("p00" & Chr(Port.CMT_EOT))
             MazakLog("p00<04> sent")
             rxString = ""
-        ElseIf rxString.Contains("p2" & Chr(4)) Then
+        ElseIf rxString.Contains("p2" & Chr(Port.CMT_EOT)) Then
             MazakLog("p2<04> received")
             ' The first p2 is stored with a header comment. Later ones are stored bare.
             If cmtRxFile = "" Then
@@ -479,10 +479,10 @@ Partial Friend MustInherit Class PortRS232Common
                 cmtRxFile &= "p2" & vbCrLf
             End If
             System.Threading.Thread.Sleep(blockDelay)
-            TxData("p00" & Chr(4))
+            TxData("p00" & Chr(Port.CMT_EOT))
             MazakLog("p00<04> sent")
             rxString = ""
-        ElseIf rxString.Contains("p1" & Chr(2)) And rxString.Contains(Chr(3)) And rxString.Contains(Chr(4)) Then
+        ElseIf rxString.Contains("p1" & Chr(2)) And rxString.Contains(Chr(3)) And rxString.Contains(Chr(Port.CMT_EOT)) Then
             ' A block is taken only once STX, ETX and EOT have all arrived, so a partial block
             ' waits in the buffer across calls.
             MazakLog("p1<04> received")
@@ -493,25 +493,25 @@ Partial Friend MustInherit Class PortRS232Common
                 While rxString.StartsWith("p1" & Chr(2)) = False
                     rxString = rxString.Substring(1)
                 End While
-                While rxString.EndsWith(Chr(4)) = False And rxString.Contains(Chr(4))
+                While rxString.EndsWith(Chr(Port.CMT_EOT)) = False And rxString.Contains(Chr(Port.CMT_EOT))
                     rxString = rxString.Substring(0, rxString.Length - 1)
                 End While
             Catch ex As Exception
             End Try
             ' ETX becomes an underscore and the framing is removed. For example, p1 STX AB ETX CD
             ' EOT is stored as AB_CD plus CRLF.
-            cmtRxFile &= rxString.Replace(Chr(3), "_").Replace("p1" & Chr(2), "").Replace(Chr(4), "") & vbCrLf
+            cmtRxFile &= rxString.Replace(Chr(3), "_").Replace("p1" & Chr(2), "").Replace(Chr(Port.CMT_EOT), "") & vbCrLf
             System.Threading.Thread.Sleep(blockDelay)
-            TxData("p00" & Chr(4))
+            TxData("p00" & Chr(Port.CMT_EOT))
             MazakLog("p00<04> sent")
             rxString = ""
-        ElseIf rxString.Contains("pA" & Chr(4)) Then
+        ElseIf rxString.Contains("pA" & Chr(Port.CMT_EOT)) Then
             MazakLog("pA<04> received")
             System.Threading.Thread.Sleep(blockDelay)
-            TxData("p00" & Chr(4) & "0" & Chr(0))  ' jic
+            TxData("p00" & Chr(Port.CMT_EOT) & "0" & Chr(0))  ' jic
             MazakLog("p00<04> sent")
             System.Threading.Thread.Sleep(blockDelay)
-            TxData(Chr(4))
+            TxData(Chr(Port.CMT_EOT))
             MazakLog("<04> sent")
             rxString = ""
             ' pA saves with True, while the timeout below saves with False.
@@ -521,10 +521,10 @@ Partial Friend MustInherit Class PortRS232Common
             startTime = DateTime.MinValue
             restartTimer = DateTime.MinValue
             Exit Sub
-        ElseIf rxString.Contains("q" & Chr(4)) Then
+        ElseIf rxString.Contains("q" & Chr(Port.CMT_EOT)) Then
             MazakLog("q<04> received")
             System.Threading.Thread.Sleep(blockDelay)
-            TxData("q00" & Chr(4))
+            TxData("q00" & Chr(Port.CMT_EOT))
             MazakLog("q00<04> sent")
             rxString = ""
         End If

@@ -11,7 +11,7 @@ Partial Friend MustInherit Class PortRS232Common : Inherits Port
 		Static LastTx As DateTime = DateTime.MinValue
 		If LastTx.AddSeconds(2) < Now Then
 			' ChrW(17) is XON (DC1), letting the machine resume sending.
-			TxData(ChrW(17))
+			TxData(ChrW(Port.XON))
 			LastTx = Now
 		End If
 	End Sub

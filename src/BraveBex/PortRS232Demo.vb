@@ -152,7 +152,7 @@ Friend Class PortRS232Demo
                 Return DummyProgram()
             Else
                 ' ChrW(17) is the ASCII DC1 (XON) character.
-                Return ChrW(17)
+                Return ChrW(Port.XON)
             End If
         End Get
 

@@ -112,7 +112,7 @@ namespace SYRAVIO.Comm
 			lock (csOnComm)
 			{
 				// Subscribe only once ...
-				if ((d != null) && (SuperCom.ComValid(m_CommId) == 1))
+				if ((d != null) && (SuperCom.ComValid(m_CommId) == SuperCom.TRUE))
 				{
 					// A non-zero m_UserEventProc marks this instance as registered, which keeps
 					// stUseCount from counting it twice.
@@ -156,7 +156,7 @@ namespace SYRAVIO.Comm
 						stUseCount -= 1;
 					}
 					// Each instance unhooks its own port; the shared callback stays for the others.
-					if (SuperCom.ComValid(m_CommId) == 1)
+					if (SuperCom.ComValid(m_CommId) == SuperCom.TRUE)
 					{
 						SuperCom.ComGetSetEventProc(m_CommId, cbPrevUserEventProc);
 						SuperCom.ComDelegate(m_CommId, 
