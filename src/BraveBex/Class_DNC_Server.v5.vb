@@ -262,9 +262,7 @@ Public Class Main
 
         Get
 
-            Dim stVersion As String = Reflection.Assembly.GetExecutingAssembly.GetName.Version.ToString
-
-            Return stVersion
+            Return Reflection.Assembly.GetExecutingAssembly.GetName.Version.ToString
 
         End Get
 

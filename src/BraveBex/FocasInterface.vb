@@ -681,8 +681,7 @@ Friend Class FocasInterface
     ''' <returns>A return code</returns>
     Public Function Read30seriesDirectory(ByRef programList As FocasDSProgramList) As ReturnCodes
         If Not FCNCInfo.Is30Series Then Return ReturnCodes.error_ZENDERIA_function_for_30_series_only
-        Dim tempCurrentDir As String = FCNCInfo.CurrentDirectory30Series
-        Return Read30seriesDirectory(programList, tempCurrentDir)
+        Return Read30seriesDirectory(programList, FCNCInfo.CurrentDirectory30Series)
     End Function
 
     ''' <summary>
@@ -886,7 +885,7 @@ Friend Class FocasInterface
     Public Function DeleteProgram(ByVal ProgramNumber As Short) As ReturnCodes
         Dim programExists As Boolean = False
         Dim retVal As ReturnCodes = DoesProgramExist(ProgramNumber, programExists)
-        If retVal <> 0 Then Return retVal
+        If retVal <> ReturnCodes.normal Then Return retVal
 
         If Not programExists Then Return ReturnCodes.error_ZENDERIA_file_does_not_exist
 
@@ -1298,7 +1297,7 @@ FirstBlockRead:
             Dim currChars() As Char
 
 
-            If (returnVal = 0) Then
+            If (returnVal = ReturnCodes.normal) Then
                 ' Sends "%" and LF (2 characters) to open the program. Any leading "%" line in
                 ' the file is stripped below, so it is not sent twice.
                 tempInt32 = 2
@@ -1447,7 +1446,7 @@ next70:
             charsToTrim(1) = ControlChars.Cr
 
 
-            If (returnVal = 0) Then
+            If (returnVal = ReturnCodes.normal) Then
 
                 ' One LF is sent first. The first block is then sent with a second LF in front
                 ' of it.
@@ -1571,8 +1570,6 @@ next70:
     Public Function EOBAdjust(ByVal inputString As String) As String
 
         Try
-            Dim resultString As String
-
             If inputString.Length = 0 Then
                 EOBAdjust = ""
                 Exit Function
@@ -1582,9 +1579,7 @@ next70:
             ' "G01" + CRLF + "X1" + LF gives "G01" + CRLF + "X1" + CRLF, and a lone CR in "A"
             ' + CR + "B" gives "AB". If the input throws, such as when it is Nothing, the
             ' input is returned unchanged.
-            resultString = inputString.Replace(ControlChars.Cr, "").Replace(ControlChars.Lf, ControlChars.CrLf)
-
-            Return resultString
+            Return inputString.Replace(ControlChars.Cr, "").Replace(ControlChars.Lf, ControlChars.CrLf)
         Catch ex As Exception
             Return inputString
         End Try
@@ -1601,8 +1596,7 @@ next70:
         inputString = inputString.Replace("% " & ControlChars.CrLf, "")
         inputString = inputString.Replace("%" & ControlChars.Lf, "")
         inputString = inputString.Replace("% " & ControlChars.Lf, "")
-        Dim tempString As String = inputString.Replace("%", "")
-        Return tempString
+        Return inputString.Replace("%", "")
     End Function
 
     Public Function ReadOperatorStatus(ByRef returnedStatus As FocasMachineStatus) As ReturnCodes
@@ -1628,12 +1622,12 @@ next70:
                 End Try
                 returnVal = Connect()
 
-                If returnVal = 0 Then
+                If returnVal = ReturnCodes.normal Then
                     returnVal = Focas1.cnc_statinfo(FHandle, tempStatus)
                 End If
             End If
             ' returnedStatus is left unchanged whenever the final code is not 0.
-            If (returnVal = 0) Then
+            If (returnVal = ReturnCodes.normal) Then
 
                 returnedStatus.Alarm = tempStatus.alarm
                 returnedStatus.Automatic = tempStatus.aut
@@ -1695,7 +1689,7 @@ next70:
             ' Up to 11 attempts (retryCount 0 to 10), 20 ms apart.
             While (retryCount <= RetryMax)
                 returnVal = Focas1.cnc_setpath(FHandle, DesiredPath)
-                If returnVal = 0 Then Exit While
+                If returnVal = ReturnCodes.normal Then Exit While
                 System.Threading.Thread.Sleep(20)
                 retryCount += 1
             End While

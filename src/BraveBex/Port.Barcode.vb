@@ -382,8 +382,7 @@ Partial Friend MustInherit Class Port
         dtLastCheck = Now
         Try
             If RxBytesAvailableBarcode > 0 Then
-                Dim buffer As String = RxDataBarcode
-                strBuf &= buffer
+                strBuf &= RxDataBarcode
                 dtLastRead = Now
             End If
             If strBuf.Length < 1 Then Exit Sub

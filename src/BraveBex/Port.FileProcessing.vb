@@ -145,7 +145,7 @@ Partial Friend MustInherit Class Port
                 Return Nothing
             End If
         Catch ex As Exception
-            AddLogEntry("Error processing CALL statements at level " & inLevel.ToString.Trim & " (" & inCallStatement.ToString.Trim & "): " & ex.Message)
+            AddLogEntry("Error processing CALL statements at level " & inLevel.ToString.Trim & " (" & inCallStatement.Trim & "): " & ex.Message)
             Return Nothing
         End Try
     End Function

@@ -40,7 +40,7 @@ Class PortFOCAS
                     ElseIf My.Computer.Network.Ping(Config.IpAddress) = True And stPortEnabled = True Then
                         ' Idle is set only when the state value is 0. Other states are left
                         ' untouched by this check.
-                        If CShort(stPortState) = 0 Then
+                        If stPortState = PortStates.Closed Then
                             UpdateStatusFile(PortStates.Idle, "", 0, 0)
                         End If
                     Else
@@ -169,7 +169,7 @@ Class PortFOCAS
             End If
             Focas.Connected = False
             ' A return code of 0 means success. Any other code is logged by name.
-            If CShort(Result) = 0 Then
+            If Result = FocasInterface.ReturnCodes.normal Then
                 RaiseRxEvent(FullPath)
             Else
                 AddLogEntry("Unable to receive file: " & Result.ToString)
@@ -296,7 +296,7 @@ Class PortFOCAS
                     If PathConfig.EndsWith("/") = False Then PathConfig &= "/"
                     Result = Focas.PutFile(PassFullPath, PathConfig)
                 End If
-                If CShort(Result) = 0 Then
+                If Result = FocasInterface.ReturnCodes.normal Then
                     AddLogEntry("Transfer successful")
                 Else
                     AddLogEntry("Problem with transfer: " & Result.ToString.Trim)
@@ -406,11 +406,11 @@ Class PortFOCAS
                     Dim Program30Info As New FocasInterface.FocasDSProgramList
                     Dim Result As FocasInterface.ReturnCodes = Focas.Read30seriesDirectory(Program30Info, RequestPath)
                     Focas.Connected = False
-                    If CShort(Result) = 0 Then
+                    If Result = FocasInterface.ReturnCodes.normal Then
                         If Program30Info.ProgramCount > 0 Then
                             Dim Files(Program30Info.ProgramCount - 1) As String
                             For DirectoryFileIx As Int32 = 0 To Program30Info.ProgramCount - 1
-                                Files(DirectoryFileIx) = Program30Info.ProgramFileName(DirectoryFileIx).ToString.Trim
+                                Files(DirectoryFileIx) = Program30Info.ProgramFileName(DirectoryFileIx).Trim
                                 ' Comments are trimmed and wrapped in parentheses if needed, so
                                 ' "DRILL" is listed as "(DRILL)". An empty "()" is not appended.
                                 Program30Info.ProgramComment(DirectoryFileIx) = Program30Info.ProgramComment(DirectoryFileIx).Trim
@@ -430,7 +430,7 @@ Class PortFOCAS
                     Dim ProgInfo As New FocasInterface.FocasProgramList
                     Dim Result As FocasInterface.ReturnCodes = Focas.ReadDirectory(ProgInfo)
                     Focas.Connected = False
-                    If CShort(Result) = 0 Then
+                    If Result = FocasInterface.ReturnCodes.normal Then
                         If ProgInfo.ProgramCount > 0 Then
                             Dim Files(ProgInfo.ProgramCount - 1) As String
                             ' The non-30-series list is indexed from 1, while the 30-series list
@@ -452,11 +452,11 @@ Class PortFOCAS
                     Dim ProgInfo As New FocasInterface.FocasDSProgramList
                     Dim Result As FocasInterface.ReturnCodes = Focas.Read30seriesDirectory(ProgInfo, PathConfig)
                     Focas.Connected = False
-                    If CShort(Result) = 0 Then
+                    If Result = FocasInterface.ReturnCodes.normal Then
                         If ProgInfo.ProgramCount > 0 Then
                             Dim Files(ProgInfo.ProgramCount - 1) As String
                             For DirectoryFileIx As Int32 = 0 To ProgInfo.ProgramCount - 1
-                                Files(DirectoryFileIx) = ProgInfo.ProgramFileName(DirectoryFileIx).ToString.Trim
+                                Files(DirectoryFileIx) = ProgInfo.ProgramFileName(DirectoryFileIx).Trim
                                 ProgInfo.ProgramComment(DirectoryFileIx) = ProgInfo.ProgramComment(DirectoryFileIx).Trim
                                 If ProgInfo.ProgramComment(DirectoryFileIx).Length > 0 Then
                                     If ProgInfo.ProgramComment(DirectoryFileIx).StartsWith("(") = False Then

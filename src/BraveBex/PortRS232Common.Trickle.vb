@@ -6,7 +6,7 @@ Partial Friend MustInherit Class PortRS232Common
     Inherits Port
 
     Private Sub WorkSubIdleProcessTrickle(inSendWithoutXon As Boolean, Optional inBufferToPass As String = "")
-        Static stTimeout As Integer = CInt(Config.ReceiveTimeout)
+        Static stTimeout As Integer = Config.ReceiveTimeout
         Static stRxBuffer As String = ""
         Static stLastRxData As Date = Date.MinValue
         Static stTrickleBuffer As String = ""

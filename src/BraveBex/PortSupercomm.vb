@@ -227,10 +227,9 @@ Friend Class PortSupercomm
         If strSerialPorts Is Nothing Then
             Exit Sub
         End If
-        Dim s As String = "COM"
         ' ComPort 3 gives "COM3", which is compared against upper-cased system names, or passes
         ' when SUPERCOM_COM3 names an existing device (the stand-in's mapping; Mono lists /dev/tty*).
-        Dim stsupercomPort As String = (s & CInt(Config.ComPort).ToString.Trim)
+        Dim stsupercomPort As String = ("COM" & Config.ComPort.ToString.Trim)
         For i As Integer = 0 To strSerialPorts.Length - 1
             If (strSerialPorts(i).ToUpper = stsupercomPort) OrElse IO.File.Exists(Environ("SUPERCOM_" & stsupercomPort)) Then
                 Exit For
@@ -278,16 +277,16 @@ Friend Class PortSupercomm
     ''' </summary>
     Private Function SettingsString() As String
         If Config.Parity = EvdeVan.ConfigFunctions.ParityTypes.Even Then
-            Return CInt(Config.BaudRate).ToString.Trim & ",E," &
-                    CInt(Config.DataBits).ToString.Trim & "," &
+            Return Config.BaudRate.ToString.Trim & ",E," &
+                    Config.DataBits.ToString.Trim & "," &
                     Config.StopBits.ToString.Trim
         ElseIf Config.Parity = EvdeVan.ConfigFunctions.ParityTypes.Odd Then
-            Return CInt(Config.BaudRate).ToString.Trim & ",O," &
-                    CInt(Config.DataBits).ToString.Trim & "," &
+            Return Config.BaudRate.ToString.Trim & ",O," &
+                    Config.DataBits.ToString.Trim & "," &
                     Config.StopBits.ToString.Trim
         Else
-            Return CInt(Config.BaudRate).ToString.Trim & ",N," &
-                    CInt(Config.DataBits).ToString.Trim & "," &
+            Return Config.BaudRate.ToString.Trim & ",N," &
+                    Config.DataBits.ToString.Trim & "," &
                     Config.StopBits.ToString.Trim
         End If
     End Function
@@ -303,7 +302,7 @@ Friend Class PortSupercomm
     End Property
     Protected Overrides Property DataBits As Integer
         Get
-            Return CInt(Config.DataBits)
+            Return Config.DataBits
         End Get
         Set(value As Integer)
             ' Only 7 or 8 is accepted. Other values are ignored, and Config and the driver stay

@@ -1782,8 +1782,7 @@ Public Class ConfigFunctions
             End If
         End Get
         Set(ByVal value As String)
-            Dim inChars As String = ConvertToString(value)
-            cfgSettingArray(43) = inChars
+            cfgSettingArray(43) = ConvertToString(value)
         End Set
     End Property
     Public Property SendMaskCharacters As String
@@ -1791,8 +1790,7 @@ Public Class ConfigFunctions
             Return ParseString(cfgSettingArray(44))
         End Get
         Set(ByVal value As String)
-            Dim inChars As String = ConvertToString(value)
-            cfgSettingArray(44) = inChars
+            cfgSettingArray(44) = ConvertToString(value)
         End Set
     End Property
     Public Property SendMaskCharactersFormatted As String
@@ -1800,8 +1798,7 @@ Public Class ConfigFunctions
             Return cfgSettingArray(44)
         End Get
         Set(ByVal value As String)
-            Dim inChars As String = ConvertToString(value)
-            cfgSettingArray(44) = inChars
+            cfgSettingArray(44) = ConvertToString(value)
         End Set
     End Property
     Public Property CmtFileExtension As String

@@ -57,7 +57,7 @@ namespace SYRAVIO.Comm
 			{
 				// Forwarding continues after unhooking, so WM_DESTROY still reaches the dll's
 				// procedure.
-				l_Ret = CallWindowProc(stm_SuperComWndProc, stm_hWindowHandle, (int)msg, (int)wParam, (int)lParam);
+				l_Ret = CallWindowProc(stm_SuperComWndProc, stm_hWindowHandle, msg, wParam, lParam);
 			}
 			return l_Ret;
 		}

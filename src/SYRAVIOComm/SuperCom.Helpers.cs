@@ -43,9 +43,7 @@ namespace SYRAVIO.Comm {
             string shortDir = GetShortPath(dir);
 
             // Append remaining file name
-            string strShortName = shortDir + "\\" + System.IO.Path.GetFileName(strPathName);
-
-            return strShortName;
+            return shortDir + "\\" + System.IO.Path.GetFileName(strPathName);
         }
 
         public bool CAPI_INFO_OK(int v)
@@ -545,8 +543,7 @@ namespace SYRAVIO.Comm {
         /// <returns>Tokenized half of the string sent ZME=1;AAE=0</returns>
         public static string GetStrVal(string str, string sKey)
         {
-            string sStr = str;
-            string[] sStrArray = sStr.Split(';');
+            string[] sStrArray = str.Split(';');
             int nSize = sStrArray.Length;
 
             // A bare key gets '=' appended so "ZME" matches "ZME=1" and not "ZMEX". The match is a
@@ -599,7 +596,7 @@ namespace SYRAVIO.Comm {
         [CLSCompliant(false)]
         public static uint LoWord(uint dwVal)
         {
-            return (uint)(dwVal & 0xffff);
+            return dwVal & 0xffff;
         }
 
         [CLSCompliant(false)]
@@ -611,9 +608,7 @@ namespace SYRAVIO.Comm {
         [CLSCompliant(false)]
         public static uint ToUINT(int n)
         {
-            uint i;
-            i = (uint)n;
-            return i;
+            return (uint)n;
         }
 
 
@@ -868,7 +863,7 @@ namespace SYRAVIO.Comm {
             string strBufferSize = SET_CFGSTRBUFSIZE + "=" + nBufferSize.ToString() + ";";
             SuperCom.CopyStringToByteArray(ref _ba, strBufferSize);
 
-            if (SuperCom.ComGetSetConfigEx(Com, ref TSockParams, _ba) == 1)
+            if (SuperCom.ComGetSetConfigEx(Com, ref TSockParams, _ba) == SuperCom.TRUE)
                 return SuperCom.CopyZeroTerminatedBufferToString(_ba);
             return "";
         }
