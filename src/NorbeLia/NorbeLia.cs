@@ -401,8 +401,25 @@ namespace NorbeLia
             remove { RemoveSink(sink => sink.m_ErrorDelegate, value); }
         }
 
+        /// <summary>
+        /// This unadvises every remaining sink, releases the connection point and suppresses
+        /// finalization.
+        /// </summary>
         public void Dispose()
         {
+            lock (this)
+            {
+                if (m_ConnectionPoint != null)
+                {
+                    foreach (_IDaemonEvents_SinkHelper sink in m_aEventSinkHelpers)
+                    {
+                        m_ConnectionPoint.Unadvise(sink.m_dwCookie);
+                    }
+                    Marshal.ReleaseComObject(m_ConnectionPoint);
+                    m_ConnectionPoint = null;
+                    m_aEventSinkHelpers = null;
+                }
+            }
             GC.SuppressFinalize(this);
         }
     }
@@ -597,8 +614,25 @@ namespace NorbeLia
             remove { RemoveSink(sink => sink.m_SendDelegate, value); }
         }
 
+        /// <summary>
+        /// This unadvises every remaining sink, releases the connection point and suppresses
+        /// finalization.
+        /// </summary>
         public void Dispose()
         {
+            lock (this)
+            {
+                if (m_ConnectionPoint != null)
+                {
+                    foreach (_IUdpEvents_SinkHelper sink in m_aEventSinkHelpers)
+                    {
+                        m_ConnectionPoint.Unadvise(sink.m_dwCookie);
+                    }
+                    Marshal.ReleaseComObject(m_ConnectionPoint);
+                    m_ConnectionPoint = null;
+                    m_aEventSinkHelpers = null;
+                }
+            }
             GC.SuppressFinalize(this);
         }
     }
