@@ -85,7 +85,8 @@ Public Class ConnectionTests
             File.WriteAllText(Path.Combine(messages, id & ".FWDNCCTS"), "PING")
             Assert.True(WaitFor(Function() Not File.Exists(Path.Combine(messages, id & ".FWDNCCTS"))))
         Next
-        Assert.True(File.Exists(Path.Combine(messages, c.ID & "-ACK.FWDNCSTC")))
+        ' The server deletes the message file before it writes the ACK.
+        Assert.True(WaitFor(Function() File.Exists(Path.Combine(messages, c.ID & "-ACK.FWDNCSTC"))))
         Assert.False(File.Exists(Path.Combine(messages, (c.ID + 1) & "-ACK.FWDNCSTC")))
     End Sub
 
