@@ -28,22 +28,23 @@ Partial Public Class MainWindow
 
   Private Function DetermineState() As ServiceStates
     Try
-      Dim sc As New ServiceController("ValnoNia DNC Server")
-      ' Status throws when the service is not installed, and the catch turns that into
-      ' Uninstalled. Paused matches no case and also ends as Uninstalled. PausePending counts as
-      ' stopping and ContinuePending as starting.
-      Select Case sc.Status
-        Case ServiceControllerStatus.Running
-          Return ServiceStates.Started
-        Case ServiceControllerStatus.PausePending, _
-             ServiceControllerStatus.StopPending
-          Return ServiceStates.Stopping
-        Case ServiceControllerStatus.ContinuePending, _
-             ServiceControllerStatus.StartPending
-          Return ServiceStates.Starting
-        Case ServiceControllerStatus.Stopped
-          Return ServiceStates.Stopped
-      End Select
+      Using sc As New ServiceController("ValnoNia DNC Server")
+        ' Status throws when the service is not installed, and the catch turns that into
+        ' Uninstalled. Paused matches no case and also ends as Uninstalled. PausePending counts as
+        ' stopping and ContinuePending as starting.
+        Select Case sc.Status
+          Case ServiceControllerStatus.Running
+            Return ServiceStates.Started
+          Case ServiceControllerStatus.PausePending, _
+               ServiceControllerStatus.StopPending
+            Return ServiceStates.Stopping
+          Case ServiceControllerStatus.ContinuePending, _
+               ServiceControllerStatus.StartPending
+            Return ServiceStates.Starting
+          Case ServiceControllerStatus.Stopped
+            Return ServiceStates.Stopped
+        End Select
+      End Using
     Catch ex As Exception
 
     End Try
