@@ -14,9 +14,10 @@ Friend Class frmMain
         Application.Run(frmMain)
     End Sub
     Private Sub frmMain_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
-        ' The form is only a host for the FTP control and the session list, so it is hidden from
-        ' the start.
+        ' The form is only a host for the FTP control and the session list, so it is hidden again
+        ' as soon as the message loop has shown it.
         Me.Visible = False
+        Me.BeginInvoke(New System.Windows.Forms.MethodInvoker(AddressOf Me.Hide))
         Me.Hide()
         Me.SendToBack()
         ' The single-instance check runs before any file or server setup, so a second copy exits
