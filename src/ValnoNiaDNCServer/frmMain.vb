@@ -203,6 +203,8 @@ Public Class frmMain
         Try
             FWDNC1 = New BraveBex.Main(stServerRoot)
         Catch ex As Exception
+            lblStatus.Text = "Stopped"
+            MsgBox("The following error was returned:" & vbCrLf & vbCrLf & ex.Message, MsgBoxStyle.Exclamation, "Unable to restart ValnoNia DNC Server")
         End Try
 
         Timer1.Enabled = True
@@ -220,21 +222,22 @@ Public Class frmMain
     Private Function DetermineServiceState() As ServiceStates
 
         Try
-            Dim sc As New ServiceProcess.ServiceController("ValnoNia DNC Server")
-            Dim displayName As String
-            If sc.DisplayName IsNot Nothing Then displayName = sc.DisplayName
-            If displayName IsNot Nothing Then
-                Select Case sc.Status
-                    Case ServiceProcess.ServiceControllerStatus.Running
-                        Return ServiceStates.Started
-                    Case ServiceProcess.ServiceControllerStatus.StartPending, ServiceProcess.ServiceControllerStatus.ContinuePending
-                        Return ServiceStates.Starting
-                    Case ServiceProcess.ServiceControllerStatus.StopPending, ServiceProcess.ServiceControllerStatus.PausePending
-                        Return ServiceStates.Stopping
-                    Case ServiceProcess.ServiceControllerStatus.Stopped
-                        Return ServiceStates.Stopped
-                End Select
-            End If
+            Using sc As New ServiceProcess.ServiceController("ValnoNia DNC Server")
+                Dim displayName As String
+                If sc.DisplayName IsNot Nothing Then displayName = sc.DisplayName
+                If displayName IsNot Nothing Then
+                    Select Case sc.Status
+                        Case ServiceProcess.ServiceControllerStatus.Running
+                            Return ServiceStates.Started
+                        Case ServiceProcess.ServiceControllerStatus.StartPending, ServiceProcess.ServiceControllerStatus.ContinuePending
+                            Return ServiceStates.Starting
+                        Case ServiceProcess.ServiceControllerStatus.StopPending, ServiceProcess.ServiceControllerStatus.PausePending
+                            Return ServiceStates.Stopping
+                        Case ServiceProcess.ServiceControllerStatus.Stopped
+                            Return ServiceStates.Stopped
+                    End Select
+                End If
+            End Using
         Catch
 
         End Try
