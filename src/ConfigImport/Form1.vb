@@ -103,7 +103,7 @@ Public Class Form1
             If output = False Then
                 MsgBox("Success!", MsgBoxStyle.OkOnly, "Configurations imported")
             Else
-                MsgBox("Success!", MsgBoxStyle.OkOnly, "Configurations imported.
+                MsgBox("Configurations imported.
 
 Please note - the import utility was unable to automatically determine the UNC paths for all of your configured network directories. Please verify the directories for each machine and change them to be UNC paths.
 
@@ -111,7 +111,7 @@ Not this:
 X:\directory
 
 Use this instead:
-\\server\share\directory")
+\\server\share\directory", MsgBoxStyle.OkOnly, "Success!")
             End If
         Catch ex As Exception
             MsgBox("There was a problem: " & ex.Message, MsgBoxStyle.Critical Or MsgBoxStyle.OkOnly, "Error importing")
