@@ -5,6 +5,7 @@ Public Class Server
     Private stServerRoot As String
     Private stHalting As Boolean = False
     Private stRestartRequested As Boolean = False
+    Private ReadOnly stLock As New Object
 
     Private WithEvents Timer1 As New System.Timers.Timer(1000)
 
@@ -24,9 +25,11 @@ Public Class Server
 
     Protected Overrides Sub OnStop()
         ' Signal server daemon to end.
-        stHalting = True
-        Timer1.Enabled = False
-        FWDNC1.Halt()
+        SyncLock stLock
+            stHalting = True
+            Timer1.Enabled = False
+            If FWDNC1 IsNot Nothing Then FWDNC1.Halt()
+        End SyncLock
         ' Polls up to 50 x 250 ms = 12.5 s for Stopped, then drops the reference.
         For I = 0 To 49
             If FWDNC1 Is Nothing Then Exit For
@@ -56,17 +59,22 @@ Public Class Server
             If stHalting Then GoTo Exit_Go
         Next I
 
-        Try
-            FWDNC1 = Nothing
-        Catch ex As Exception
-        End Try
+        SyncLock stLock
+            If stHalting Then GoTo Exit_Go
+            Try
+                FWDNC1 = Nothing
+            Catch ex As Exception
+            End Try
 
-        Try
-            FWDNC1 = New BraveBex.Main(stServerRoot)
-        Catch ex As Exception
-        End Try
+            Try
+                FWDNC1 = New BraveBex.Main(stServerRoot)
+            Catch ex As Exception
+                Me.EventLog.WriteEntry(ex.ToString(), EventLogEntryType.Error)
+                stRestartRequested = True
+            End Try
 
-        Timer1.Enabled = True
+            Timer1.Enabled = True
+        End SyncLock
 
 Exit_Go:
 
