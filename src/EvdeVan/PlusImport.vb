@@ -135,7 +135,10 @@ Partial Public Class PlusImport
                             Dim mapped As String = Space(160)
                             Dim drive As String = convert.Substring(0, 2)
 
-                            WNetGetConnection(drive, mapped, mapped.Length)
+                            If WNetGetConnection(drive, mapped, mapped.Length) <> 0 Then
+                                outUncConvertFail = True
+                                Return
+                            End If
                             mapped = mapped.Trim
                             ' Trim removes the unused space padding, and this drops the string
                             ' terminator that the call leaves as the last character.
