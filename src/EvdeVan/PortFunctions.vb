@@ -288,7 +288,11 @@ Public Class PortFunctions
                 ' The live file is renamed before it is read, so anything written after this lands
                 ' in a new file and is not deleted unread. RenameFile takes only the new name, not
                 ' a path.
-                My.Computer.FileSystem.RenameFile(fullpath, term_file & "B")
+                Try
+                    My.Computer.FileSystem.RenameFile(fullpath, term_file & "B")
+                Catch ex As Exception
+                    Return outContents
+                End Try
                 outContents += My.Computer.FileSystem.ReadAllText(fullpath & "B")
                 My.Computer.FileSystem.DeleteFile(fullpath & "B")
 
@@ -330,7 +334,7 @@ Public Class PortFunctions
             ElseIf stFileSize < stProgress Then
                 Return 100.0
             Else
-                Return (100 * stProgress) / (stFileSize)
+                Return (100.0 * stProgress) / (stFileSize)
             End If
         End Get
     End Property
