@@ -234,7 +234,7 @@ Partial Public Class QueueFunctions
 
                 Me.stInitialized = True
             Catch ex As Exception
-
+                Throw
             End Try
         End Set
     End Property
@@ -270,7 +270,9 @@ Partial Public Class QueueFunctions
     Public Sub Add(ByVal inQueueItems As QueueListItem(), ByVal inQueueLocation As QueueListItem.QueueLocationTypes)
         ' Reload the file first, so new items merge with whatever other processes last wrote
         ' for this machine.
+        Me.stInitialized = False
         Me.Refresh()
+        If Not Me.stInitialized Then Throw New IOException("The queue file could not be read: " & Me.cfgQueueFile)
 
         Dim eleCnt As Integer
         For eleCnt = 0 To inQueueItems.Length - 1

@@ -20,6 +20,7 @@ Public Class MonitoringTests
         Server.Start()
         Address = "127.0.0.1:" & Server.Port
         Directory.CreateDirectory(Path.Combine(Root, "SHARED", "CONFIGURATIONS"))
+        Directory.CreateDirectory(Path.Combine(Root, "SHARED", "QUEUES"))
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
