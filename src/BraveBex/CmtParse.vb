@@ -183,7 +183,7 @@ Friend Class CmtParse
             If TpLength = 0 Then
                 outRet = ""
             Else
-                outRet = HexToString(inLine.Substring(26, 96).Trim)
+                outRet = HexToString(inLine.Substring(28, 94).Trim)
             End If
         ElseIf inControl = CmtFileInfo.ControlTypes.Fusion_640T Or inControl = CmtFileInfo.ControlTypes.Fusion_640MT Then
             Dim TpLength As Integer = HexToInt(inLine.Substring(26, 2))
