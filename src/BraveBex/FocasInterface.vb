@@ -995,6 +995,7 @@ Friend Class FocasInterface
             End If
 
 
+            Dim fileWrite As IO.StreamWriter = Nothing
             Try
                 returnVal = Focas1.cnc_upstart3(FHandle, 0, CNCFileNumber, CNCFileNumber)
 
@@ -1003,7 +1004,6 @@ Friend Class FocasInterface
                 End If
 
 
-                Dim fileWrite As IO.StreamWriter
                 fileWrite = My.Computer.FileSystem.OpenTextFileWriter(LocalFileName, True, System.Text.Encoding.ASCII)
 
                 If (returnVal = ReturnCodes.normal) Then
@@ -1086,6 +1086,11 @@ skipWrite2:
                 Catch ex2 As Exception
 
                 End Try
+                Try
+                    If fileWrite IsNot Nothing Then fileWrite.Close()
+                Catch ex2 As Exception
+                End Try
+                Return ReturnCodes.error_ZENDERIA_unanticipated_exception
 
             End Try
 
@@ -1117,6 +1122,7 @@ skipWrite2:
             Return ReturnCodes.error_ZENDERIA_disconnected
         End If
 
+        Dim fileWrite As IO.StreamWriter = Nothing
         Try
 
             returnVal = Focas1.cnc_upstart4(FHandle, 0, CNCfilePath)
@@ -1126,7 +1132,6 @@ skipWrite2:
             End If
 
 
-            Dim fileWrite As IO.StreamWriter
             fileWrite = My.Computer.FileSystem.OpenTextFileWriter(LocalFileName, inAppend, System.Text.Encoding.ASCII)
 
             If (returnVal = ReturnCodes.normal) Then
@@ -1231,6 +1236,11 @@ FirstBlockRead:
                         fileWrite.Write(EOBAdjust(cncFileLine))
                     Catch ex As Exception
                         ' A failed local write returns error_ZENDERIA_file_write_denied.
+                        Try
+                            Focas1.cnc_upend4(FHandle)
+                            fileWrite.Close()
+                        Catch ex2 As Exception
+                        End Try
                         Return ReturnCodes.error_ZENDERIA_file_write_denied
                     End Try
 
@@ -1248,7 +1258,11 @@ FirstBlockRead:
 
         Catch ex As Exception
             Try
-                returnVal = Focas1.cnc_upend(FHandle)
+                returnVal = Focas1.cnc_upend4(FHandle)
+            Catch ex2 As Exception
+            End Try
+            Try
+                If fileWrite IsNot Nothing Then fileWrite.Close()
             Catch ex2 As Exception
             End Try
 
@@ -1290,8 +1304,9 @@ FirstBlockRead:
         Dim percentSignNotSent As Boolean = True
 
 
+        Dim fileRead As IO.StreamReader = Nothing
         Try
-            Dim fileRead As IO.StreamReader = My.Computer.FileSystem.OpenTextFileReader(localFileName)
+            fileRead = My.Computer.FileSystem.OpenTextFileReader(localFileName)
 
             Dim returnVal As ReturnCodes = Focas1.cnc_dwnstart3(FHandle, 0)
             Dim currChars() As Char
@@ -1401,10 +1416,17 @@ next70:
                 returnVal = Focas1.cnc_download3(FHandle, 1, "%")
                 returnVal = Focas1.cnc_dwnend3(FHandle)
                 fileRead.Close()
+            Else
+                fileRead.Close()
+                Return returnVal
             End If
 
-            Return ReturnCodes.normal
+            Return returnVal
         Catch ex As Exception
+            Try
+                If fileRead IsNot Nothing Then fileRead.Close()
+            Catch ex2 As Exception
+            End Try
         End Try
 
         ' Reached only when an exception was caught.
@@ -1431,9 +1453,10 @@ next70:
 
         Dim percentSignNotSent As Boolean = True
 
+        Dim fileRead As IO.StreamReader = Nothing
         Try
 
-            Dim fileRead As IO.StreamReader = My.Computer.FileSystem.OpenTextFileReader(localFileName)
+            fileRead = My.Computer.FileSystem.OpenTextFileReader(localFileName)
 
 
             Dim returnVal As ReturnCodes = Focas1.cnc_dwnstart4(FHandle, 0, fanuc30path & ControlChars.NullChar)
@@ -1555,11 +1578,16 @@ next70:
                 fileRead.Close()
 
 
-                Return ReturnCodes.normal
+                Return returnVal
+            Else
+                fileRead.Close()
             End If
 
         Catch ex As Exception
-
+            Try
+                If fileRead IsNot Nothing Then fileRead.Close()
+            Catch ex2 As Exception
+            End Try
         End Try
 
         ' Reached after an exception, and also when cnc_dwnstart4 does not return 0.

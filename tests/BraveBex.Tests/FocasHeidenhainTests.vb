@@ -94,6 +94,9 @@ Public Class FocasHeidenhainTests
         Assert.True(WaitFor(Function() File.Exists(landed) AndAlso File.ReadAllText(landed).Contains("M30")), f1.ActivityLog)
         Assert.Contains("O1234 (FACE)", File.ReadAllText(landed))
         Assert.True(WaitFor(Function() Queued(f1) = 0))
+        ' The control refuses a program without a number when the download ends.
+        Send(f1, New Item(Program("NONUMBER.NC", "G0 X1")))
+        Assert.True(WaitFor(Function() f1.ActivityLog.Contains("Problem with transfer")), f1.ActivityLog)
     End Sub
 
     ' A program is asked for as the directory lists it ("number (comment)") and named by the request.
