@@ -46,6 +46,7 @@ Class HeidLib
             LogData("TSCom Initialized")
         Catch ex As Exception
             LogData("Exception: " + ex.Message)
+            Throw
         End Try
 
     End Sub
