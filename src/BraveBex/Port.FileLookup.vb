@@ -182,7 +182,7 @@ Partial Friend MustInherit Class Port
 
             ' The prefix and suffix are added only when the requested name lacks them, compared
             ' case-insensitively. With prefix "O" and suffix ".NC", "1000" becomes "O1000.NC".
-            If inFileName.ToUpper.StartsWith(Config.SendFilenamePrefix.ToUpper.Trim) = False Then
+            If SearchFile.ToUpper.StartsWith(Config.SendFilenamePrefix.ToUpper.Trim) = False Then
                 SearchFile = Config.SendFilenamePrefix.Trim & SearchFile
             End If
 
@@ -297,10 +297,10 @@ Partial Friend MustInherit Class Port
                 MyString = MyReader.ReadLine
             End Using
 
+            TheProcess.Close()
+
             If MyString Is Nothing Then Return Nothing
             If MyString = "" Then Return Nothing
-
-            TheProcess.Close()
 
             Return MyString.Split(New String() {vbCrLf}, StringSplitOptions.RemoveEmptyEntries)
 
