@@ -251,16 +251,18 @@ Partial Friend MustInherit Class Port
                     End If
                     tmpProcessStartInfo.CreateNoWindow = True
                     tmpProcessStartInfo.WindowStyle = ProcessWindowStyle.Hidden
-                    Dim tmpProcess As Process = Process.Start(tmpProcessStartInfo)
-                    Dim tmpStart As Date = Now
-                    Do Until tmpProcess.HasExited
-                        Thread.Sleep(100)
-                        If tmpStart.AddSeconds(5) < Now Then Exit Do
-                    Loop
+                    Using tmpProcess As Process = Process.Start(tmpProcessStartInfo)
+                        Dim tmpStart As Date = Now
+                        Do Until tmpProcess.HasExited
+                            Thread.Sleep(100)
+                            If tmpStart.AddSeconds(5) < Now Then Exit Do
+                        Loop
+                    End Using
                 Else
                     AddLogEntry("Unable to find launch program: " & tmpLaunchProgram)
                 End If
             Catch ex As Exception
+                AddLogEntry("Unable to start launch program: " & ex.Message)
             End Try
             inString = ""
             Return True
@@ -322,7 +324,7 @@ Partial Friend MustInherit Class Port
         If inStrings.Length < 1 Then Return False
         Dim tmpResult As Boolean = False
         For i As Integer = 0 To inStrings.Length - 1
-            If ProcessDPRNT(inStrings(i), True) = True Then tmpResult = True
+            If ProcessDPRNT(inStrings(i), inMonitoringOnly) = True Then tmpResult = True
         Next
         Return tmpResult
     End Function
