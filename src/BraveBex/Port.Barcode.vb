@@ -98,7 +98,8 @@ Partial Friend MustInherit Class Port
                                 End If
                                 fullcncpath = fullcncpath & sary(i).Trim.Replace("*OP*",
                                         "(").Replace("*CP*", ")")
-                                If My.Computer.FileSystem.FileExists(fullcncpath) Then
+                                If My.Computer.FileSystem.FileExists(fullcncpath) AndAlso
+                                        IsInsideDirectory(Config.SendDirectories(intCurDir), fullcncpath) Then
                                     rtn(intRtnPtr) = fullcncpath
                                     intRtnPtr += 1
                                 End If
@@ -138,7 +139,7 @@ Partial Friend MustInherit Class Port
         lclfile = ""
         If tmlfn.Contains(":") Or tmlfn.StartsWith("\\") Then
             lclpath = inFileName
-            Do Until lclpath.EndsWith("\")
+            Do Until lclpath.EndsWith("\") OrElse lclpath = ""
                 lclpath = lclpath.Substring(0, lclpath.Length - 1)
             Loop
             Do While tmlfn.Contains("\")
@@ -371,7 +372,7 @@ Partial Friend MustInherit Class Port
         Set(ByVal value As Single)
             If value <> 1.0 And value <> 1.5 And value <> 2.0 Then Exit Property
             Config.BarcodeStopBits = value
-            SCom2.Settings = BarcodeSettingsString()
+            If SCom2 IsNot Nothing Then SCom2.Settings = BarcodeSettingsString()
         End Set
     End Property
     Protected Sub WorkBarcode()
