@@ -64,6 +64,7 @@ Partial Friend MustInherit Class Port
     Friend Shared SimulSL As Object = New Object
     Friend Shared SendSL As Object = New Object
     Private Shared stInitializeNetCompleted As Date = Date.MinValue
+    Private Shared InitializeNetSL As Object = New Object
 
     Public MustOverride ReadOnly Property Type As ConfigFunctions.PortTypes
     Public MustOverride Sub Open()
@@ -217,10 +218,12 @@ Partial Friend MustInherit Class Port
 
     Protected Friend Shared Sub InitializeNet()
         ' The network reset runs at most once every three minutes.
-        If stInitializeNetCompleted > Now.AddMinutes(-3) Then Exit Sub
-        ' MaxValue keeps the three-minute check true while the batch file runs, so later calls
-        ' return without starting a second run.
-        stInitializeNetCompleted = Date.MaxValue
+        SyncLock InitializeNetSL
+            If stInitializeNetCompleted > Now.AddMinutes(-3) Then Exit Sub
+            ' MaxValue keeps the three-minute check true while the batch file runs, so later calls
+            ' return without starting a second run.
+            stInitializeNetCompleted = Date.MaxValue
+        End SyncLock
         Dim InitializeNet2Thread As New Threading.Thread(AddressOf InitializeNet2)
         InitializeNet2Thread.Start()
     End Sub
@@ -228,11 +231,12 @@ Partial Friend MustInherit Class Port
 
         Try
             If My.Computer.FileSystem.FileExists(My.Application.Info.DirectoryPath & "\initializenet.bat") Then
-                Dim InitializeNetProcess As New Process
-                InitializeNetProcess.StartInfo.FileName = My.Application.Info.DirectoryPath & "\initializenet.bat"
-                InitializeNetProcess.StartInfo.WindowStyle = ProcessWindowStyle.Hidden
-                InitializeNetProcess.Start()
-                InitializeNetProcess.WaitForExit()
+                Using InitializeNetProcess As New Process
+                    InitializeNetProcess.StartInfo.FileName = My.Application.Info.DirectoryPath & "\initializenet.bat"
+                    InitializeNetProcess.StartInfo.WindowStyle = ProcessWindowStyle.Hidden
+                    InitializeNetProcess.Start()
+                    InitializeNetProcess.WaitForExit()
+                End Using
             End If
         Catch ex As Exception
         End Try
@@ -310,6 +314,8 @@ Partial Friend MustInherit Class Port
         End Try
 
         'Transmit warning/notifications
+        Dim tmpSmtpClient As Net.Mail.SmtpClient = Nothing
+        Dim tpmSmtpMessage As Net.Mail.MailMessage = Nothing
         Try
             ' An e-mail is sent only when a recipient, server, port of 1 or more and return
             ' address are all set.
@@ -317,14 +323,14 @@ Partial Friend MustInherit Class Port
             If ServerInfo.SystemConfig.SmtpServer.Trim = "" Then Exit Sub
             If ServerInfo.SystemConfig.SmtpTcpPort < 1 Then Exit Sub
             If ServerInfo.SystemConfig.SmtpReturnAddress.Trim = "" Then Exit Sub
-            Dim tmpSmtpClient As New Net.Mail.SmtpClient(ServerInfo.SystemConfig.SmtpServer, ServerInfo.SystemConfig.SmtpTcpPort)
+            tmpSmtpClient = New Net.Mail.SmtpClient(ServerInfo.SystemConfig.SmtpServer, ServerInfo.SystemConfig.SmtpTcpPort)
             ' 2000 ms timeout. A slow or unreachable mail server ends in the logged error below.
             tmpSmtpClient.Timeout = 2000
             tmpSmtpClient.EnableSsl = ServerInfo.SystemConfig.SmtpUseEncryption
             ' Credentials are set only when both the user and the password are given.
             If ServerInfo.SystemConfig.SmtpUser.Length > 0 And ServerInfo.SystemConfig.SmtpPassword.Length > 0 Then tmpSmtpClient.Credentials = New System.Net.NetworkCredential(ServerInfo.SystemConfig.SmtpUser, ServerInfo.SystemConfig.SmtpPassword)
 
-            Dim tpmSmtpMessage As New Net.Mail.MailMessage
+            tpmSmtpMessage = New Net.Mail.MailMessage
 
             tpmSmtpMessage.From = New System.Net.Mail.MailAddress(ServerInfo.SystemConfig.SmtpReturnAddress)
             tpmSmtpMessage.Subject = "ValnoNia DNC received file """ & inFilename & """ from  " & Config.Name
@@ -345,6 +351,8 @@ Partial Friend MustInherit Class Port
             tpmSmtpMessage = Nothing
         Catch ex As Exception
             Me.AddLogEntry("Unable to send email to " & Config.ReceiveNotificationRecipient & " because of: " & ex.Message)
+            If tmpSmtpClient IsNot Nothing Then tmpSmtpClient.Dispose()
+            If tpmSmtpMessage IsNot Nothing Then tpmSmtpMessage.Dispose()
         End Try
     End Sub
 
