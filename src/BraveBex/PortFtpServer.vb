@@ -24,6 +24,7 @@ Friend Class PortFtpServer
                         If My.Computer.Network.Ping(Config.IpAddress) And stPortEnabled = True Then
                             UpdateStatusFile(PortStates.Idle, "", 0, 0)
                         End If
+                        AutoQueueInitialize()
                         Return
                     End If
                 Next
@@ -94,7 +95,10 @@ Friend Class PortFtpServer
                     End If
                 End If
             Catch
-
+                Try
+                    UpdateStatusFile(PortStates.Closed, "", 0, 0)
+                Catch
+                End Try
             End Try
             'handle barcode request
             WorkBarcode()
