@@ -68,6 +68,8 @@ Friend Class PortNetDprntExtension
                     stDataLastReceived = DateTime.MinValue
                     stDataString = ""
                 End SyncLock
+                Try : If stDprntConnection IsNot Nothing Then stDprntConnection.Close()
+                Catch ex As Exception : End Try
                 stDprntConnection = New TcpClient
                 stDprntConnection.Connect(Config.IpAddress, Config.DprntTcpPort)
             Else
