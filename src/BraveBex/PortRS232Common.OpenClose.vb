@@ -84,6 +84,9 @@ Partial Class PortRS232Common
         Return True
       End If
     Catch ex As Exception
+      AddLogEntry("Port open error: " & ex.Message)
+      ' The port already opened and was set Idle before the error, so report it as open.
+      If CurrentState = PortStates.Idle Then Return True
     End Try
     ' Reached on an unanswered ping, a port that stayed shut, or any exception while opening.
     Return False
