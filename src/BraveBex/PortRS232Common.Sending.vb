@@ -176,6 +176,7 @@ Partial Friend MustInherit Class PortRS232Common
             ' Get next file to send from queue
             strSourceFile = objQueueCommand(0).FullPath.Replace("%HOLDING%", Me.ServerInfo.ServerRoot & "SHARED\HOLDING")
             lngSourceFileReadCount = 0
+            tmeStaleDate = Now
             If objQueueCommand(0).Type = QueueFunctions.QueueListItem.QueueTypes.DNC_Loop Or objQueueCommand(0).Type = QueueFunctions.QueueListItem.QueueTypes.DNC_Once Then
                 blnIsDripFeed = True
             Else
@@ -194,6 +195,10 @@ Partial Friend MustInherit Class PortRS232Common
             ' attempted again later.
             If strTempFile Is Nothing Then
                 ' Failed.  Better try again in a short while
+                If Not objQueueCommand(0).Type = QueueFunctions.QueueListItem.QueueTypes.DNC_Loop Then
+                    Me.Queue.Add(objQueueCommand(0), QueueFunctions.QueueListItem.QueueLocationTypes.Front)
+                End If
+                strSourceFile = ""
                 Me.CurrentState = PortStates.Idle
                 Exit Sub
             End If
