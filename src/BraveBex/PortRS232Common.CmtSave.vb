@@ -327,6 +327,8 @@ Partial Friend MustInherit Class PortRS232Common
 		If internalStateCommand = StateCommandTypes.ClosePort Then
 			' STOP
 			CurrentState = PortStates.Closing
+			RecData = Nothing
+			StartTime = Nothing
 
 			' Restore the parameters to their original state
 			Parity = BackupParity
@@ -337,6 +339,8 @@ Partial Friend MustInherit Class PortRS232Common
 		ElseIf internalStateCommand = StateCommandTypes.Reset Then
 			' RESET
 			CurrentState = PortStates.Idle
+			RecData = Nothing
+			StartTime = Nothing
 
 			' Restore the parameters to their original state
 			Parity = BackupParity
@@ -387,6 +391,7 @@ Partial Friend MustInherit Class PortRS232Common
 			Try
 				My.Computer.FileSystem.WriteAllBytes(internalReceiveDestination & internalReceiveFileName, RecData, False)
 			Catch ex As Exception
+				AddLogEntry("Unable to save binary file: " & internalReceiveDestination & internalReceiveFileName & " - " & ex.Message)
 			End Try
 
 			RecData = Nothing
