@@ -32,10 +32,9 @@ Partial Friend MustInherit Class PortRS232Common
         Static outputStreamName As String = ""
         Static totalBytesReceived As Long = 0
         Dim newData As String
-        ' Static initialisers run once per instance, so mask and substitution settings come from
-        ' the first pass and a later Config.Reload does not change them.
-        Static maskCharacters As String = Config.ReceiveMaskCharacters
-        Static substitutionValues As ConfigFunctions.SubstitutionStructure() = Config.ReceiveCharacterSubstitution
+        ' Read on every pass, so mask and substitution settings follow a later Config.Reload.
+        Dim maskCharacters As String = Config.ReceiveMaskCharacters
+        Dim substitutionValues As ConfigFunctions.SubstitutionStructure() = Config.ReceiveCharacterSubstitution
 
         ' ClosePort and Reset close any open file and return before any new data is read.
         If internalStateCommand = StateCommandTypes.ClosePort Then
@@ -62,6 +61,9 @@ Partial Friend MustInherit Class PortRS232Common
                 outputStream = Nothing
                 outputFilename = ""
             End If
+            rxTempString = ""
+            sTimeoutCounter = Date.MinValue
+            observedEob = ObservedEOBValues.Unknown
             CurrentState = PortStates.Idle
             Return
         Else
@@ -114,6 +116,7 @@ Partial Friend MustInherit Class PortRS232Common
         ' data only builds up in rxTempString.
         If outputStream Is Nothing Then
             totalBytesReceived = 0
+            outputStreamName = outputFilename
             Try
                 AddLogEntry("Receiving file: " & outputFilename)
                 outputStream = My.Computer.FileSystem.OpenTextFileWriter(outputFilename, False, System.Text.Encoding.ASCII)
@@ -237,7 +240,9 @@ Partial Friend MustInherit Class PortRS232Common
                     Next
                 End If
             End If
-            outputStream.Close()
+            If outputStream Is Nothing = False Then
+                outputStream.Close()
+            End If
             outputStream = Nothing
 
 
@@ -249,7 +254,7 @@ Partial Friend MustInherit Class PortRS232Common
                 'is that when all connections are rx only, there is never anything to
                 'trigger a call up here to process queue entries 
                 Try
-                    Dim dirListing As String = My.Computer.FileSystem.ReadAllText(outputFilename)
+                    Dim dirListing As String = My.Computer.FileSystem.ReadAllText(outputStreamName)
                     Dim allDirectories As String() = DirectoryParse(True, Config.RemoteSearchUnderSendDirectories, dirListing)
                     If allDirectories Is Nothing = False Then
                         ' The queue is cleared only when parsing returned a result, so a failed
@@ -269,13 +274,13 @@ Partial Friend MustInherit Class PortRS232Common
                 End Try
                 Try
                     ' Deleted even when parsing failed.
-                    My.Computer.FileSystem.DeleteFile(outputFilename)
+                    My.Computer.FileSystem.DeleteFile(outputStreamName)
                 Catch
 
                 End Try
-            ElseIf SplitRxFile(outputFilename, True) = False Then
+            ElseIf SplitRxFile(outputStreamName, True) = False Then
                 ' The received-file event is raised only when SplitRxFile returns False.
-                RaiseRxEvent(outputFilename)
+                RaiseRxEvent(outputStreamName)
             End If
 
 
@@ -313,7 +318,7 @@ Partial Friend MustInherit Class PortRS232Common
 
         'First check to see if we have any end of line characters.
         'If so, there is at least 1 newline
-        If inInputString.Contains(vbCr) = True Or inInputString.Contains(vbLf) = True Or inInputString.Contains(Chr(0)) Or inInputString.Contains(Chr(37)) = True Then
+        If inInputString.Contains(vbCr) = True Or inInputString.Contains(vbLf) = True Or inInputString.Contains(Chr(0)) Or inInputString.Contains(Chr(37)) = True Or inInputString.Contains(Chr(18)) Or inInputString.Contains(Chr(20)) Then
             'Start with a loop to strip off any leading newlines.
             Do While inInputString.StartsWith(vbCr) Or inInputString.StartsWith(vbLf) Or inInputString.StartsWith(Chr(0), StringComparison.Ordinal) Or inInputString.StartsWith(Chr(37)) Or inInputString.StartsWith(Chr(20)) Or inInputString.StartsWith(Chr(18))
                 inOutputString = inOutputString & inInputString(0)
@@ -447,6 +452,12 @@ Partial Friend MustInherit Class PortRS232Common
     ''' </summary>
     Public Overrides Sub ReloadConfig()
         Close()
+        For i As Integer = 0 To 29
+            If CurrentState = PortStates.Closed OrElse CurrentState = PortStates.Closing OrElse CurrentState = PortStates.Closed_Retrying Then
+                Exit For
+            End If
+            Threading.Thread.Sleep(100)
+        Next
         Config.Reload()
         If Config.PortType = Type Then
             'parameters have not been changed.  Work normally
