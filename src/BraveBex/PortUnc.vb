@@ -331,11 +331,12 @@ Friend Class PortUnc
                                 AddLogEntry("Moving file to: " & newName)
                                 My.Computer.FileSystem.MoveFile(sCncFilename, newName)
                                 AddLogEntry("File moved to: " & newName)
-                                RaiseRxEvent(newName)
+                                sCncFilename = newName
                             Catch outer As Exception
                             End Try
                         End If
                     End If
+                    RaiseRxEvent(sCncFilename)
                 Else
                     ApplyCmtFilename(sCncFilename)
                     RaiseRxEvent(sCncFilename)
@@ -467,11 +468,12 @@ Friend Class PortUnc
                                 AddLogEntry("Moving file to: " & newName)
                                 My.Computer.FileSystem.MoveFile(sCncFilename, newName)
                                 AddLogEntry("File moved to: " & newName)
-                                RaiseRxEvent(newName)
+                                sCncFilename = newName
                             Catch outer As Exception
                             End Try
                         End If
                     End If
+                    RaiseRxEvent(sCncFilename)
                 Else
                     ApplyCmtFilename(sCncFilename)
                     RaiseRxEvent(sCncFilename)
@@ -596,11 +598,12 @@ Friend Class PortUnc
                                 AddLogEntry("Moving file to: " & newName)
                                 My.Computer.FileSystem.MoveFile(sCncFilename, newName)
                                 AddLogEntry("File moved to: " & newName)
-                                RaiseRxEvent(newName)
+                                sCncFilename = newName
                             Catch outer As Exception
                             End Try
                         End If
                     End If
+                    RaiseRxEvent(sCncFilename)
                 Else
                     ApplyCmtFilename(sCncFilename)
                     RaiseRxEvent(sCncFilename)
@@ -694,6 +697,14 @@ Friend Class PortUnc
     Public Overrides Sub Close()
         UpdateStatusFile(PortStates.Closed, "", 0, 0)
         AutoQueueDecomission()
+        Try
+            If stAborting AndAlso IntermediateFolderWatcher IsNot Nothing Then
+                IntermediateFolderWatcher.EnableRaisingEvents = False
+                IntermediateFolderWatcher.Dispose()
+                IntermediateFolderWatcher = Nothing
+            End If
+        Catch outer As Exception
+        End Try
     End Sub
 
 
@@ -963,7 +974,6 @@ Friend Class PortUnc
                         My.Computer.FileSystem.CopyFile(Queue.Items(0).FullPath.Replace("%HOLDING%", ServerInfo.ServerRoot & "SHARED\HOLDING"), Config.UncTarget & "\" & fn, True)
                     Else
                         ' Send as text
-                        Dim tempFilePath As String = My.Computer.FileSystem.GetTempFileName
                         Dim fileData As String = My.Computer.FileSystem.ReadAllText(Queue.Items(0).FullPath.Replace("%HOLDING%", ServerInfo.ServerRoot & "SHARED\HOLDING"))
                         If SendRequiresProcessing() = True Then
                             ProcessSendData(fileData)
@@ -1105,7 +1115,7 @@ Friend Class PortUnc
                     targetString = targetString.Substring(0, targetString.Length - 1)
                 End If
                 If Config.UncPassword.Trim = "" Then
-                    cmdProcess.StartInfo.Arguments = "use " & QuoteArgument(targetString) & " /USER:" & QuoteArgument(Config.UncUsername)
+                    cmdProcess.StartInfo.Arguments = "use " & QuoteArgument(targetString) & " /USER:" & QuoteArgument(Config.UncUsername) & " " & QuoteArgument("")
                 Else
                     cmdProcess.StartInfo.Arguments = "use " & QuoteArgument(targetString) & " /USER:" & QuoteArgument(Config.UncUsername) & " " & QuoteArgument(Config.UncPassword)
                 End If

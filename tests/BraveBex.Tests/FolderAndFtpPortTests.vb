@@ -70,6 +70,7 @@ Public Class FolderAndFtpPortTests
                                                                          c.UncReturn = back
                                                                          c.UncAutoReturn = True
                                                                          c.UncFilesToPurgeExtensions = {"OLD"}
+                                                                         c.ReceiveConfirmationProgramId = "O9"
                                                                      End Sub)
         QueueThree(cnc)
         Assert.True(WaitFor(Function() File.Exists(Path.Combine(target, "C.BIN")), 30), Log(cnc))
@@ -84,6 +85,10 @@ Public Class FolderAndFtpPortTests
         Assert.True(WaitFor(Function() File.Exists(Path.Combine(Rx, "PART7.NC")), 60), Log(cnc))
         Assert.Equal(Program7, File.ReadAllText(Path.Combine(Rx, "PART7.NC")))
         Assert.False(File.Exists(Path.Combine(back, "DROP.NC")))
+        ' A file with no program id keeps its name and is reported as received all the same.
+        Dim confirmation As String = Path.Combine(Root, "SHARED", "HOLDING", cnc & "-FileConfirmation.FWDNCAutoQueue")
+        File.WriteAllText(Path.Combine(back, "NOID.NC"), "%" & vbCrLf & "M30" & vbCrLf & "%" & vbCrLf)
+        Assert.True(WaitFor(Function() File.Exists(confirmation) AndAlso File.ReadAllText(confirmation).Contains("NOID.NC"), 60), Log(cnc))
         Assert.DoesNotContain("Unable to send", Log(cnc))
     End Sub
 
