@@ -8,6 +8,7 @@ Class PortUncIntermediateObsolete
 
     Protected WithEvents IntermediateFolderWatcher As FileSystemWatcher
     Private SimulRxSL As New Object
+    Private LastSentSL As New Object
 
     Private cfgUncAllowSubDirs As Boolean
     Private stLastSentFiles() As LastSentFileStruct = Nothing
@@ -30,37 +31,41 @@ Class PortUncIntermediateObsolete
     Private Sub AddToLastSentFiles(inFilePath As String)
         If inFilePath Is Nothing Then Exit Sub
         If inFilePath = "" Then Exit Sub
-        CleanupLastSentFiles()
+        SyncLock LastSentSL
+            CleanupLastSentFiles()
 
-        If stLastSentFiles Is Nothing Then
-            ReDim stLastSentFiles(0)
-            stLastSentFiles(0) = New LastSentFileStruct(inFilePath)
-        Else
-            If stLastSentFiles.Length < 1 Then
+            If stLastSentFiles Is Nothing Then
                 ReDim stLastSentFiles(0)
                 stLastSentFiles(0) = New LastSentFileStruct(inFilePath)
             Else
-                ReDim Preserve stLastSentFiles(stLastSentFiles.Length)
-                stLastSentFiles(stLastSentFiles.Length - 1) = New LastSentFileStruct(inFilePath)
+                If stLastSentFiles.Length < 1 Then
+                    ReDim stLastSentFiles(0)
+                    stLastSentFiles(0) = New LastSentFileStruct(inFilePath)
+                Else
+                    ReDim Preserve stLastSentFiles(stLastSentFiles.Length)
+                    stLastSentFiles(stLastSentFiles.Length - 1) = New LastSentFileStruct(inFilePath)
+                End If
             End If
-        End If
+        End SyncLock
     End Sub
     Private Function IsInLastSentFiles(inFilePath As String) As Boolean
-        CleanupLastSentFiles()
+        SyncLock LastSentSL
+            CleanupLastSentFiles()
 
-        Try
-            If stLastSentFiles Is Nothing Then Return False
-            For ixFiles = 0 To stLastSentFiles.Length - 1
-                ' Matched ignoring case and surrounding spaces. Any exception, such as one
-                ' from a null path, returns False.
-                If stLastSentFiles(ixFiles).Filename.ToUpper.Trim = inFilePath.ToUpper.Trim Then
-                    Return True
-                End If
-            Next
-        Catch ex As Exception
-        End Try
+            Try
+                If stLastSentFiles Is Nothing Then Return False
+                For ixFiles = 0 To stLastSentFiles.Length - 1
+                    ' Matched ignoring case and surrounding spaces. Any exception, such as one
+                    ' from a null path, returns False.
+                    If stLastSentFiles(ixFiles).Filename.ToUpper.Trim = inFilePath.ToUpper.Trim Then
+                        Return True
+                    End If
+                Next
+            Catch ex As Exception
+            End Try
 
-        Return False
+            Return False
+        End SyncLock
     End Function
     Private Sub CleanupLastSentFiles()
         If stLastSentFiles Is Nothing = False Then
@@ -185,6 +190,7 @@ Class PortUncIntermediateObsolete
             ApplyCmtFilename(strDestPath)
             RaiseRxEvent(strDestPath)
         Catch ex As Exception
+            Me.AddLogEntry("UNC Intermediate file not received (""" & inParams & """): " & ex.Message)
         End Try
 
     End Sub
@@ -340,7 +346,7 @@ Class PortUncIntermediateObsolete
                         AdjustSendFilename(strFilename)
                         ' The target is recorded before copying so the watcher events raised
                         ' by the copy are ignored by ProcessChangedFile.
-                        Me.AddToLastSentFiles(Config.UncTarget & "\" & strFilename)
+                        Me.AddToLastSentFiles(Config.UncTarget.TrimEnd("\"c) & "\" & strFilename)
                         strStage = "C7"
                         Threading.Thread.Sleep(10)
                         strStage = "C8"
@@ -464,10 +470,10 @@ Class PortUncIntermediateObsolete
         If stAborting Then Exit Sub
 
         Static dtmNextRun As DateTime = Nothing
-        ' Open runs every 30 seconds from the work loop, so the watcher is rebuilt at most
-        ' once every 15 minutes. The time is taken before the attempt, so a failed setup also
-        ' waits 15 minutes.
-        If dtmNextRun.AddMinutes(15) > Now Then Exit Sub
+        ' Open runs every 30 seconds from the work loop, so an existing watcher is rebuilt at
+        ' most once every 15 minutes. When there is no watcher, as after Close or a failed
+        ' setup, it is created again without waiting.
+        If IntermediateFolderWatcher Is Nothing = False AndAlso dtmNextRun.AddMinutes(15) > Now Then Exit Sub
         dtmNextRun = Now
 
         Try
@@ -672,6 +678,7 @@ Class PortUncIntermediateObsolete
                 Me.AddLogEntry("File moved to: " & strNakedFilename)
 
                 If Config.ReceiveUseCncFilename = False Then
+                    Dim blnRxRaised As Boolean = False
                     If Config.ProgramIdString1.Length > 0 Then
                         Dim strCncFilename As String = ""
                         Try
@@ -751,6 +758,7 @@ Class PortUncIntermediateObsolete
                                     My.Computer.FileSystem.MoveFile(strNakedFilename, strCncFilename)
                                     Me.AddLogEntry("File moved to: " & strCncFilename)
 
+                                    blnRxRaised = True
                                     Me.RaiseRxEvent(strCncFilename)
                                 Catch ex As Exception
 
@@ -758,6 +766,7 @@ Class PortUncIntermediateObsolete
                             End If
                         End If
                     End If
+                    If blnRxRaised = False Then Me.RaiseRxEvent(strNakedFilename)
                 Else
                     Me.ApplyCmtFilename(strNakedFilename)
                     Me.RaiseRxEvent(strNakedFilename)
