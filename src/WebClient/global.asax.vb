@@ -81,9 +81,10 @@ Public Class Global_asax
             Dim psi As New ProcessStartInfo("net.exe")
             psi.WindowStyle = ProcessWindowStyle.Hidden
             psi.Arguments = "use" & " " & """" & My.Settings.RemoteURL & """" & " " & "/user:" & """" & My.Settings.RemoteUser & """" & " " & """" & My.Settings.RemotePassword & """"
-            Dim p As Process = Process.Start(psi)
-            ' Blocks until net.exe exits, so the mapping is finished before Connect runs.
-            p.WaitForExit()
+            Using p As Process = Process.Start(psi)
+                ' Blocks until net.exe exits, so the mapping is finished before Connect runs.
+                p.WaitForExit()
+            End Using
 
         Catch ex As Exception
 
@@ -110,8 +111,8 @@ Public Class Global_asax
     Public Sub Application_End(ByVal sender As Object, ByVal e As EventArgs)
         ' Fires when the application ends
         Try
-            ' If DNC was never created, the Catch absorbs the resulting null reference.
-            DNC.Disconnect()
+            ' If the connection in application state was never created, the Catch absorbs the resulting null reference.
+            CType(Application("DNC"), Connection).Disconnect()
         Catch ex As Exception
 
         End Try
