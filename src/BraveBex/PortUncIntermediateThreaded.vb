@@ -365,11 +365,12 @@ Start:
                                 AddLogEntry("Moving file to: " & new_filename)
                                 My.Computer.FileSystem.MoveFile(strippedFilename, new_filename)
                                 AddLogEntry("File moved to: " & new_filename)
-                                RaiseRxEvent(new_filename)
+                                strippedFilename = new_filename
                             Catch ex As Exception
                             End Try
                         End If
                     End If
+                    RaiseRxEvent(strippedFilename)
                 Else
                     ' With CNC names the CMT rename is tried first, and the event gets the path
                     ' after it.
@@ -499,11 +500,12 @@ Start:
                             AddLogEntry("Moving file to: " & new_filename)
                             My.Computer.FileSystem.MoveFile(strippedFilename, new_filename)
                             AddLogEntry("File moved to: " & new_filename)
-                            RaiseRxEvent(new_filename)
+                            strippedFilename = new_filename
                         Catch ex As Exception
                         End Try
                     End If
                 End If
+                RaiseRxEvent(strippedFilename)
             Else
                 ApplyCmtFilename(strippedFilename)
                 RaiseRxEvent(strippedFilename)
@@ -614,11 +616,12 @@ Start:
                             AddLogEntry("Moving file to: " & new_filename)
                             My.Computer.FileSystem.MoveFile(strippedFilename, new_filename)
                             AddLogEntry("File moved to: " & new_filename)
-                            RaiseRxEvent(new_filename)
+                            strippedFilename = new_filename
                         Catch ex As Exception
                         End Try
                     End If
                 End If
+                RaiseRxEvent(strippedFilename)
             Else
                 ApplyCmtFilename(strippedFilename)
                 RaiseRxEvent(strippedFilename)
@@ -1062,7 +1065,6 @@ Start:
                             ' Binary files are copied byte for byte and overwrite the target.
                             My.Computer.FileSystem.CopyFile(Queue.Items(0).FullPath.Replace("%HOLDING%", ServerInfo.ServerRoot & "SHARED\HOLDING"), Config.UncTarget & "\" & Filename, True)
                         Else
-                            Dim fileTempPath As String = My.Computer.FileSystem.GetTempFileName
                             Dim fileContent As String = ""
                             For rc As Integer = 1 To 20
                                 Try
