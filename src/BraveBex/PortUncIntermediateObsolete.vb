@@ -816,7 +816,7 @@ Class PortUncIntermediateObsolete
                 If Config.UncPassword.Trim.Length > 0 Then
                     objProcess.StartInfo.Arguments = "use " & QuoteArgument(strURI) & " /USER:" & QuoteArgument(Config.UncUsername) & " " & QuoteArgument(Config.UncPassword)
                 Else
-                    objProcess.StartInfo.Arguments = "use " & QuoteArgument(strURI) & " /USER:" & QuoteArgument(Config.UncUsername)
+                    objProcess.StartInfo.Arguments = "use " & QuoteArgument(strURI) & " /USER:" & QuoteArgument(Config.UncUsername) & " " & QuoteArgument("")
                 End If
                 objProcess.StartInfo.WindowStyle = ProcessWindowStyle.Hidden
                 objProcess.Start()
