@@ -232,11 +232,12 @@ Partial Friend MustInherit Class Port
                         System.Threading.Thread.Sleep(100)
                         If Timeout.AddSeconds(5) < Now Then Exit While
                     End While
+                    LaunchProc.Dispose()
                 Else
                     AddLogEntry("Unable to find launch program: " & LaunchProgramScrubbed)
                 End If
             Catch ex As Exception
-                'Ignore file read errors and such
+                AddLogEntry("Unable to start launch program: " & ex.Message)
             End Try
             Exit Sub
             'We don't process redirect command for this port type

@@ -476,11 +476,12 @@ Partial Friend MustInherit Class PortRS232Common
                                 System.Threading.Thread.Sleep(100)
                                 If stStart.AddSeconds(5) < Now Then Exit Do
                             Loop
+                            stProc.Dispose()
                         Else
                             AddLogEntry("Unable to find launch program: " & stLauncher)
                         End If
                     Catch ex As Exception
-
+                        AddLogEntry("Unable to start launch program: " & ex.Message)
                     End Try
                     stTrickleBuffer = ""
                     stWork = ""
