@@ -678,7 +678,6 @@ Class PortUncIntermediateObsolete
                 Me.AddLogEntry("File moved to: " & strNakedFilename)
 
                 If Config.ReceiveUseCncFilename = False Then
-                    Dim blnRxRaised As Boolean = False
                     If Config.ProgramIdString1.Length > 0 Then
                         Dim strCncFilename As String = ""
                         Try
@@ -758,15 +757,14 @@ Class PortUncIntermediateObsolete
                                     My.Computer.FileSystem.MoveFile(strNakedFilename, strCncFilename)
                                     Me.AddLogEntry("File moved to: " & strCncFilename)
 
-                                    blnRxRaised = True
-                                    Me.RaiseRxEvent(strCncFilename)
+                                    strNakedFilename = strCncFilename
                                 Catch ex As Exception
 
                                 End Try
                             End If
                         End If
                     End If
-                    If blnRxRaised = False Then Me.RaiseRxEvent(strNakedFilename)
+                    Me.RaiseRxEvent(strNakedFilename)
                 Else
                     Me.ApplyCmtFilename(strNakedFilename)
                     Me.RaiseRxEvent(strNakedFilename)
