@@ -120,7 +120,6 @@ Partial Friend MustInherit Class PortRS232Common
             Try
                 AddLogEntry("Receiving file: " & outputFilename)
                 outputStream = My.Computer.FileSystem.OpenTextFileWriter(outputFilename, False, System.Text.Encoding.ASCII)
-                outputStreamName = outputFilename
 
             Catch
                 Try
