@@ -375,9 +375,9 @@ Public Class FtpProcessor
                 'Handle movement to subdirectories below the current directory, or below the specific root directory onlly
                 If stDir.StartsWith("/") Then
 
-                    'Test to see if the requested directory path exists
+                    'Test to see if the requested directory path exists, with no parent segment that could leave the root
                     Dim stNewRequestedDir As String = cfgMachines(intIndex).Config.SendDirectories(0) & stDir.Replace("/", "\")
-                    If My.Computer.FileSystem.DirectoryExists(stNewRequestedDir) Then
+                    If Not (stNewRequestedDir & "\").Contains("\..\") AndAlso My.Computer.FileSystem.DirectoryExists(stNewRequestedDir) Then
 
                         'Yes - allow request, adjust response to base request against root
                         cfgMachines(intIndex).CurrentDirectory = stNewRequestedDir
@@ -437,7 +437,7 @@ Public Class FtpProcessor
                         Exit Sub
                     End If
 
-                ElseIf stDir.Contains("../") Or stDir.Contains("/..") Then
+                ElseIf stDir.Replace("\", "/").Contains("../") Or stDir.Replace("\", "/").Contains("/..") Then
                     'Handled earlier in the File Explorer-like interface. Not expected to DOSCWD to directories that were previously accessed
                     'Nevertheless, prevent any backdoor navigation above the send directories
                     inResponse.Cancel()

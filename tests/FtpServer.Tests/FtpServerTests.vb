@@ -155,6 +155,8 @@ Public Class FtpServerTests
             Assert.Contains("SUB", m.Data("NLST"))
             Assert.StartsWith("550", m.Send("CWD NOSUCH"))
             Assert.StartsWith("550", m.Send("CWD SUB/../.."))
+            Assert.StartsWith("550", m.Send("CWD SUB\..\.."))
+            Assert.StartsWith("550", m.Send("CWD /SUB/../.."))
         End Using
     End Sub
 
