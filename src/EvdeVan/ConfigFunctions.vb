@@ -6,7 +6,7 @@ Public Class ConfigFunctions
     Private cfgConfigFolder As String
     Private cfgCncName As String
     Private cfgArrayLength As Integer = 512
-    Private cfgSettingArray(cfgArrayLength - 1) As String
+    Private cfgSettingArray() As String = Enumerable.Repeat("", cfgArrayLength).ToArray
 
     Public Structure SubstitutionStructure
         Public OldChar As Char

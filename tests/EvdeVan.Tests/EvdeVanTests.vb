@@ -19,6 +19,8 @@ Public Class EvdeVanTests
         Assert.Equal("%" & vbCrLf & "O5555(NOT FOUND)" & vbCrLf & "%", back.RequestNotFoundMessage)
         Assert.Equal(New String() {"C:\A", "C:\B"}, back.SendDirectories)
         Assert.Equal("s3cret", back.Password)
+        ' A machine with no file yet reads as blank settings.
+        Assert.Equal(ConfigFunctions.PortTypes.Unknown, New ConfigFunctions(Root, "NEW").PortType)
     End Sub
 
     <Fact>
