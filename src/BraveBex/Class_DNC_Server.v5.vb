@@ -750,9 +750,12 @@ Public Class Main
 
             Dim objNewProc As Process = Process.Start(stProc)
 
+            ' The output is read before the wait, so a listing larger than the pipe cannot block net.exe.
+            Dim strOutput As String = objNewProc.StandardOutput.ReadToEnd
+
             objNewProc.WaitForExit()
 
-            Dim strLines() As String = objNewProc.StandardOutput.ReadToEnd.Split(vbCrLf.ToCharArray, StringSplitOptions.RemoveEmptyEntries)
+            Dim strLines() As String = strOutput.Split(vbCrLf.ToCharArray, StringSplitOptions.RemoveEmptyEntries)
 
             For intctr As Integer = 2 To strLines.Length - 2
 
