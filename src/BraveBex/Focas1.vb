@@ -391,38 +391,38 @@ Partial Public Class Focas1
     <System.Runtime.InteropServices.StructLayoutAttribute(System.Runtime.InteropServices.LayoutKind.Explicit)>
     Public Structure HSPDATA_1
         ''' <summary>
-        ''' Explicit offsets fix where each block starts, whatever its length. cdatasN starts at
-        ''' (N-1)*32, so cdatas10 is at 288 and the native size is 296. A SizeConst above 32 would
-        ''' run into the next block rather than push it along.
+        ''' Explicit offsets fix where each block starts, whatever its length. Each 8-byte block
+        ''' starts 8 bytes after the one before, so cdatas10 is at 72 and the native size is 80.
+        ''' A SizeConst above 8 would run into the next block rather than push it along.
         ''' </summary>
         <System.Runtime.InteropServices.FieldOffsetAttribute(0)>
         <System.Runtime.InteropServices.MarshalAsAttribute(System.Runtime.InteropServices.UnmanagedType.ByValArray, SizeConst:=8)>
         Public cdatas1() As Byte
-        <System.Runtime.InteropServices.FieldOffsetAttribute(32)>
+        <System.Runtime.InteropServices.FieldOffsetAttribute(8)>
         <System.Runtime.InteropServices.MarshalAsAttribute(System.Runtime.InteropServices.UnmanagedType.ByValArray, SizeConst:=8)>
         Public cdatas2() As Byte
-        <System.Runtime.InteropServices.FieldOffsetAttribute(64)>
+        <System.Runtime.InteropServices.FieldOffsetAttribute(16)>
         <System.Runtime.InteropServices.MarshalAsAttribute(System.Runtime.InteropServices.UnmanagedType.ByValArray, SizeConst:=8)>
         Public cdatas3() As Byte
-        <System.Runtime.InteropServices.FieldOffsetAttribute(96)>
+        <System.Runtime.InteropServices.FieldOffsetAttribute(24)>
         <System.Runtime.InteropServices.MarshalAsAttribute(System.Runtime.InteropServices.UnmanagedType.ByValArray, SizeConst:=8)>
         Public cdatas4() As Byte
-        <System.Runtime.InteropServices.FieldOffsetAttribute(128)>
+        <System.Runtime.InteropServices.FieldOffsetAttribute(32)>
         <System.Runtime.InteropServices.MarshalAsAttribute(System.Runtime.InteropServices.UnmanagedType.ByValArray, SizeConst:=8)>
         Public cdatas5() As Byte
-        <System.Runtime.InteropServices.FieldOffsetAttribute(160)>
+        <System.Runtime.InteropServices.FieldOffsetAttribute(40)>
         <System.Runtime.InteropServices.MarshalAsAttribute(System.Runtime.InteropServices.UnmanagedType.ByValArray, SizeConst:=8)>
         Public cdatas6() As Byte
-        <System.Runtime.InteropServices.FieldOffsetAttribute(192)>
+        <System.Runtime.InteropServices.FieldOffsetAttribute(48)>
         <System.Runtime.InteropServices.MarshalAsAttribute(System.Runtime.InteropServices.UnmanagedType.ByValArray, SizeConst:=8)>
         Public cdatas7() As Byte
-        <System.Runtime.InteropServices.FieldOffsetAttribute(224)>
+        <System.Runtime.InteropServices.FieldOffsetAttribute(56)>
         <System.Runtime.InteropServices.MarshalAsAttribute(System.Runtime.InteropServices.UnmanagedType.ByValArray, SizeConst:=8)>
         Public cdatas8() As Byte
-        <System.Runtime.InteropServices.FieldOffsetAttribute(256)>
+        <System.Runtime.InteropServices.FieldOffsetAttribute(64)>
         <System.Runtime.InteropServices.MarshalAsAttribute(System.Runtime.InteropServices.UnmanagedType.ByValArray, SizeConst:=8)>
         Public cdatas9() As Byte
-        <System.Runtime.InteropServices.FieldOffsetAttribute(288)>
+        <System.Runtime.InteropServices.FieldOffsetAttribute(72)>
         <System.Runtime.InteropServices.MarshalAsAttribute(System.Runtime.InteropServices.UnmanagedType.ByValArray, SizeConst:=8)>
         Public cdatas10() As Byte
     End Structure
