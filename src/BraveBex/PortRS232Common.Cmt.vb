@@ -443,11 +443,19 @@ Partial Friend MustInherit Class PortRS232Common
         Static blockDelay As Integer = Config.CmtBlockDelay
 
         If internalStateCommand = StateCommandTypes.ClosePort Then
+            restartTimer = DateTime.MinValue
+            rxString = ""
+            cmtRxFile = ""
+            startTime = DateTime.MinValue
             Me.CurrentState = PortStates.Closing
             Exit Sub
         End If
 
         If internalStateCommand = StateCommandTypes.Reset Then
+            restartTimer = DateTime.MinValue
+            rxString = ""
+            cmtRxFile = ""
+            startTime = DateTime.MinValue
             Me.CurrentState = PortStates.Idle
             Exit Sub
         End If
