@@ -130,7 +130,7 @@ Friend Class PortSupercomm
         Get
             If Me.SCom1.Handshaking = SYRAVIO.Comm.Handshaking.usexoff Or
                Me.SCom1.Handshaking = (SYRAVIO.Comm.Handshaking.usexoff Or SYRAVIO.Comm.Handshaking.ctsrts) Or
-               Me.SCom1.Handshaking = (SYRAVIO.Comm.Handshaking.usexoff Or SYRAVIO.Comm.Handshaking.ctsrts) Then
+               Me.SCom1.Handshaking = (SYRAVIO.Comm.Handshaking.usexoff Or SYRAVIO.Comm.Handshaking.dtrdsr) Then
                 Return True
             End If
             Return False
@@ -141,9 +141,7 @@ Friend Class PortSupercomm
                 If Me.HandshakeCtsRts = True Then
                     newHandshake = SYRAVIO.Comm.Handshaking.usexoff Or SYRAVIO.Comm.Handshaking.ctsrts
                 ElseIf Me.HandshakeDsrDtr = True Then
-                    ' With XON/XOFF on, DSR/DTR is stored as ctsrts Or usexoff, the same value the
-                    ' HandshakeDsrDtr getter accepts.
-                    newHandshake = SYRAVIO.Comm.Handshaking.usexoff Or SYRAVIO.Comm.Handshaking.ctsrts
+                    newHandshake = SYRAVIO.Comm.Handshaking.usexoff Or SYRAVIO.Comm.Handshaking.dtrdsr
                 Else
                     newHandshake = SYRAVIO.Comm.Handshaking.usexoff
                 End If
@@ -170,7 +168,7 @@ Friend Class PortSupercomm
     Protected Overrides Property HandshakeDsrDtr As Boolean
         Get
             If Me.SCom1.Handshaking = SYRAVIO.Comm.Handshaking.dtrdsr Or
-                Me.SCom1.Handshaking = (SYRAVIO.Comm.Handshaking.ctsrts Or SYRAVIO.Comm.Handshaking.usexoff) Then
+                Me.SCom1.Handshaking = (SYRAVIO.Comm.Handshaking.dtrdsr Or SYRAVIO.Comm.Handshaking.usexoff) Then
                 Return True
             End If
             Return False
@@ -179,7 +177,7 @@ Friend Class PortSupercomm
             Dim newHandshake As SYRAVIO.Comm.Handshaking = Me.SCom1.Handshaking
             If value = True Then
                 If Me.HandshakeXonXoff = True Then
-                    newHandshake = SYRAVIO.Comm.Handshaking.ctsrts Or SYRAVIO.Comm.Handshaking.usexoff
+                    newHandshake = SYRAVIO.Comm.Handshaking.dtrdsr Or SYRAVIO.Comm.Handshaking.usexoff
                 Else
                     newHandshake = SYRAVIO.Comm.Handshaking.dtrdsr
                 End If
