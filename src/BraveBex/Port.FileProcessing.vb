@@ -503,6 +503,7 @@ Partial Friend MustInherit Class Port
                     AddLogEntry("File section saving to: " & stFilename)
                 End If
                 My.Computer.FileSystem.WriteAllText(stFilename, stNewFileString, False, System.Text.Encoding.ASCII)
+                If stFilename.ToUpper = inFilePath.ToUpper Then inDeleteOriginalIfSplitOccurs = False
                 RaiseRxEvent(stFilename)
             Else
                 AddLogEntry("No splitting occured")

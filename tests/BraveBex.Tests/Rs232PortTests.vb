@@ -127,6 +127,7 @@ Public Class Rs232PortTests
         cfg.Leader = "<18>"
         cfg.Trailer = "<20>"
         cfg.EOB = "<10>"
+        cfg.ReceiveCombineFiles = False
         cfg.Save()
         Dim m1 As PortFunctions = StartServer(1)(0)
 
@@ -142,6 +143,13 @@ Public Class Rs232PortTests
         Dim saved As String = Path.Combine(RxFolder, "2000 (PART)")
         Assert.True(WaitFor(Function() File.Exists(saved) AndAlso File.ReadAllText(saved).Contains("M30"), 30), m1.ActivityLog)
         Assert.Equal("O2000 (PART)" & vbCrLf & "G1 X2" & vbCrLf & "M30" & vbCrLf & "%" & vbCrLf, File.ReadAllText(saved))
+
+        ' Two programs received under the name of the second are split, and the second keeps the name.
+        m1.Receive("O3")
+        Assert.True(WaitFor(Function() m1.Status = PortFunctions.PortStatuses.Receiving, 10), m1.ActivityLog)
+        Peer.Send("%" & vbCrLf & "O2" & vbCrLf & "G0" & vbCrLf & "O3" & vbCrLf & "M30" & vbCrLf & "%" & vbCrLf)
+        Assert.True(WaitFor(Function() File.Exists(Path.Combine(RxFolder, "O2")) AndAlso m1.Status = PortFunctions.PortStatuses.Idle, 30), m1.ActivityLog)
+        Assert.StartsWith("O3" & Environment.NewLine & "M30", File.ReadAllText(Path.Combine(RxFolder, "O3")))
     End Sub
 
     <Fact>
