@@ -202,6 +202,7 @@ Class PortFtpClient : Inherits Port
                 Dim status As FluentFTP.FtpStatus = Client.DownloadFile(ReceiveFilename, FtpFilename)
                 If status = FluentFTP.FtpStatus.Success Then
                     AddLogEntry("File received")
+                    RaiseRxEvent(ReceiveFilename)
                 Else
                     AddLogEntry("File not received")
                 End If
@@ -210,8 +211,6 @@ Class PortFtpClient : Inherits Port
             End If
             Client.Disconnect()
             Client.Dispose()
-
-            RaiseRxEvent(ReceiveFilename)
         Catch ex As Exception
             AddLogEntry("Unable to receive file: " & ex.Message)
         End Try
