@@ -177,11 +177,16 @@ Start:
                                     ' RemoveFromLastReceivedFiles sets the list to Nothing when
                                     ' its last entry goes, so there is no group left.
                                     If stLastReceivedFiles Is Nothing Then Exit Sub
-                                    ' When the head entry goes, the new head becomes the first
-                                    ' file.
-                                    If delindex = 0 Then
-                                        gFirstFile = stLastReceivedFiles(0).Filename
-                                        gFirstModified = stLastReceivedFiles(0).Modified
+                                    ' When the first file goes, the earliest remaining entry
+                                    ' becomes the first file.
+                                    If gFirstFile.ToUpper.EndsWith(Config.UncExtensionToDelete.ToUpper) Then
+                                        gFirstModified = Now
+                                        For loop1 As Integer = 0 To stLastReceivedFiles.Length - 1
+                                            If stLastReceivedFiles(loop1).Modified < gFirstModified Then
+                                                gFirstFile = stLastReceivedFiles(loop1).Filename
+                                                gFirstModified = stLastReceivedFiles(loop1).Modified
+                                            End If
+                                        Next 'loop1
                                     End If
                                 Else
                                     delindex = delindex + 1

@@ -152,6 +152,7 @@ Public Class FolderAndFtpPortTests
                                                                       c.UncTarget = share
                                                                       c.ReceiveGroupUNCFiles = True
                                                                       c.ReceiveTimeout = 2
+                                                                      c.UncExtensionToDelete = ".DEL"
                                                                   End Sub)
         ' A is seen first but written again last, so B, the second entry, opens the group.
         File.WriteAllText(Path.Combine(share, "A.NC"), "a")
@@ -163,6 +164,18 @@ Public Class FolderAndFtpPortTests
         Dim group As String = Directory.GetDirectories(Rx).Single
         Assert.StartsWith("B.NC (", Path.GetFileName(group))
         Assert.Equal({"A.NC", "B.NC"}, Directory.GetFiles(group).Select(Function(f) Path.GetFileName(f)).OrderBy(Function(f) f))
+
+        ' The earliest file, second in the list, is deleted by its extension: D, the next earliest, opens the group.
+        File.WriteAllText(Path.Combine(share, "C.NC"), "c")
+        Thread.Sleep(300)
+        File.WriteAllText(Path.Combine(share, "X.DEL"), "x")
+        Thread.Sleep(300)
+        File.WriteAllText(Path.Combine(share, "D.NC"), "d")
+        Thread.Sleep(300)
+        File.AppendAllText(Path.Combine(share, "C.NC"), "c")
+        Assert.True(WaitFor(Function() Directory.GetFiles(share).Length = 0 AndAlso Directory.GetDirectories(Rx).Length = 2, 30), Log(cnc))
+        group = Directory.GetDirectories(Rx).Single(Function(d) Path.GetFileName(d).StartsWith("D.NC ("))
+        Assert.Equal({"C.NC", "D.NC"}, Directory.GetFiles(group).Select(Function(f) Path.GetFileName(f)).OrderBy(Function(f) f))
     End Sub
 
     ' ---- FTP CLIENT against the local FTP server ----
