@@ -311,6 +311,35 @@ Public Class Rs232PortTests
         Assert.True(WaitFor(Function() m1.Status = PortFunctions.PortStatuses.Idle, 20))
     End Sub
 
+    <Fact>
+    Public Sub CmtReceiveSavesTheBlocksAfterAResetDroppedAnEarlierOne()
+        Peer = New Machine(16)
+        Dim cfg As ConfigFunctions = SerialConfig("M1", ConfigFunctions.PortTypes.Standard, 16)
+        cfg.CmtEnabled = True
+        cfg.Save()
+        Dim m1 As PortFunctions = StartServer(1)(0)
+        Dim eot As String = ChrW(4)
+        Dim count As Func(Of String, Integer) = Function(reply) Peer.Text.Split({reply & eot}, StringSplitOptions.None).Length - 1
+        Dim blocks As Action(Of String) = Sub(data)
+                                             Dim before As Integer = count("p00"), beforeQ As Integer = count("q00")
+                                             Peer.Send("q" & eot)
+                                             Assert.True(WaitFor(Function() count("q00") = beforeQ + 1, 20), m1.ActivityLog)
+                                             Peer.Send("p9" & eot)
+                                             Assert.True(WaitFor(Function() count("p00") = before + 1, 20), m1.ActivityLog)
+                                             Peer.Send("p1" & ChrW(2) & data & ChrW(3) & "X" & eot)
+                                             Assert.True(WaitFor(Function() count("p00") = before + 2, 20), m1.ActivityLog)
+                                         End Sub
+        blocks("OLD")
+        m1.Reset()
+        Thread.Sleep(3000)
+        blocks("NEW")
+        Peer.Send("pA" & eot)
+        Assert.True(WaitFor(Function() Directory.GetFiles(RxFolder).Length = 1, 20), m1.ActivityLog)
+        Dim saved As String = File.ReadAllText(Directory.GetFiles(RxFolder).Single)
+        Assert.Contains("NEW_X", saved)
+        Assert.DoesNotContain("OLD", saved)
+    End Sub
+
     ''' <summary>Calls a port's own non-public rule method; ByRef arguments come back in args.</summary>
     Private Shared Function Rule(target As Object, type As Type, name As String, ParamArray args As Object()) As Object
         Dim m As Reflection.MethodInfo = type.GetMethods(Reflection.BindingFlags.Instance Or Reflection.BindingFlags.Static Or Reflection.BindingFlags.NonPublic).First(Function(x) x.Name = name AndAlso x.GetParameters.Length = args.Length)
