@@ -1076,6 +1076,9 @@ Start:
                                     fileContent = My.Computer.FileSystem.ReadAllText(Queue.Items(0).FullPath.Replace("%HOLDING%", ServerInfo.ServerRoot & "SHARED\HOLDING"))
                                     Exit For
                                 Catch ex As Exception
+                                    ' The last failure goes to the Catch below, so the file is
+                                    ' neither written nor logged as transferred.
+                                    If rc = 20 Then Throw
                                     Thread.Sleep(rc * 10)
                                 End Try
                             Next
@@ -1089,6 +1092,7 @@ Start:
                                     My.Computer.FileSystem.WriteAllText(Config.UncTarget & "\" & Filename, fileContent, False, System.Text.Encoding.ASCII)
                                     Exit For
                                 Catch ex As Exception
+                                    If rc = 20 Then Throw
                                     Thread.Sleep(rc * 10)
                                 End Try
                             Next rc

@@ -133,6 +133,8 @@ Public Class FolderAndFtpPortTests
         Assert.True(WaitFor(Function() Not File.Exists(old), 30), Log(cnc))
 
         QueueThree(cnc)
+        ' A queued file that is gone when its turn comes writes nothing to the share.
+        Call New QueueFunctions(Path.Combine(Root, "SHARED"), cnc).Add(New Item(Path.Combine(Root, "src", "GONE.NC")), Item.QueueLocationTypes.Back)
         Assert.True(WaitFor(Function() File.Exists(Path.Combine(share, "C.BIN")), 30), Log(cnc))
         AssertThreeSent(Function(n) File.ReadAllBytes(Path.Combine(share, n)))
 
