@@ -1873,7 +1873,8 @@ Public Class FtpProcessor
         stChars(1) = vbLf
         stChars(2) = Chr(0)
         stChars(3) = ")"
-        inData = inData.Substring(0, inData.IndexOfAny(stChars))
+        'A command with no line end or parenthesis after it runs to the end of the data
+        If inData.IndexOfAny(stChars) >= 0 Then inData = inData.Substring(0, inData.IndexOfAny(stChars))
         Return inData
 
     End Function

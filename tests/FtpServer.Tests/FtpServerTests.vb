@@ -191,8 +191,9 @@ Public Class FtpServerTests
         Start()
         Using m = Machine()
             m.Data("STOR REQUEST.NC", "GET-O1000.NC" & vbCrLf)
+            m.Data("STOR REQUEST.NC", "GET-O1000.NC")
         End Using
-        Assert.Equal(Path.Combine(SendDir, "O1000.NC"), Queue.Items.Single.FullPath)
+        Assert.Equal({Path.Combine(SendDir, "O1000.NC"), Path.Combine(SendDir, "O1000.NC")}, Queue.Items.Select(Function(i) i.FullPath))
         Assert.Empty(Directory.GetFiles(RecvDir))
     End Sub
 
