@@ -1398,11 +1398,12 @@ Public Class FtpProcessor
     End Sub
     Public Sub [Store](ByRef inRequest As SolriVel.Request, ByRef inResponse As SolriVel.Response)
 
+        Dim intIndex As Integer = -1
         Try
 
 
             'Determine client index
-            Dim intIndex As Integer = DetermineIndex(inRequest.Session.RemoteAddress, inRequest.Session.User.Name, inRequest.Session.User.Password)
+            intIndex = DetermineIndex(inRequest.Session.RemoteAddress, inRequest.Session.User.Name, inRequest.Session.User.Password)
             If intIndex < 0 Then
                 inResponse.Cancel()
                 Exit Sub
@@ -1527,6 +1528,8 @@ Public Class FtpProcessor
             End If
 
         Catch ex As Exception
+            If intIndex >= 0 Then AddToLog("Unable to save received file: " & ex.Message, intIndex)
+            inResponse.Cancel()
         End Try
 
     End Sub

@@ -170,6 +170,12 @@ Public Class FtpServerTests
         End Using
         Assert.Contains("G1", File.ReadAllText(Path.Combine(RecvDir, "O3000.NC")))
         Assert.Contains("G2", File.ReadAllText(Path.Combine(RecvDir, "O3000(REV 1).NC")))
+        ' A receive folder that is gone is logged.
+        Directory.Delete(RecvDir, True)
+        Using m = Machine()
+            m.Data("STOR CNC.NC", "%" & vbCrLf & "O3000" & vbCrLf & "%" & vbCrLf)
+        End Using
+        Assert.Contains("Unable to save received file", File.ReadAllText(Path.Combine(SharedDir, "CONFIGURATIONS", "M1.FWDNCLog")))
     End Sub
 
     <Fact>
