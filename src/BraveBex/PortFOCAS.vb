@@ -64,6 +64,8 @@ Class PortFOCAS
         InternalReceive(inParams, inDestination, dummy, ControllerPath, inNewFilename)
     End Sub
     Private Sub InternalReceive(ByVal inParams As String, ByVal inDestination As String, ByRef outFinalPath As String, ByVal inControllerPath As Int16, ByVal inNewFilename As String)
+        ' Declared outside the Try so the disconnect below can still reach it after an exception.
+        Dim Focas As FocasInterface = Nothing
         Try
             Dim FullPath As String = inParams
             If Not inDestination Is Nothing Then
@@ -98,7 +100,7 @@ Class PortFOCAS
             AddLogEntry("Receiving file: " & FullPath)
             Dim ComputerNumber As UShort = 3
 
-            Dim Focas As New FocasInterface(Config.IpAddress, CType(Config.TcpPort, UInt16), ComputerNumber)
+            Focas = New FocasInterface(Config.IpAddress, CType(Config.TcpPort, UInt16), ComputerNumber)
             ' The property is read back right after it is set, and work proceeds only if it reads
             ' True.
             Focas.Connected = True
@@ -152,7 +154,8 @@ Class PortFOCAS
                     End If
                     ' Older controls are read by program number, so the name must parse as a
                     ' 16-bit number such as "1000". Anything else throws, the outer Catch ends the
-                    ' receive with no log entry, and status returns to Idle.
+                    ' receive with no log entry, the second disconnect closes the connection, and
+                    ' status returns to Idle.
                     Dim ReqProgNum As Int16 = CShort(ReqFilename)
                     Result = Focas.ReadFile(ReqProgNum, FullPath, False)
                 End If
@@ -174,6 +177,11 @@ Class PortFOCAS
             Else
                 AddLogEntry("Unable to receive file: " & Result.ToString)
             End If
+        Catch ex As Exception
+        End Try
+        ' This second disconnect covers exceptions thrown before the one above.
+        Try
+            If Focas IsNot Nothing Then Focas.Connected = False
         Catch ex As Exception
         End Try
         ' Reached after success, failure or exception, so the port always returns to Idle.
