@@ -382,8 +382,9 @@ Partial Friend MustInherit Class PortRS232Common
                 MazakLog("p4<04> received")
                 rxString = ""
                 ' Every data block must be exactly 131 characters as stored, before underscores
-                ' are replaced and the line is trimmed.
-                If cmtLines(cmtLineIndex).Length <> 131 Then
+                ' are replaced and the line is trimmed. A request after the last line is refused
+                ' the same way.
+                If cmtLineIndex >= cmtLines.Length OrElse cmtLines(cmtLineIndex).Length <> 131 Then
                     AddLogEntry("Invalid or incomplete CMT file")
                     TxData("p01" & Chr(Port.CMT_EOT))
                     MazakLog("p01<04> sent")

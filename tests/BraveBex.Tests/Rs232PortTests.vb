@@ -340,6 +340,28 @@ Public Class Rs232PortTests
         Assert.DoesNotContain("OLD", saved)
     End Sub
 
+    <Fact>
+    Public Sub CmtSendAnswersEachBlockRequestAndRefusesOnePastTheLastLine()
+        Peer = New Machine(17)
+        Dim cfg As ConfigFunctions = SerialConfig("M1", ConfigFunctions.PortTypes.Standard, 17)
+        cfg.CmtEnabled = True
+        cfg.Save()
+        Dim m1 As PortFunctions = StartServer(1)(0)
+        Dim lines As String() = Enumerable.Range(1, 8).Select(Function(i) i.ToString.PadRight(131, "_"c)).ToArray
+        m1.Queue.Add(New Item(Program("PART.CMT", lines)), Item.QueueLocationTypes.Back)
+        Dim ask As Action(Of String, String) = Sub(request, reply)
+                                                   Peer.Send(request & ChrW(4))
+                                                   Assert.True(WaitFor(Function() Peer.Text.Contains(reply & ChrW(4)), 20), m1.ActivityLog)
+                                               End Sub
+        ask("q", "q00")
+        ask("p8", "p00")
+        For Each line As String In lines
+            ask("p4", "p00" & ChrW(2) & line.Replace("_", ChrW(3)))
+        Next
+        ask("p4", "p01")
+        Assert.Contains("Invalid or incomplete CMT file", m1.ActivityLog)
+    End Sub
+
     ''' <summary>Calls a port's own non-public rule method; ByRef arguments come back in args.</summary>
     Private Shared Function Rule(target As Object, type As Type, name As String, ParamArray args As Object()) As Object
         Dim m As Reflection.MethodInfo = type.GetMethods(Reflection.BindingFlags.Instance Or Reflection.BindingFlags.Static Or Reflection.BindingFlags.NonPublic).First(Function(x) x.Name = name AndAlso x.GetParameters.Length = args.Length)
