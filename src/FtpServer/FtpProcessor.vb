@@ -922,10 +922,11 @@ Public Class FtpProcessor
 
         If inRequest.Completed Then
             'Transmission finished or terminated
+            Dim stSentFile As String = cfgMachines(intIndex).CurrentStateDetails
             cfgMachines(intIndex).CurrentStateDetails = ""
             cfgMachines(intIndex).CurrentState = structProfiles.PortStates.Idle
             AddToLog("File transmitted", intIndex)
-            PostSendLaunch(intIndex, "")
+            PostSendLaunch(intIndex, stSentFile)
             PollUpdateStatus(intIndex)
             frmMain.FtpLog("FtpProcessor.Retrieve", "Finished Transmission - Exit Sub", "")
             Exit Sub
@@ -1044,6 +1045,7 @@ Public Class FtpProcessor
                 frmMain.FtpLog("FtpProcessor.Retrieve", "Checkpoint H", "")
                 If stNextFile.ToUpper.Trim.EndsWith("PBQ") Then blDoPreProcess = False
                 frmMain.FtpLog("FtpProcessor.Retrieve", "Checkpoint I", "")
+                Dim stFoundFile As String = stNextFile
                 If blDoPreProcess Then RetrievePreProcess(stNextFile, intIndex)
                 frmMain.FtpLog("FtpProcessor.Retrieve", "Checkpoint J", "")
 
@@ -1054,7 +1056,7 @@ Public Class FtpProcessor
                 inResponse.StatusText = "Found file. Sending data."
                 frmMain.FtpLog("FtpProcessor.Retrieve", "Checkpoint K", "")
                 inResponse.Data = Dart
-                cfgMachines(intIndex).CurrentStateDetails = stNextFile
+                cfgMachines(intIndex).CurrentStateDetails = stFoundFile
                 cfgMachines(intIndex).CurrentState = structProfiles.PortStates.Sending
                 PollUpdateStatus(intIndex)
                 frmMain.FtpLog("FtpProcessor.Retrieve", "Finished Try Block", "")

@@ -130,7 +130,14 @@ Public Class FtpServerTests
 
     <Fact>
     Public Sub RetrieveSendsQueueHeadPreprocessedThenNamedFile()
-        Start(Sub(c) c.SendBlankLines = False)
+        ' The program launched after each send, from the server's folder, writes down the file it is given.
+        Dim sent As String = Path.Combine(Root, "sent.txt")
+        File.WriteAllText(Path.Combine(My.Application.Info.DirectoryPath, "sent.sh"), "#!/bin/sh" & vbLf & "echo ""$2"" >> " & sent & vbLf)
+        Process.Start("chmod", "+x " & Path.Combine(My.Application.Info.DirectoryPath, "sent.sh")).WaitForExit()
+        Start(Sub(c)
+                  c.SendBlankLines = False
+                  c.LaunchProgramAfterSend = "sent.sh"
+              End Sub)
         Enqueue("O1000.NC", "SUB/O2000.NC")
         Using m = Machine()
             Assert.Equal(Program.Replace(vbCrLf & vbCrLf, vbCrLf), m.Data("RETR ANYTHING.NC"))
@@ -140,6 +147,7 @@ Public Class FtpServerTests
             Assert.Equal("O2000" & vbCrLf, m.Data("RETR O2000.NC"))
             Assert.StartsWith("550", m.Data("RETR NONE.NC"))
         End Using
+        Assert.Equal({"O1000.NC", "O2000.NC"}, File.ReadAllLines(sent).Select(Function(f) Path.GetFileName(f.Replace("\", "/"))))
         Assert.StartsWith("Idle", File.ReadAllText(Path.Combine(SharedDir, "MESSAGES", "M1.FWDNCStatus")))
         Assert.Contains("File transmitted", File.ReadAllText(Path.Combine(SharedDir, "CONFIGURATIONS", "M1.FWDNCLog")))
     End Sub
