@@ -359,9 +359,9 @@ Partial Friend MustInherit Class Port
                 Dim tmpMsg As String = Now.ToString("yyyy-MM-dd HH:mm:ss") & " - " &
                                        ConvertToString(inText) & vbNewLine
 
-                'just write the contents
+                'just append the new message
                 Dim tmpFileName As String = ServerInfo.ConfigPath & Config.Name & ".FWDNCLog"
-                My.Computer.FileSystem.WriteAllText(tmpFileName, tmpNewContent, False, Text.Encoding.ASCII)
+                My.Computer.FileSystem.WriteAllText(tmpFileName, tmpMsg, True, Text.Encoding.ASCII)
             Catch ex2 As Exception
             End Try
         End Try

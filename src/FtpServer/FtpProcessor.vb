@@ -2090,7 +2090,7 @@ Public Class FtpProcessor
                 If inText.Length > 255 Then inText = inText.Substring(0, 255)
                 Dim stLogLine As String = Now.ToString("yyyy-MM-dd HH:mm:ss") & " - " & ConvertToString(inText) & vbCrLf
                 Dim stFileName As String = cfgSharedFolder & "\CONFIGURATIONS\" & cfgMachines(inIndex).CncName & ".FWDNCLog"
-                My.Computer.FileSystem.WriteAllText(stFileName, stLogLine, False, System.Text.Encoding.ASCII)
+                My.Computer.FileSystem.WriteAllText(stFileName, stLogLine, True, System.Text.Encoding.ASCII)
             Catch
             End Try
         End Try
