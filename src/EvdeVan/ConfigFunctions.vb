@@ -992,7 +992,7 @@ Public Class ConfigFunctions
     <Obsolete("Recommended to use BinaryFileExtensions() instead for multiple extension support.")>
     Public Property BinaryFileExtension As String
         Get
-            Return BinaryFileExtensions?(0)
+            Return BinaryFileExtensions?.FirstOrDefault
         End Get
         Set(ByVal value As String)
             BinaryFileExtensions = New String() {value}
